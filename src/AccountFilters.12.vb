@@ -6,10 +6,10 @@ Imports System.IO
 Partial Module AccountFilters
 
     Public Function RecordExists(ByVal 查询日期 As Date) As Boolean
-        Dim 选择的账套 As String = fmModify.cbZhangTao.SelectedItem.ToString
+        Dim 选择的账套 As String = MainForm.editions.SelectedItem.ToString
         ' Leading and trailing spaces in the password box are dropped before the password goes
         ' into the connection string.
-        Dim 密码 As String = fmModify.txtYourPwd.Text.Trim
+        Dim 密码 As String = MainForm.PasswordTextBox.Text.Trim
         Dim 账套所在文件夹 As String = StringTable.GetString(1655813161) & 选择的账套 & StringTable.GetString(1655813155)
         Dim 账套路径 As String = 账套所在文件夹 & StringTable.GetString(1655813535) & 选择的账套 & StringTable.GetString(1655813546)
         Dim 数据库连接字符串 As String = StringTable.GetString(1655813448) & 账套路径 & StringTable.GetString(1655812808) & 密码
@@ -30,13 +30,13 @@ Partial Module AccountFilters
     End Function
     Public Sub ExportMonthlyReport()
         Try
-            Dim 选择的账套 As String = fmModify.cbZhangTao.SelectedItem.ToString
-            Dim 密码 As String = fmModify.txtYourPwd.Text.Trim
+            Dim 选择的账套 As String = MainForm.editions.SelectedItem.ToString
+            Dim 密码 As String = MainForm.PasswordTextBox.Text.Trim
             Dim 账套所在文件夹 As String = StringTable.GetString(1655813161) & 选择的账套 & StringTable.GetString(1655813119)
             Dim 账套路径 As String = StringTable.GetString(1655813161) & 选择的账套 & StringTable.GetString(1655808242) & 选择的账套 & StringTable.GetString(1655813546)
             Dim 数据库连接字符串 As String = StringTable.GetString(1655813448) & 账套路径 & StringTable.GetString(1655812808) & 密码
 
-            Dim 查询月份 As Date = fmModify.dpQuery.Value
+            Dim 查询月份 As Date = MainForm.PeriodPicker.Value
             Dim 年 As Integer = 查询月份.Year
             Dim 月 As Integer = 查询月份.Month
             ' DaysInMonth gives the true last day, so February 2024 ends on the 29th. The day
@@ -106,7 +106,7 @@ Partial Module AccountFilters
                 '-对齐
                 科目余额表.Cells(2, 5).Style.HorizontalAlignment = ExcelHorizontalAlignment.Center
                 '-制表人
-                科目余额表.Cells(2, 6).Value = fmModify.txtYourName.Text
+                科目余额表.Cells(2, 6).Value = MainForm.txtYourName.Text
                 '-对齐
                 科目余额表.Cells(2, 6).Style.HorizontalAlignment = ExcelHorizontalAlignment.Center
                 科目余额表.Cells(2, 7).Value = StringTable.GetString(1655781331)
@@ -237,12 +237,12 @@ Partial Module AccountFilters
         End Try
     End Sub
     Friend Sub LoadRecords()
-        Dim 选择的账套 As String = fmModify.cbZhangTao.SelectedItem.ToString
-        Dim 密码 As String = fmModify.txtYourPwd.Text.Trim
+        Dim 选择的账套 As String = MainForm.editions.SelectedItem.ToString
+        Dim 密码 As String = MainForm.PasswordTextBox.Text.Trim
         Dim 账套所在文件夹 As String = StringTable.GetString(1655813161) & 选择的账套 & StringTable.GetString(1655813155)
         Dim 账套路径 As String = 账套所在文件夹 & StringTable.GetString(1655813535) & 选择的账套 & StringTable.GetString(1655813546)
         Dim 数据库连接字符串 As String = StringTable.GetString(1655813448) & 账套路径 & StringTable.GetString(1655812808) & 密码
-        Dim 所选日期 As Date = fmModify.dpQuery.Value
+        Dim 所选日期 As Date = MainForm.PeriodPicker.Value
         Dim 查询年 As Integer = 所选日期.Year
         Dim 查询月 As Integer = 所选日期.Month
         Dim 查询月末 As New Date(查询年, 查询月, DateTime.DaysInMonth(查询年, 查询月))
@@ -273,7 +273,7 @@ Partial Module AccountFilters
                     科目余额表_.AccountCode = 表格的行.Field(Of String)(StringTable.GetString(1655812414))
                 End If
                 If Not 表格的行.IsNull(StringTable.GetString(1655780373)) Then
-                    科目余额表_.EntryDate = 表格的行.Field(Of Date)(StringTable.GetString(1655780373))
+                    科目余额表_.PostedDate = 表格的行.Field(Of Date)(StringTable.GetString(1655780373))
                 End If
                 If Not 表格的行.IsNull(StringTable.GetString(1655812453)) Then
                     科目余额表_.OpeningDebit = 表格的行.Field(Of Double)(StringTable.GetString(1655812453))
@@ -310,12 +310,12 @@ Partial Module AccountFilters
         End Using           '释放连接
     End Sub
     Friend Sub LoadTotals()
-        Dim 选择的账套 As String = fmModify.cbZhangTao.SelectedItem.ToString
-        Dim 密码 As String = fmModify.txtYourPwd.Text.Trim
+        Dim 选择的账套 As String = MainForm.editions.SelectedItem.ToString
+        Dim 密码 As String = MainForm.PasswordTextBox.Text.Trim
         Dim 账套所在文件夹 As String = StringTable.GetString(1655813161) & 选择的账套 & StringTable.GetString(1655813155)
         Dim 账套路径 As String = 账套所在文件夹 & StringTable.GetString(1655813535) & 选择的账套 & StringTable.GetString(1655813546)
         Dim 数据库连接字符串 As String = StringTable.GetString(1655813448) & 账套路径 & StringTable.GetString(1655812808) & 密码
-        Dim 所选日期 As Date = fmModify.dpQuery.Value
+        Dim 所选日期 As Date = MainForm.PeriodPicker.Value
         Dim 查询年 As Integer = 所选日期.Year
         Dim 查询月 As Integer = 所选日期.Month
         Dim 查询月末 As New Date(查询年, 查询月, DateTime.DaysInMonth(查询年, 查询月))
@@ -347,7 +347,7 @@ Partial Module AccountFilters
                     现金银行流水_.Label = 表格的行.Field(Of String)(StringTable.GetString(1655805854))
                 End If
                 If Not 表格的行.IsNull(StringTable.GetString(1655815511)) Then
-                    现金银行流水_.SetDate = 表格的行.Field(Of Date)(StringTable.GetString(1655815511))
+                    现金银行流水_.[Date] = 表格的行.Field(Of Date)(StringTable.GetString(1655815511))
                 End If
                 If Not 表格的行.IsNull(StringTable.GetString(1655780716)) Then
                     现金银行流水_.Debit = 表格的行.Field(Of Double)(StringTable.GetString(1655780716))
@@ -365,8 +365,8 @@ Partial Module AccountFilters
     Public Function CalculateMonthlyDelta(ByVal 末级科目 As String) As Double
         Dim 查询对象 As New EntryDateFilter
         查询对象.Name = 末级科目
-        Dim 年 As Integer = fmModify.dpQuery.Value.Year
-        Dim 月 As Integer = fmModify.dpQuery.Value.Month
+        Dim 年 As Integer = MainForm.PeriodPicker.Value.Year
+        Dim 月 As Integer = MainForm.PeriodPicker.Value.Month
         查询对象.Date = New Date(年, 月, DateTime.DaysInMonth(年, 月))
         Dim 期初余额_借 As Double = 0
         Dim 期初余额_贷 As Double = 0
@@ -385,8 +385,8 @@ Partial Module AccountFilters
     Public Function CalculateMonthlyReverseDelta(ByVal 末级科目 As String) As Double
         Dim 查询对象 As New CodeAndDateFilter
         查询对象._code = 末级科目
-        Dim 年 As Integer = fmModify.dpQuery.Value.Year
-        Dim 月 As Integer = fmModify.dpQuery.Value.Month
+        Dim 年 As Integer = MainForm.PeriodPicker.Value.Year
+        Dim 月 As Integer = MainForm.PeriodPicker.Value.Month
         查询对象._date = New Date(年, 月, DateTime.DaysInMonth(年, 月))
         Dim 期初余额_借 As Double = 0
         Dim 期初余额_贷 As Double = 0
@@ -404,8 +404,8 @@ Partial Module AccountFilters
     Public Function CalculateYearlyDelta(ByVal 末级科目 As String) As Double
         Dim 查询对象 As New RecordDateFilter
         查询对象.Name = 末级科目
-        Dim 年 As Integer = fmModify.dpQuery.Value.Year - 1
-        Dim 月 As Integer = fmModify.dpQuery.Value.Month
+        Dim 年 As Integer = MainForm.PeriodPicker.Value.Year - 1
+        Dim 月 As Integer = MainForm.PeriodPicker.Value.Month
         查询对象.Date = New Date(年, 月, DateTime.DaysInMonth(年, 月))
         Dim 期初余额_借 As Double = 0
         Dim 期初余额_贷 As Double = 0
@@ -424,7 +424,7 @@ Partial Module AccountFilters
         查询对象.Name = 末级科目
         Dim 期初余额_借 As Double
         Dim 期初余额_贷 As Double
-        Dim 年 As Integer = fmModify.dpQuery.Value.Year - 1
+        Dim 年 As Integer = MainForm.PeriodPicker.Value.Year - 1
         查询对象.Date = New Date(年, 12, 31)
         期初余额_借 = 0
         期初余额_贷 = 0
@@ -442,7 +442,7 @@ Partial Module AccountFilters
         查询对象._code = 末级科目
         Dim 期初余额_借 As Double
         Dim 期初余额_贷 As Double
-        Dim 年 As Integer = fmModify.dpQuery.Value.Year - 1
+        Dim 年 As Integer = MainForm.PeriodPicker.Value.Year - 1
         查询对象._date = New Date(年, 12, 31)
         期初余额_借 = 0
         期初余额_贷 = 0

@@ -11,12 +11,12 @@ Partial Module AccountFilters
         Dim 借方 As Double = 0
         Dim 贷方 As Double = 0
         ' Example: a selected date in 2024 gives 2022-12-31 as the year-end that is matched.
-        Dim 年份 As Integer = CType(Form1.日期选择框.Value, Date).Year - 2
+        Dim 年份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Year - 2
         Dim 日期 As Date = New Date(年份, 12, 31)
 
         ' A record for this account with no date also matches, so whichever qualifying record
         ' comes first in Records wins, dated or not.
-        Dim 科目 As JournalEntry = Records.FirstOrDefault(Function(s) s.名称 = 科目名称 AndAlso (s.日期 Is Nothing OrElse s.日期 = 日期))
+        Dim 科目 As JournalEntry = Records.FirstOrDefault(Function(s) s.AccountCode = 科目名称 AndAlso (s.PostedDate Is Nothing OrElse s.PostedDate = 日期))
 
         ' With no matching record, both sides stay 0 and the result is 0.
         If 科目 IsNot Nothing Then
@@ -36,8 +36,8 @@ Partial Module AccountFilters
         Dim 贷方 As Double = 0
         ' An item must be selected in the list; its text names both the folder and the database
         ' file.
-        Dim 会计账套源数据路径 As String = Form1.查询科目专用.SelectedItem.ToString
-        Dim 科目名称 As String = Form1.搜索框.Text.Trim
+        Dim 会计账套源数据路径 As String = MainForm.editions.SelectedItem.ToString
+        Dim 科目名称 As String = MainForm.PasswordTextBox.Text.Trim
         Dim 账套文件夹路径 As String = "" & 会计账套源数据路径 & ""
         Dim 数据库路径 As String = 账套文件夹路径 & "" & 会计账套源数据路径 & ".db"
         Dim 连接字符串 As String = "Data Source=" & 数据库路径 & ";Version=3;" & 科目名称
@@ -73,8 +73,8 @@ order by date desc"
         Dim 月末累计数 As Double = 0
         Dim 借方 As Double = 0
         Dim 贷方 As Double = 0
-        Dim 会计账套源数据路径 As String = Form1.查询科目专用.SelectedItem.ToString
-        Dim 科目名称 As String = Form1.搜索框.Text.Trim
+        Dim 会计账套源数据路径 As String = MainForm.editions.SelectedItem.ToString
+        Dim 科目名称 As String = MainForm.PasswordTextBox.Text.Trim
         Dim 账套文件夹路径 As String = "" & 会计账套源数据路径 & ""
         Dim 数据库路径 As String = 账套文件夹路径 & "" & 会计账套源数据路径 & ".db"
         Dim 连接字符串 As String = "Data Source=" & 数据库路径 & ";Version=3;" & 科目名称
@@ -107,8 +107,8 @@ order by date desc"
         Dim 季末累计数 As Double = 0
         Dim 借方 As Double = 0
         Dim 贷方 As Double = 0
-        Dim 会计账套源数据路径 As String = Form1.查询科目专用.SelectedItem.ToString
-        Dim 科目名称 As String = Form1.搜索框.Text.Trim
+        Dim 会计账套源数据路径 As String = MainForm.editions.SelectedItem.ToString
+        Dim 科目名称 As String = MainForm.PasswordTextBox.Text.Trim
         Dim 账套文件夹路径 As String = "" & 会计账套源数据路径 & ""
         Dim 数据库路径 As String = 账套文件夹路径 & "" & 会计账套源数据路径 & ".db"
         Dim 连接字符串 As String = "Data Source=" & 数据库路径 & ";Version=3;" & 科目名称
@@ -141,8 +141,8 @@ order by date desc"
         Dim 累计数 As Double = 0
         Dim 借方 As Double = 0
         Dim 贷方 As Double = 0
-        Dim 会计账套源数据路径 As String = Form1.查询科目专用.SelectedItem.ToString
-        Dim 科目名称 As String = Form1.搜索框.Text.Trim
+        Dim 会计账套源数据路径 As String = MainForm.editions.SelectedItem.ToString
+        Dim 科目名称 As String = MainForm.PasswordTextBox.Text.Trim
         Dim 账套文件夹路径 As String = "" & 会计账套源数据路径 & ""
         Dim 数据库路径 As String = 账套文件夹路径 & "" & 会计账套源数据路径 & ".db"
         Dim 连接字符串 As String = "Data Source=" & 数据库路径 & ";Version=3;" & 科目名称
@@ -172,8 +172,8 @@ order by date desc"
     ''' 获取某科目在所选日期所在季度的本季累计发生数。
     ''' </summary>
     Public Function GetQuarterTotal(科目名称 As String) As Double
-        Dim 年份 As Integer = CType(Form1.日期选择框.Value, Date).Year
-        Dim 月份 As Integer = CType(Form1.日期选择框.Value, Date).Month
+        Dim 年份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Year
+        Dim 月份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Month
         ' Example: month 8 gives quarter (7 \ 3) + 1 = 3, which runs from July 1 to September 30.
         Dim 季度 As Integer = ((月份 - 1) \ 3) + 1
         Dim 季度开始月份 As Integer = (季度 - 1) * 3 + 1
@@ -183,7 +183,7 @@ order by date desc"
         Dim 季度结束日期 As Date = New Date(年份, 季度结束月份, DateTime.DaysInMonth(年份, 季度结束月份))
 
         Dim 累计发生数 As Double = 0
-        Dim 符合条件的记录 = Records.Where(Function(s) s.名称 = 科目名称 AndAlso s.日期 >= 季度开始日期 AndAlso s.日期 <= 季度结束日期)
+        Dim 符合条件的记录 = Records.Where(Function(s) s.AccountCode = 科目名称 AndAlso s.PostedDate >= 季度开始日期 AndAlso s.PostedDate <= 季度结束日期)
 
         ' This adds the month debit of each record dated inside the quarter. A quarter with no
         ' records returns 0.
@@ -198,12 +198,12 @@ order by date desc"
     ''' 获取某科目在所选月份月末的本月借方数。
     ''' </summary>
     Public Function GetCurrentMonthValue(科目名称 As String) As Double
-        Dim 年份 As Integer = CType(Form1.日期选择框.Value, Date).Year ' 获取当前选择的年份
-        Dim 月份 As Integer = CType(Form1.日期选择框.Value, Date).Month ' 获取当前选择的月份
+        Dim 年份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Year ' 获取当前选择的年份
+        Dim 月份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Month ' 获取当前选择的月份
         Dim 截至日期 As Date = New Date(年份, 月份, DateTime.DaysInMonth(年份, 月份)) ' 确定本月的最后一天
         ' Only a record dated exactly on the month-end matches. Records on other days of the month
         ' are ignored.
-        Dim 符合条件的记录 = Records.FirstOrDefault(Function(s) s.名称 = 科目名称 AndAlso s.日期 = 截至日期)
+        Dim 符合条件的记录 = Records.FirstOrDefault(Function(s) s.AccountCode = 科目名称 AndAlso s.PostedDate = 截至日期)
         Dim 年初至上月累计数 As Double = 0
         If 符合条件的记录 IsNot Nothing Then
             年初至上月累计数 = 符合条件的记录.MonthDebit.Value ' 取本月的借方数
@@ -215,11 +215,11 @@ order by date desc"
     ''' 获取某科目在所选月份月末的本年累计借方数。
     ''' </summary>
     Public Function GetMonthAmount(科目名称 As String) As Double
-        Dim 年份 As Integer = CType(Form1.日期选择框.Value, Date).Year
-        Dim 月份 As Integer = CType(Form1.日期选择框.Value, Date).Month
+        Dim 年份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Year
+        Dim 月份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Month
         Dim 截至日期 As Date = New Date(年份, 月份, DateTime.DaysInMonth(年份, 月份))
         Dim 本年累计借方 As Double = 0
-        Dim 符合条件的记录 = Records.FirstOrDefault(Function(s) s.名称 = 科目名称 AndAlso s.日期 = 截至日期)
+        Dim 符合条件的记录 = Records.FirstOrDefault(Function(s) s.AccountCode = 科目名称 AndAlso s.PostedDate = 截至日期)
         If 符合条件的记录 IsNot Nothing Then
             本年累计借方 = 符合条件的记录.YtdDebit.Value
         End If
@@ -227,13 +227,13 @@ order by date desc"
     End Function
 
     Public Function GetMonthEndValue(科目名称 As String) As Double
-        Dim 会计账套源数据路径 As String = Form1.查询科目专用.SelectedItem.ToString
-        Dim 搜索框内容 As String = Form1.搜索框.Text.Trim
+        Dim 会计账套源数据路径 As String = MainForm.editions.SelectedItem.ToString
+        Dim 搜索框内容 As String = MainForm.PasswordTextBox.Text.Trim
         Dim 账套文件夹路径 As String = "" & 会计账套源数据路径 & ""
         Dim 数据库路径 As String = 账套文件夹路径 & "" & 会计账套源数据路径 & ".db"
         Dim 连接字符串 As String = "Data Source=" & 数据库路径 & ";Version=3;" & 搜索框内容
-        Dim 年份 As Integer = CType(Form1.日期选择框.Value, Date).Year
-        Dim 月份 As Integer = CType(Form1.日期选择框.Value, Date).Month
+        Dim 年份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Year
+        Dim 月份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Month
         Dim 月末日期 As Date = New Date(年份, 月份, DateTime.DaysInMonth(年份, 月份))
         Dim 查询日期 As String = 月末日期.ToString("yyyy-MM-dd")
         Dim 月末数 As Double = 0
@@ -259,13 +259,13 @@ order by date desc"
     End Function
 
     Public Function GetMonthEndTotal(科目名称 As String) As Double
-        Dim 会计账套源数据路径 As String = Form1.查询科目专用.SelectedItem.ToString
-        Dim 搜索框内容 As String = Form1.搜索框.Text.Trim
+        Dim 会计账套源数据路径 As String = MainForm.editions.SelectedItem.ToString
+        Dim 搜索框内容 As String = MainForm.PasswordTextBox.Text.Trim
         Dim 账套文件夹路径 As String = "" & 会计账套源数据路径 & ""
         Dim 数据库路径 As String = 账套文件夹路径 & "" & 会计账套源数据路径 & ".db"
         Dim 连接字符串 As String = "Data Source=" & 数据库路径 & ";Version=3;" & 搜索框内容
-        Dim 年份 As Integer = CType(Form1.日期选择框.Value, Date).Year
-        Dim 月份 As Integer = CType(Form1.日期选择框.Value, Date).Month
+        Dim 年份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Year
+        Dim 月份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Month
         Dim 月末日期 As Date = New Date(年份, 月份, DateTime.DaysInMonth(年份, 月份))
         Dim 查询日期 As String = 月末日期.ToString("yyyy-MM-dd")
         Dim 月末合计 As Double = 0
@@ -291,13 +291,13 @@ order by date desc"
     End Function
 
     Public Function GetQuarterSqlTotal(科目名称 As String) As Double
-        Dim 会计账套源数据路径 As String = Form1.查询科目专用.SelectedItem.ToString
-        Dim 搜索框内容 As String = Form1.搜索框.Text.Trim
+        Dim 会计账套源数据路径 As String = MainForm.editions.SelectedItem.ToString
+        Dim 搜索框内容 As String = MainForm.PasswordTextBox.Text.Trim
         Dim 账套文件夹路径 As String = "" & 会计账套源数据路径 & ""
         Dim 数据库路径 As String = 账套文件夹路径 & "" & 会计账套源数据路径 & ".db"
         Dim 连接字符串 As String = "Data Source=" & 数据库路径 & ";Version=3;" & 搜索框内容
-        Dim 年份 As Integer = CType(Form1.日期选择框.Value, Date).Year
-        Dim 月份 As Integer = CType(Form1.日期选择框.Value, Date).Month
+        Dim 年份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Year
+        Dim 月份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Month
         Dim 季度 As Integer = ((月份 - 1) \ 3) + 1
         Dim 季度开始月份 As Integer = (季度 - 1) * 3 + 1
         Dim 季度结束月份 As Integer = 季度 * 3
@@ -332,11 +332,11 @@ order by date desc"
     ''' 获取某科目在所选月份月末的本年累计贷方数。
     ''' </summary>
     Public Function GetMonthSecondaryValue(科目名称 As String) As Double
-        Dim 年份 As Integer = CType(Form1.日期选择框.Value, Date).Year
-        Dim 月份 As Integer = CType(Form1.日期选择框.Value, Date).Month
+        Dim 年份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Year
+        Dim 月份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Month
         Dim 截至日期 As Date = New Date(年份, 月份, DateTime.DaysInMonth(年份, 月份))
         Dim 本年累计贷方 As Double = 0
-        Dim 符合条件的记录 = Records.FirstOrDefault(Function(s) s.名称 = 科目名称 AndAlso s.日期 = 截至日期)
+        Dim 符合条件的记录 = Records.FirstOrDefault(Function(s) s.AccountCode = 科目名称 AndAlso s.PostedDate = 截至日期)
         If 符合条件的记录 IsNot Nothing Then
             本年累计贷方 = 符合条件的记录.YtdCredit.Value
         End If
@@ -349,12 +349,12 @@ order by date desc"
     Public Function GetPreviousYearValue(科目名称 As String) As Double
         ' The month-end is worked out from the prior year's calendar. For example, a selected
         ' 2024-02 gives 2023-02-28.
-        Dim 年份 As Integer = CType(Form1.日期选择框.Value, Date).Year - 1 ' 上一年
-        Dim 月份 As Integer = CType(Form1.日期选择框.Value, Date).Month ' 当前月份
+        Dim 年份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Year - 1 ' 上一年
+        Dim 月份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Month ' 当前月份
         Dim 上年底日期 As Date = New Date(年份, 月份, DateTime.DaysInMonth(年份, 月份)) ' 上年同月的最后一天
 
         ' 在科目总账表中找到指定科目名称的记录
-        Dim 符合条件的记录 = Records.FirstOrDefault(Function(s) s.名称 = 科目名称 AndAlso s.日期 = 上年底日期)
+        Dim 符合条件的记录 = Records.FirstOrDefault(Function(s) s.AccountCode = 科目名称 AndAlso s.PostedDate = 上年底日期)
 
         Dim 上年累计数 As Double = 0
         If 符合条件的记录 IsNot Nothing Then
@@ -366,56 +366,56 @@ order by date desc"
     End Function
 
     Public Function GetMonthlySumTotal(科目名称 As String) As Double
-        Dim 年份 As Integer = CType(Form1.日期选择框.Value, Date).Year
-        Dim 月份 As Integer = CType(Form1.日期选择框.Value, Date).Month
+        Dim 年份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Year
+        Dim 月份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Month
         Dim 月末日期 As Date = New Date(年份, 月份, DateTime.DaysInMonth(年份, 月份))
-        Dim 符合条件的记录 = Logs.Where(Function(l) l.名称 = 科目名称 AndAlso l.Date = 月末日期)
+        Dim 符合条件的记录 = Logs.Where(Function(l) l.Label = 科目名称 AndAlso l.Date = 月末日期)
         ' Sum over nullable values skips Nothing entries and returns 0 for an empty set, so .Value
         ' always has a value here.
         Return 符合条件的记录.Sum(Function(l) l.Debit).Value
     End Function
 
     Public Function GetMonthlyPairTotal(科目名称 As String) As Double
-        Dim 年份 As Integer = CType(Form1.日期选择框.Value, Date).Year
-        Dim 月份 As Integer = CType(Form1.日期选择框.Value, Date).Month
+        Dim 年份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Year
+        Dim 月份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Month
         Dim 月末日期 As Date = New Date(年份, 月份, DateTime.DaysInMonth(年份, 月份))
-        Dim 符合条件的记录 = Logs.Where(Function(l) l.名称 = 科目名称 AndAlso l.Date = 月末日期)
+        Dim 符合条件的记录 = Logs.Where(Function(l) l.Label = 科目名称 AndAlso l.Date = 月末日期)
         Return 符合条件的记录.Sum(Function(l) l.Credit).Value
     End Function
 
     Public Function GetQuarterlySum(科目名称 As String) As Double
-        Dim 年份 As Integer = CType(Form1.日期选择框.Value, Date).Year
-        Dim 月份 As Integer = CType(Form1.日期选择框.Value, Date).Month
+        Dim 年份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Year
+        Dim 月份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Month
         Dim 季度 As Integer = ((月份 - 1) \ 3) + 1
         Dim 季度开始月份 As Integer = (季度 - 1) * 3 + 1
         Dim 季度结束月份 As Integer = 季度 * 3
         Dim 季度开始日期 As Date = New Date(年份, 季度开始月份, 1)
         Dim 季度结束日期 As Date = New Date(年份, 季度结束月份, DateTime.DaysInMonth(年份, 季度结束月份))
         ' Both quarter bounds are inclusive, and each date is compared as a whole Date value.
-        Dim 符合条件的记录 = Logs.Where(Function(l) l.名称 = 科目名称 AndAlso l.Date >= 季度开始日期 AndAlso l.Date <= 季度结束日期)
+        Dim 符合条件的记录 = Logs.Where(Function(l) l.Label = 科目名称 AndAlso l.Date >= 季度开始日期 AndAlso l.Date <= 季度结束日期)
         Return 符合条件的记录.Sum(Function(l) l.Debit).Value
     End Function
 
     Public Function GetQuarterlySumAlt(科目名称 As String) As Double
-        Dim 年份 As Integer = CType(Form1.日期选择框.Value, Date).Year
-        Dim 月份 As Integer = CType(Form1.日期选择框.Value, Date).Month
+        Dim 年份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Year
+        Dim 月份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Month
         Dim 季度 As Integer = ((月份 - 1) \ 3) + 1
         Dim 季度开始月份 As Integer = (季度 - 1) * 3 + 1
         Dim 季度结束月份 As Integer = 季度 * 3
         Dim 季度开始日期 As Date = New Date(年份, 季度开始月份, 1)
         Dim 季度结束日期 As Date = New Date(年份, 季度结束月份, DateTime.DaysInMonth(年份, 季度结束月份))
-        Dim 符合条件的记录 = Logs.Where(Function(l) l.名称 = 科目名称 AndAlso l.Date >= 季度开始日期 AndAlso l.Date <= 季度结束日期)
+        Dim 符合条件的记录 = Logs.Where(Function(l) l.Label = 科目名称 AndAlso l.Date >= 季度开始日期 AndAlso l.Date <= 季度结束日期)
         Return 符合条件的记录.Sum(Function(l) l.Credit).Value
     End Function
 
     Public Function GetYearToDateAmount(科目名称 As String) As Double
-        Dim 年份 As Integer = CType(Form1.日期选择框.Value, Date).Year
+        Dim 年份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Year
         ' Each log for this account must carry a date, because .Value is read on it once the name
         ' matches.
-        Dim 本年借方合计 As Double? = Logs.Where(Function(l) l.名称 = 科目名称 AndAlso l.Date.Value.Year = 年份).Sum(Function(l) l.Debit)
+        Dim 本年借方合计 As Double? = Logs.Where(Function(l) l.Label = 科目名称 AndAlso l.Date.Value.Year = 年份).Sum(Function(l) l.Debit)
         ' This adds the positive balances of this account's logs from every year, not only the
         ' selected one.
-        Dim 期初余额 As Double = Logs.Where(Function(l) l.名称 = 科目名称 AndAlso l.Balance > 0).Sum(Function(l) l.Balance.GetValueOrDefault())
+        Dim 期初余额 As Double = Logs.Where(Function(l) l.Label = 科目名称 AndAlso l.Balance > 0).Sum(Function(l) l.Balance.GetValueOrDefault())
         ' The earliest year is taken across all accounts in Logs. If no log has a date, the
         ' selected year is used, so the opening balance is added.
         Dim 最早年份 As Integer = If(Logs.Any(Function(l) l.Date.HasValue), Logs.Where(Function(l) l.Date.HasValue).Min(Function(l) l.Date.GetValueOrDefault().Year), 年份)
@@ -426,11 +426,11 @@ order by date desc"
     End Function
 
     Public Function GetPriorYearToDateAmount(科目名称 As String) As Double
-        Dim 年份 As Integer = CType(Form1.日期选择框.Value, Date).Year
+        Dim 年份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Year
         ' Each log for this account must carry a date, because .Value is read on it once the name
         ' matches.
-        Dim 本年贷方合计 As Double? = Logs.Where(Function(l) l.名称 = 科目名称 AndAlso l.Date.Value.Year = 年份).Sum(Function(l) l.Credit)
-        Dim 期初余额 As Double = Logs.Where(Function(l) l.名称 = 科目名称 AndAlso l.Balance > 0).Sum(Function(l) l.Balance.GetValueOrDefault())
+        Dim 本年贷方合计 As Double? = Logs.Where(Function(l) l.Label = 科目名称 AndAlso l.Date.Value.Year = 年份).Sum(Function(l) l.Credit)
+        Dim 期初余额 As Double = Logs.Where(Function(l) l.Label = 科目名称 AndAlso l.Balance > 0).Sum(Function(l) l.Balance.GetValueOrDefault())
         Dim 最早年份 As Integer = If(Logs.Any(Function(l) l.Date.HasValue), Logs.Where(Function(l) l.Date.HasValue).Min(Function(l) l.Date.GetValueOrDefault().Year), 年份)
         ' This follows the same rule as the debit version: the opening balance is added only in
         ' the earliest year found in Logs.

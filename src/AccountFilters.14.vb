@@ -6,7 +6,7 @@ Partial Module AccountFilters
     Function ComputePriorYearAmount(ByVal [as] As String) As Double
         Dim t As New CodeYearRangeFilter()
         t._code = [as]
-        Dim 当前 As DateTime = MyServices.Forms.MainWindow.SelectedMonth().Value
+        Dim 当前 As DateTime = My.Forms.MainForm.PeriodPicker.Value
         t._year = 当前.Year - 1
         Dim 月 As Integer = 当前.Month
         ' Last day of the selected month one year back; DaysInMonth covers leap years, e.g.
@@ -43,7 +43,7 @@ Partial Module AccountFilters
     Function ComputePriorYearBalance(ByVal [as] As String) As Double
         Dim t As New LabelYearRangeFilter()
         t.Label = [as]
-        Dim 当前 As DateTime = MyServices.Forms.MainWindow.SelectedMonth().Value
+        Dim 当前 As DateTime = My.Forms.MainForm.PeriodPicker.Value
         t.Year = 当前.Year - 1
         Dim 月 As Integer = 当前.Month
         t.EndDate = New DateTime(t.Year, 月, DateTime.DaysInMonth(t.Year, 月))

@@ -11,11 +11,11 @@ Partial Module AccountFilters
     Friend Sub ExportMonthlyReport2()
         ' This needs an account selected in the combo box. With no selection, SelectedItem is
         ' Nothing and ToString throws before any check or file work.
-        Dim accountName = MyServices.Forms.MainForm.AccountComboBox.SelectedItem.ToString
+        Dim accountName = My.Forms.MainForm.editions.SelectedItem.ToString
         ' The parts are joined by plain concatenation, not Path.Combine. Any separators must come
         ' from the string-table pieces themselves.
         Dim folderPath = StringTable.GetString(1655813161) & accountName & StringTable.GetString(1655813119)
-        Dim selectedDate = MyServices.Forms.MainForm.ReportDatePicker.Value
+        Dim selectedDate = My.Forms.MainForm.PeriodPicker.Value
         Dim year As Integer = selectedDate.Year
         Dim month As Integer = selectedDate.Month
         ' DaysInMonth handles leap years. A picked date of 10 February 2024 gives 29 February

@@ -12,7 +12,7 @@ Partial Module AccountFilters
         Dim balanceSheet, cashFlowSheet, incomeSheet, equitySheet As ExcelWorksheet
         ' An account set must be selected in the list. Its text names the folder and fills every
         ' sheet header.
-        Dim accountName As String = My.Forms.MainForm.账套名称L.SelectedItem.ToString()
+        Dim accountName As String = My.Forms.MainForm.editions.SelectedItem.ToString()
         Dim monthText, outputPath As String
         ' The account name is inserted into the path as is, so the folder name must match it
         ' exactly.
@@ -23,7 +23,7 @@ Partial Module AccountFilters
         Dim templatePath, fileBaseName As String
         Dim reportFile As FileInfo
         ' Only the year and month of this value are used.
-        Dim periodDate As Date = My.Forms.MainForm.期头L.Value
+        Dim periodDate As Date = My.Forms.MainForm.PeriodPicker.Value
         yearNum = periodDate.Year
         monthNum = periodDate.Month
         ' This is the last day of the chosen month, so the day picked in the control has no

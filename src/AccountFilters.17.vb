@@ -11,7 +11,7 @@ Partial Friend Module AccountFilters
         Dim 存在日期 As Boolean
         ' SelectedItem is Nothing when no book is chosen, and ToString then throws
         ' NullReferenceException; here this reaches the caller because nothing is caught.
-        Dim 库名称 = My.Forms.MainForm.AccountBookComboBox.SelectedItem.ToString
+        Dim 库名称 = My.Forms.MainForm.editions.SelectedItem.ToString
         ' Trim means leading and trailing spaces typed in the box are never part of the password.
         Dim 库密码 = My.Forms.MainForm.PasswordTextBox.Text.Trim()
         Dim 年月 As String = StringTable.Decode(1655813161) & 库名称 & StringTable.Decode(1655813155)
@@ -51,7 +51,7 @@ Partial Friend Module AccountFilters
     ''' </summary>
     Public Function HasJournalOnDate(ByVal 日期 As Date) As Boolean
         Dim 存在日期 As Boolean
-        Dim 库名称 = My.Forms.MainForm.AccountBookComboBox.SelectedItem.ToString
+        Dim 库名称 = My.Forms.MainForm.editions.SelectedItem.ToString
         Dim 库密码 = My.Forms.MainForm.PasswordTextBox.Text.Trim()
         Dim 年月 As String = StringTable.Decode(1655813161) & 库名称 & StringTable.Decode(1655813155)
         Dim 年月日 As String = 年月 & StringTable.Decode(1655813535) & 库名称 & StringTable.Decode(1655813546)
@@ -85,7 +85,7 @@ Partial Friend Module AccountFilters
     ''' </summary>
     Public Function HasVoucherOnDate(ByVal 日期 As Date) As Boolean
         Dim 存在日期 As Boolean
-        Dim 库名称 = My.Forms.MainForm.AccountBookComboBox.SelectedItem.ToString
+        Dim 库名称 = My.Forms.MainForm.editions.SelectedItem.ToString
         Dim 库密码 = My.Forms.MainForm.PasswordTextBox.Text.Trim()
         Dim 年月 As String = StringTable.Decode(1655813161) & 库名称 & StringTable.Decode(1655813155)
         Dim 年月日 As String = 年月 & StringTable.Decode(1655813535) & 库名称 & StringTable.Decode(1655813546)
@@ -115,7 +115,7 @@ Partial Friend Module AccountFilters
     ''' </summary>
     Public Function HasBalanceOnDate(ByVal 日期 As Date) As Boolean
         Dim 存在日期 As Boolean
-        Dim 库名称 = My.Forms.MainForm.AccountBookComboBox.SelectedItem.ToString
+        Dim 库名称 = My.Forms.MainForm.editions.SelectedItem.ToString
         Dim 库密码 = My.Forms.MainForm.PasswordTextBox.Text.Trim()
         Dim 年月 As String = StringTable.Decode(1655813161) & 库名称 & StringTable.Decode(1655813155)
         Dim 年月日 As String = 年月 & StringTable.Decode(1655813535) & 库名称 & StringTable.Decode(1655813546)
@@ -142,7 +142,7 @@ Partial Friend Module AccountFilters
     ''' </summary>
     Public Function HasLedgerOnDate(ByVal 日期 As Date) As Boolean
         Dim 存在日期 As Boolean
-        Dim 库名称 = My.Forms.MainForm.AccountBookComboBox.SelectedItem.ToString
+        Dim 库名称 = My.Forms.MainForm.editions.SelectedItem.ToString
         Dim 库密码 = My.Forms.MainForm.PasswordTextBox.Text.Trim()
         Dim 年月 As String = StringTable.Decode(1655813161) & 库名称 & StringTable.Decode(1655813155)
         Dim 年月日 As String = 年月 & StringTable.Decode(1655813535) & 库名称 & StringTable.Decode(1655813546)
@@ -173,7 +173,7 @@ Partial Friend Module AccountFilters
     ''' Returns True when the command counts at least one row for 名称 in the selected book.
     ''' </summary>
     Public Function AccountExists(ByVal 名称 As String) As Boolean
-        Dim 库名称 = My.Forms.MainForm.AccountBookComboBox.SelectedItem.ToString
+        Dim 库名称 = My.Forms.MainForm.editions.SelectedItem.ToString
         Dim 库密码 = My.Forms.MainForm.PasswordTextBox.Text.Trim()
         Dim 年月 As String = StringTable.Decode(1655813161) & 库名称 & StringTable.Decode(1655813155)
         Dim 年月日 As String = 年月 & StringTable.Decode(1655813535) & 库名称 & StringTable.Decode(1655813546)
@@ -202,7 +202,7 @@ Partial Friend Module AccountFilters
     ''' </summary>
     Friend Sub ResetDatabase()
         Try
-            Dim 库名称 = My.Forms.MainForm.AccountBookComboBox.SelectedItem.ToString
+            Dim 库名称 = My.Forms.MainForm.editions.SelectedItem.ToString
             Dim 库密码 = My.Forms.MainForm.PasswordTextBox.Text.Trim()
             Dim 年月 As String = StringTable.Decode(1655813161) & 库名称 & StringTable.Decode(1655813155)
             Dim 年月日 As String = 年月 & StringTable.Decode(1655813535) & 库名称 & StringTable.Decode(1655813546)

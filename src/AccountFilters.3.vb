@@ -12,7 +12,7 @@ Partial Module AccountFilters
             Dim DataRow3 As DataRow
             Dim Datatable1 As DataTable
             Dim Datatable2 As DataTable
-            Dim strFile As String = Form1.DataBaseCombobox.SelectedItem.ToString
+            Dim strFile As String = MainForm.editions.SelectedItem.ToString
             Dim connectionStr As String = "Data Source=" & "\data\" & strFile & ".dll;Pooling=true;FailIfMissing=false"
             Dim conn As String = connectionStr & "\data\" & strFile & ".dll"
             Dim strsql As String = ("Data Source=" & conn & ";" & "Max Buffer Size=65536;Pooling=true;FailIfMissing=true")
@@ -95,7 +95,7 @@ Partial Module AccountFilters
         Try
             ' The combobox selection is read here too, so this call still throws when nothing is
             ' selected, even though ds names the database.
-            Dim strFile As String = Form1.DataBaseCombobox.SelectedItem.ToString
+            Dim strFile As String = MainForm.editions.SelectedItem.ToString
             Dim strFile2 As String = ds
             ' With FailIfMissing=true, Open fails on a missing file instead of creating an empty
             ' database.
@@ -179,13 +179,13 @@ Partial Module AccountFilters
             Dim DataRow3 As DataRow
             Dim Datatable1 As DataTable
             Dim Datatable2 As DataTable
-            Dim strFile As String = Form1.DataBaseCombobox.SelectedItem.ToString
+            Dim strFile As String = MainForm.editions.SelectedItem.ToString
             Dim connectionStr As String = "Data Source=" & "\data\" & strFile & ".dll;Pooling=true;FailIfMissing=false"
             Dim conn As String = connectionStr & "\data\" & strFile & ".dll"
             Dim strsql As String = ("Data Source=" & conn & ";" & "Max Buffer Size=65536;Pooling=true;FailIfMissing=true")
             ' Only the year and month of show_date are used, so any day in the month gives the
             ' same range.
-            Dim selectedDate = Form1.show_date.Value
+            Dim selectedDate = MainForm.PeriodPicker.Value
             Dim year1, month1 As Integer
             year1 = selectedDate.Year
             month1 = selectedDate.Month
@@ -278,10 +278,10 @@ Partial Module AccountFilters
             Dim Datatable2 As DataTable
             ' The selection is read even here, so this still throws when DataBaseCombobox has
             ' nothing selected.
-            Dim strFile As String = Form1.DataBaseCombobox.SelectedItem.ToString
+            Dim strFile As String = MainForm.editions.SelectedItem.ToString
             Dim strFile2 As String = ds
             Dim strsql As String = ("Data Source=" & strFile2 & ";" & "Max Buffer Size=65536;Pooling=true;FailIfMissing=true")
-            Dim selectedDate = Form1.show_date.Value
+            Dim selectedDate = MainForm.PeriodPicker.Value
             Dim year1, month1 As Integer
             year1 = selectedDate.Year
             month1 = selectedDate.Month

@@ -79,8 +79,8 @@ Partial Friend Module AccountFilters
 #Region "初始化数据库"
     Friend Sub CopyHiddenDatabase()
         Dim CreateBy As String = MainForm.editions.SelectedItem.ToString
-        Dim DataDir As String = g_DataDir & "\" & CreateBy & r_DataDirSuffix
-        Dim cpySource As String = DataDir & "\" & CreateBy & ".000"
+        Dim DataDir As String = g_DataDir & "/" & CreateBy & r_DataDirSuffix
+        Dim cpySource As String = DataDir & "/" & CreateBy & ".000"
         Dim cpyTarget As String = Application.StartupPath & r_HiddenDbFolder & CreateBy & r_HiddenDbExtension
         If IO.File.Exists(cpyTarget) Then
             ' File.Copy without overwrite throws if the target exists, so the old copy is deleted
@@ -97,9 +97,9 @@ Partial Friend Module AccountFilters
 #Region "建表"
     Friend Sub EnsureSchema()
         Dim CreateBy As String = MainForm.editions.SelectedItem.ToString
-        Dim password As String = MainForm.txtPassword.Text.Trim
-        Dim DataDir As String = g_DataDir & "\" & CreateBy & r_DataDirSuffix
-        Dim FullName As String = DataDir & "\" & CreateBy & ".000"
+        Dim password As String = MainForm.PasswordTextBox.Text.Trim
+        Dim DataDir As String = g_DataDir & "/" & CreateBy & r_DataDirSuffix
+        Dim FullName As String = DataDir & "/" & CreateBy & ".000"
 
         ' The trimmed password text is the database key, so a key set with leading or trailing
         ' spaces will not open here. Every method in this module builds the path and key the same
@@ -225,9 +225,9 @@ Partial Friend Module AccountFilters
             Pages = New List(Of LookupKeys)
             '******************自编****************
             Dim CreateBy As String = MainForm.editions.SelectedItem.ToString
-            Dim password As String = MainForm.txtPassword.Text.Trim
-            Dim DB_PATH As String = g_DataDir & "\" & CreateBy & r_DataDirSuffix
-            Dim FullName As String = DB_PATH & "\" & CreateBy & ".000"
+            Dim password As String = MainForm.PasswordTextBox.Text.Trim
+            Dim DB_PATH As String = g_DataDir & "/" & CreateBy & r_DataDirSuffix
+            Dim FullName As String = DB_PATH & "/" & CreateBy & ".000"
 
             Using newConnection As New SQLiteConnection(r_DbConnect & FullName & r_SupplyPassword & password)
                 newConnection.Open()
@@ -237,9 +237,9 @@ Partial Friend Module AccountFilters
                             Dim cus As New LookupKeys
                             ' GetString throws on a NULL in any of the first three columns, which
                             ' ends the load at that row.
-                            cus.FirstKey(myReader.GetString(0))
-                            cus.SecondKey(myReader.GetString(1))
-                            cus.ThirdKey(myReader.GetString(2))
+                            cus.FirstKey = myReader.GetString(0)
+                            cus.SecondKey = myReader.GetString(1)
+                            cus.ThirdKey = myReader.GetString(2)
                             Pages.Add(cus)
                         End While
                     End Using
@@ -289,9 +289,9 @@ Partial Friend Module AccountFilters
 
     Public Function GetDailyTotal(dates As Date) As Long
         Dim CreateBy As String = MainForm.editions.SelectedItem.ToString
-        Dim password As String = MainForm.txtPassword.Text.Trim
-        Dim DB_PATH As String = g_DataDir & "\" & CreateBy & r_DataDirSuffix
-        Dim FullName As String = DB_PATH & "\" & CreateBy & ".000"
+        Dim password As String = MainForm.PasswordTextBox.Text.Trim
+        Dim DB_PATH As String = g_DataDir & "/" & CreateBy & r_DataDirSuffix
+        Dim FullName As String = DB_PATH & "/" & CreateBy & ".000"
 
         Dim returnID As Long = 0
         Using newConnection As New SQLiteConnection(r_DbConnect & FullName & r_SupplyPassword & password)
@@ -334,9 +334,9 @@ Partial Friend Module AccountFilters
         ' which a caller cannot tell from a day with fewer rows.
         Try
             Dim CreateBy As String = MainForm.editions.SelectedItem.ToString
-            Dim password As String = MainForm.txtPassword.Text.Trim
-            Dim DB_PATH As String = g_DataDir & "\" & CreateBy & r_DataDirSuffix
-            Dim FullName As String = DB_PATH & "\" & CreateBy & ".000"
+            Dim password As String = MainForm.PasswordTextBox.Text.Trim
+            Dim DB_PATH As String = g_DataDir & "/" & CreateBy & r_DataDirSuffix
+            Dim FullName As String = DB_PATH & "/" & CreateBy & ".000"
 
             Using newConnection As New SQLiteConnection(r_DbConnect & FullName & r_SupplyPassword & password)
                 newConnection.Open()
@@ -360,9 +360,9 @@ Partial Friend Module AccountFilters
         Dim dt_Result As New DataTable
         Try
             Dim CreateBy As String = MainForm.editions.SelectedItem.ToString
-            Dim password As String = MainForm.txtPassword.Text.Trim
-            Dim DB_PATH As String = g_DataDir & "\" & CreateBy & r_DataDirSuffix
-            Dim FullName As String = DB_PATH & "\" & CreateBy & ".000"
+            Dim password As String = MainForm.PasswordTextBox.Text.Trim
+            Dim DB_PATH As String = g_DataDir & "/" & CreateBy & r_DataDirSuffix
+            Dim FullName As String = DB_PATH & "/" & CreateBy & ".000"
 
             Using newConnection As New SQLiteConnection(r_DbConnect & FullName & r_SupplyPassword & password)
                 newConnection.Open()
@@ -384,9 +384,9 @@ Partial Friend Module AccountFilters
 #Region "查询是否存在函数"
     Public Function HasRecordsOn(dates As Date) As Boolean
         Dim CreateBy As String = MainForm.editions.SelectedItem.ToString
-        Dim password As String = MainForm.txtPassword.Text.Trim
-        Dim DB_PATH As String = g_DataDir & "\" & CreateBy & r_DataDirSuffix
-        Dim FullName As String = DB_PATH & "\" & CreateBy & ".000"
+        Dim password As String = MainForm.PasswordTextBox.Text.Trim
+        Dim DB_PATH As String = g_DataDir & "/" & CreateBy & r_DataDirSuffix
+        Dim FullName As String = DB_PATH & "/" & CreateBy & ".000"
 
         HasRecordsOn = False
         Using newConnection As New SQLiteConnection(r_DbConnect & FullName & r_SupplyPassword & password)
@@ -404,9 +404,9 @@ Partial Friend Module AccountFilters
 
     Public Function HasTaggedRecords(dates As Date) As Boolean
         Dim CreateBy As String = MainForm.editions.SelectedItem.ToString
-        Dim password As String = MainForm.txtPassword.Text.Trim
-        Dim DB_PATH As String = g_DataDir & "\" & CreateBy & r_DataDirSuffix
-        Dim FullName As String = DB_PATH & "\" & CreateBy & ".000"
+        Dim password As String = MainForm.PasswordTextBox.Text.Trim
+        Dim DB_PATH As String = g_DataDir & "/" & CreateBy & r_DataDirSuffix
+        Dim FullName As String = DB_PATH & "/" & CreateBy & ".000"
 
         HasTaggedRecords = False
         Using newConnection As New SQLiteConnection(r_DbConnect & FullName & r_SupplyPassword & password)
@@ -424,9 +424,9 @@ Partial Friend Module AccountFilters
 
     Public Function HasPendingRecords(dates As Date) As Boolean
         Dim CreateBy As String = MainForm.editions.SelectedItem.ToString
-        Dim password As String = MainForm.txtPassword.Text.Trim
-        Dim DB_PATH As String = g_DataDir & "\" & CreateBy & r_DataDirSuffix
-        Dim FullName As String = DB_PATH & "\" & CreateBy & ".000"
+        Dim password As String = MainForm.PasswordTextBox.Text.Trim
+        Dim DB_PATH As String = g_DataDir & "/" & CreateBy & r_DataDirSuffix
+        Dim FullName As String = DB_PATH & "/" & CreateBy & ".000"
 
         HasPendingRecords = False
         Using newConnection As New SQLiteConnection(r_DbConnect & FullName & r_SupplyPassword & password)
@@ -442,9 +442,9 @@ Partial Friend Module AccountFilters
 
     Public Function HasRecordsFor(dates As Date) As Boolean
         Dim CreateBy As String = MainForm.editions.SelectedItem.ToString
-        Dim password As String = MainForm.txtPassword.Text.Trim
-        Dim DB_PATH As String = g_DataDir & "\" & CreateBy & r_DataDirSuffix
-        Dim FullName As String = DB_PATH & "\" & CreateBy & ".000"
+        Dim password As String = MainForm.PasswordTextBox.Text.Trim
+        Dim DB_PATH As String = g_DataDir & "/" & CreateBy & r_DataDirSuffix
+        Dim FullName As String = DB_PATH & "/" & CreateBy & ".000"
 
         HasRecordsFor = False
         Using newConnection As New SQLiteConnection(r_DbConnect & FullName & r_SupplyPassword & password)
@@ -461,9 +461,9 @@ Partial Friend Module AccountFilters
         Dim dtC As New DataTable
         Try
             Dim CreateBy As String = MainForm.editions.SelectedItem.ToString
-            Dim password As String = MainForm.txtPassword.Text.Trim
-            Dim DB_PATH As String = g_DataDir & "\" & CreateBy & r_DataDirSuffix
-            Dim FullName As String = DB_PATH & "\" & CreateBy & ".000"
+            Dim password As String = MainForm.PasswordTextBox.Text.Trim
+            Dim DB_PATH As String = g_DataDir & "/" & CreateBy & r_DataDirSuffix
+            Dim FullName As String = DB_PATH & "/" & CreateBy & ".000"
 
             Using newConnection As New SQLiteConnection(r_DbConnect & FullName & r_SupplyPassword & password)
                 newConnection.Open()

@@ -17,106 +17,143 @@ Partial Class MainForm
     'Windows 窗体设计器所必需的
     Private components As System.ComponentModel.IContainer
 
-    '注意: 以下过程是 Windows 窗体设计器所必需的
-    '可以使用 Windows 窗体设计器修改它。  
-    '不要使用代码编辑器修改它。
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(MainForm))
-        Me.LayoutPanel = New System.Windows.Forms.TableLayoutPanel()
-        Me.ExportButton = New System.Windows.Forms.Button()
-        Me.TitleLabel = New System.Windows.Forms.Label()
-        Me.ReloadButton = New System.Windows.Forms.Button()
-        Me.DataGrid = New System.Windows.Forms.DataGridView()
-        Me.LayoutPanel.SuspendLayout()
-        CType(Me.DataGrid, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SelectionPanel = New System.Windows.Forms.TableLayoutPanel()
+        Me.EditionsLabel = New System.Windows.Forms.Label()
+        Me.editions = New System.Windows.Forms.ComboBox()
+        Me.DataFolderLabel = New System.Windows.Forms.Label()
+        Me.DataFolderComboBox = New System.Windows.Forms.ComboBox()
+        Me.PasswordLabel = New System.Windows.Forms.Label()
+        Me.PasswordTextBox = New System.Windows.Forms.TextBox()
+        Me.PeriodLabel = New System.Windows.Forms.Label()
+        Me.PeriodPicker = New System.Windows.Forms.DateTimePicker()
+        Me.YourNameLabel = New System.Windows.Forms.Label()
+        Me.txtYourName = New System.Windows.Forms.TextBox()
+        Me.ButtonPanel = New System.Windows.Forms.FlowLayoutPanel()
+        Me.MainForm2Button = New System.Windows.Forms.Button()
+        Me.SelectionPanel.SuspendLayout()
+        Me.ButtonPanel.SuspendLayout()
         Me.SuspendLayout()
         '
-        'LayoutPanel
+        'SelectionPanel
         '
-        Me.LayoutPanel.ColumnCount = 2
-        Me.LayoutPanel.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
-        Me.LayoutPanel.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
-        Me.LayoutPanel.Controls.Add(Me.ExportButton, 1, 1)
-        Me.LayoutPanel.Controls.Add(Me.TitleLabel, 0, 0)
-        Me.LayoutPanel.Controls.Add(Me.ReloadButton, 0, 1)
-        Me.LayoutPanel.Controls.Add(Me.DataGrid, 0, 2)
-        Me.LayoutPanel.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.LayoutPanel.Location = New System.Drawing.Point(0, 0)
-        Me.LayoutPanel.Name = "LayoutPanel"
-        Me.LayoutPanel.RowCount = 3
-        Me.LayoutPanel.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 10.52632!))
-        Me.LayoutPanel.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 11.30604!))
-        Me.LayoutPanel.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 78.16764!))
-        Me.LayoutPanel.Size = New System.Drawing.Size(800, 513)
-        Me.LayoutPanel.TabIndex = 1
+        Me.SelectionPanel.ColumnCount = 2
+        Me.SelectionPanel.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 90.0!))
+        Me.SelectionPanel.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.SelectionPanel.Controls.Add(Me.EditionsLabel, 0, 0)
+        Me.SelectionPanel.Controls.Add(Me.editions, 1, 0)
+        Me.SelectionPanel.Controls.Add(Me.DataFolderLabel, 0, 1)
+        Me.SelectionPanel.Controls.Add(Me.DataFolderComboBox, 1, 1)
+        Me.SelectionPanel.Controls.Add(Me.PasswordLabel, 0, 2)
+        Me.SelectionPanel.Controls.Add(Me.PasswordTextBox, 1, 2)
+        Me.SelectionPanel.Controls.Add(Me.PeriodLabel, 0, 3)
+        Me.SelectionPanel.Controls.Add(Me.PeriodPicker, 1, 3)
+        Me.SelectionPanel.Controls.Add(Me.YourNameLabel, 0, 4)
+        Me.SelectionPanel.Controls.Add(Me.txtYourName, 1, 4)
+        Me.SelectionPanel.Dock = System.Windows.Forms.DockStyle.Top
+        Me.SelectionPanel.Name = "SelectionPanel"
+        Me.SelectionPanel.RowCount = 5
+        Me.SelectionPanel.Size = New System.Drawing.Size(560, 150)
         '
-        'ExportButton
+        'EditionsLabel
         '
-        Me.ExportButton.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.ExportButton.Font = New System.Drawing.Font("黑体", 15.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
-        Me.ExportButton.Location = New System.Drawing.Point(457, 67)
-        Me.ExportButton.Margin = New System.Windows.Forms.Padding(57, 13, 57, 13)
-        Me.ExportButton.Name = "ExportButton"
-        Me.ExportButton.Size = New System.Drawing.Size(286, 31)
-        Me.ExportButton.TabIndex = 2
-        Me.ExportButton.Text = "上传"
-        Me.ExportButton.UseVisualStyleBackColor = True
+        Me.EditionsLabel.AutoSize = True
+        Me.EditionsLabel.Name = "EditionsLabel"
+        Me.EditionsLabel.Text = "账套"
         '
-        'TitleLabel
+        'editions
         '
-        Me.TitleLabel.Anchor = System.Windows.Forms.AnchorStyles.None
-        Me.TitleLabel.AutoSize = True
-        Me.LayoutPanel.SetColumnSpan(Me.TitleLabel, 2)
-        Me.TitleLabel.Font = New System.Drawing.Font("黑体", 26.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
-        Me.TitleLabel.Location = New System.Drawing.Point(147, 9)
-        Me.TitleLabel.Name = "TitleLabel"
-        Me.TitleLabel.Size = New System.Drawing.Size(505, 35)
-        Me.TitleLabel.TabIndex = 0
-        Me.TitleLabel.Text = "待上传文件所在文件夹"
+        Me.editions.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.editions.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.editions.Name = "editions"
         '
-        'ReloadButton
+        'DataFolderLabel
         '
-        Me.ReloadButton.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.ReloadButton.Font = New System.Drawing.Font("黑体", 15.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
-        Me.ReloadButton.Location = New System.Drawing.Point(57, 67)
-        Me.ReloadButton.Margin = New System.Windows.Forms.Padding(57, 13, 57, 13)
-        Me.ReloadButton.Name = "ReloadButton"
-        Me.ReloadButton.Size = New System.Drawing.Size(286, 31)
-        Me.ReloadButton.TabIndex = 1
-        Me.ReloadButton.Text = "选择"
-        Me.ReloadButton.UseVisualStyleBackColor = True
+        Me.DataFolderLabel.AutoSize = True
+        Me.DataFolderLabel.Name = "DataFolderLabel"
+        Me.DataFolderLabel.Text = "数据文件夹"
         '
-        'DataGrid
+        'DataFolderComboBox
         '
-        Me.DataGrid.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.Fill
-        Me.DataGrid.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
-        Me.LayoutPanel.SetColumnSpan(Me.DataGrid, 2)
-        Me.DataGrid.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.DataGrid.Location = New System.Drawing.Point(3, 114)
-        Me.DataGrid.Name = "DataGrid"
-        Me.DataGrid.RowTemplate.Height = 23
-        Me.DataGrid.Size = New System.Drawing.Size(794, 396)
-        Me.DataGrid.TabIndex = 3
+        Me.DataFolderComboBox.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.DataFolderComboBox.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.DataFolderComboBox.Name = "DataFolderComboBox"
+        '
+        'PasswordLabel
+        '
+        Me.PasswordLabel.AutoSize = True
+        Me.PasswordLabel.Name = "PasswordLabel"
+        Me.PasswordLabel.Text = "密码"
+        '
+        'PasswordTextBox
+        '
+        Me.PasswordTextBox.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.PasswordTextBox.Name = "PasswordTextBox"
+        Me.PasswordTextBox.UseSystemPasswordChar = True
+        '
+        'PeriodLabel
+        '
+        Me.PeriodLabel.AutoSize = True
+        Me.PeriodLabel.Name = "PeriodLabel"
+        Me.PeriodLabel.Text = "月份"
+        '
+        'PeriodPicker
+        '
+        Me.PeriodPicker.CustomFormat = "yyyy-MM"
+        Me.PeriodPicker.Format = System.Windows.Forms.DateTimePickerFormat.Custom
+        Me.PeriodPicker.Name = "PeriodPicker"
+        '
+        'YourNameLabel
+        '
+        Me.YourNameLabel.AutoSize = True
+        Me.YourNameLabel.Name = "YourNameLabel"
+        Me.YourNameLabel.Text = "制表人"
+        '
+        'txtYourName
+        '
+        Me.txtYourName.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.txtYourName.Name = "txtYourName"
+        '
+        'ButtonPanel
+        '
+        Me.ButtonPanel.Controls.Add(Me.MainForm2Button)
+        Me.ButtonPanel.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.ButtonPanel.Name = "ButtonPanel"
+        '
+        'MainForm2Button
+        '
+        Me.MainForm2Button.AutoSize = True
+        Me.MainForm2Button.Name = "MainForm2Button"
+        Me.MainForm2Button.Text = "主界面"
         '
         'MainForm
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(800, 513)
-        Me.Controls.Add(Me.LayoutPanel)
-        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.ClientSize = New System.Drawing.Size(560, 360)
+        Me.Controls.Add(Me.ButtonPanel)
+        Me.Controls.Add(Me.SelectionPanel)
         Me.Name = "MainForm"
-        Me.Text = "上传"
-        Me.LayoutPanel.ResumeLayout(False)
-        Me.LayoutPanel.PerformLayout()
-        CType(Me.DataGrid, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.Text = "账务管理"
+        Me.SelectionPanel.ResumeLayout(False)
+        Me.SelectionPanel.PerformLayout()
+        Me.ButtonPanel.ResumeLayout(False)
+        Me.ButtonPanel.PerformLayout()
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents LayoutPanel As System.Windows.Forms.TableLayoutPanel
-    Friend WithEvents ExportButton As System.Windows.Forms.Button
-    Friend WithEvents TitleLabel As System.Windows.Forms.Label
-    Friend WithEvents ReloadButton As System.Windows.Forms.Button
-    Friend WithEvents DataGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents SelectionPanel As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents EditionsLabel As System.Windows.Forms.Label
+    Friend WithEvents editions As System.Windows.Forms.ComboBox
+    Friend WithEvents DataFolderLabel As System.Windows.Forms.Label
+    Friend WithEvents DataFolderComboBox As System.Windows.Forms.ComboBox
+    Friend WithEvents PasswordLabel As System.Windows.Forms.Label
+    Friend WithEvents PasswordTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents PeriodLabel As System.Windows.Forms.Label
+    Friend WithEvents PeriodPicker As System.Windows.Forms.DateTimePicker
+    Friend WithEvents YourNameLabel As System.Windows.Forms.Label
+    Friend WithEvents txtYourName As System.Windows.Forms.TextBox
+    Friend WithEvents ButtonPanel As System.Windows.Forms.FlowLayoutPanel
+    Friend WithEvents MainForm2Button As System.Windows.Forms.Button
 End Class

@@ -46,7 +46,7 @@ Public NotInheritable Class MainForm2
         Try
             ' Help.pdf is looked up beside the running assembly, not in the current directory.
             Dim folderPath As String = System.IO.Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location)
-            Dim fileInFolderPath As String = folderPath & "\Help.pdf"
+            Dim fileInFolderPath As String = folderPath & "/Help.pdf"
             ' A missing help file is ignored without any message.
             If File.Exists(fileInFolderPath) Then
                 ' The PDF opens in whatever program Windows associates with .pdf; a failure there
@@ -80,7 +80,7 @@ Public NotInheritable Class MainForm2
         ' The purchase window is closed rather than hidden before switching to the overview.
         If Not Frm_Purchase.IsDisposed Then Frm_Purchase.Close()
         Me.Hide()
-        FrmInfoView_Dyna.Show()
+        MainForm.Show()
     End Sub
 
 #End Region
@@ -135,9 +135,9 @@ Public NotInheritable Class MainForm2
     Private Sub PrintItem_Click(sender As Object, e As EventArgs) Handles PrintItem.Click
         Dim year, month As Integer
         Dim selectedFolderName, filefolderpath, monthText, filename As String
-        ' Every export reads its date and folder from FrmInfoView_Dyna, so that form's current
+        ' Every export reads its date and folder from the hub (MainForm), so that form's current
         ' selections decide which month and data set are used.
-        Dim selectedDate As DateTime = FrmInfoView_Dyna.Dtp_Date.Value
+        Dim selectedDate As DateTime = MainForm.PeriodPicker.Value
         year = selectedDate.Year
         month = selectedDate.Month
         ' The chosen date is moved to the last day of its month at midnight. Day 10 of a 30-day
@@ -145,7 +145,7 @@ Public NotInheritable Class MainForm2
         Dim monthEnd As New DateTime(year, month, DateTime.DaysInMonth(year, month))
         ' A folder must be selected in Cmb_FolderNames. With no selection, SelectedItem is Nothing
         ' and ToString throws, and this handler has no Try.
-        selectedFolderName = FrmInfoView_Dyna.Cmb_FolderNames.SelectedItem.ToString
+        selectedFolderName = MainForm.DataFolderComboBox.SelectedItem.ToString
         filefolderpath = "" & selectedFolderName & ""
         monthText = monthEnd.ToString("")
         filename = monthText & ""
@@ -163,7 +163,7 @@ Public NotInheritable Class MainForm2
         Dim monthEnd As DateTime
         Dim year, month As Integer
         Try
-            Dim selectedDate As DateTime = FrmInfoView_Dyna.Dtp_Date.Value
+            Dim selectedDate As DateTime = MainForm.PeriodPicker.Value
             year = selectedDate.Year
             month = selectedDate.Month
             monthEnd = New DateTime(year, month, DateTime.DaysInMonth(year, month))
@@ -208,7 +208,7 @@ Public NotInheritable Class MainForm2
         Dim year, month As Integer
         Dim monthEnd As DateTime
         Try
-            Dim selectedDate As DateTime = FrmInfoView_Dyna.Dtp_Date.Value
+            Dim selectedDate As DateTime = MainForm.PeriodPicker.Value
             year = selectedDate.Year
             month = selectedDate.Month
             monthEnd = New DateTime(year, month, DateTime.DaysInMonth(year, month))
@@ -231,7 +231,7 @@ Public NotInheritable Class MainForm2
     Private Sub ImportFileOneItem_Click(sender As Object, e As EventArgs) Handles ImportFileOneItem.Click
         ' A folder must be selected in Cmb_FolderNames. With no selection, SelectedItem is Nothing
         ' and ToString throws.
-        Dim selectedFolderName As String = FrmInfoView_Dyna.Cmb_FolderNames.SelectedItem.ToString
+        Dim selectedFolderName As String = MainForm.DataFolderComboBox.SelectedItem.ToString
         Dim filefolderpath As String = "" & selectedFolderName & "报表"
         Dim filename As String = "供应商列表"
         ' The report folder must already exist, because this handler does not create it.
@@ -242,7 +242,7 @@ Public NotInheritable Class MainForm2
         Dim filepath As String = System.IO.Path.Combine(filefolderpath, filename & ".xlsx")
         ' StartupPath ties the template to the executable's folder, so it does not depend on the
         ' current directory.
-        Dim Templatepath As String = System.Windows.Forms.Application.StartupPath & "\Excle\xlsx模板\供应商列表.xlsx"
+        Dim Templatepath As String = System.Windows.Forms.Application.StartupPath & "/Excle/xlsx模板/供应商列表.xlsx"
 
         If Not System.IO.File.Exists(Templatepath) Then
             System.Windows.Forms.MessageBox.Show("报表生成模板不存在，请检查！")
@@ -273,7 +273,7 @@ Public NotInheritable Class MainForm2
     ''' name.
     ''' </summary>
     Private Sub ImportFileTwoItem_Click(sender As Object, e As EventArgs) Handles ImportFileTwoItem.Click
-        Dim selectedFolderName As String = FrmInfoView_Dyna.Cmb_FolderNames.SelectedItem.ToString
+        Dim selectedFolderName As String = MainForm.DataFolderComboBox.SelectedItem.ToString
         Dim filefolderpath As String = "" & selectedFolderName & "报表"
         Dim filename As String = "出入库账单"
         If Not Directory.Exists(filefolderpath) Then
@@ -281,7 +281,7 @@ Public NotInheritable Class MainForm2
             Exit Sub
         End If
         Dim filepath As String = System.IO.Path.Combine(filefolderpath, filename & ".xlsx")
-        Dim Templatepath As String = System.Windows.Forms.Application.StartupPath & "\Excle\xlsx模板\出入库账单.xlsx"
+        Dim Templatepath As String = System.Windows.Forms.Application.StartupPath & "/Excle/xlsx模板/出入库账单.xlsx"
 
         If Not System.IO.File.Exists(Templatepath) Then
             System.Windows.Forms.MessageBox.Show("报表生成模板不存在，请检查！")
@@ -308,7 +308,7 @@ Public NotInheritable Class MainForm2
     ''' name.
     ''' </summary>
     Private Sub ImportFileThreeItem_Click(sender As Object, e As EventArgs) Handles ImportFileThreeItem.Click
-        Dim selectedFolderName As String = FrmInfoView_Dyna.Cmb_FolderNames.SelectedItem.ToString
+        Dim selectedFolderName As String = MainForm.DataFolderComboBox.SelectedItem.ToString
         Dim filefolderpath As String = "" & selectedFolderName & "报表"
         Dim filename As String = "商品出库单"
         If Not Directory.Exists(filefolderpath) Then
@@ -316,7 +316,7 @@ Public NotInheritable Class MainForm2
             Exit Sub
         End If
         Dim filepath As String = System.IO.Path.Combine(filefolderpath, filename & ".xlsx")
-        Dim Templatepath As String = System.Windows.Forms.Application.StartupPath & "\Excle\xlsx模板\商品出库单.xlsx"
+        Dim Templatepath As String = System.Windows.Forms.Application.StartupPath & "/Excle/xlsx模板/商品出库单.xlsx"
 
         If Not System.IO.File.Exists(Templatepath) Then
             System.Windows.Forms.MessageBox.Show("报表生成模板不存在，请检查！")
@@ -339,7 +339,7 @@ Public NotInheritable Class MainForm2
     End Sub
 
     Private Sub ImportFileFourItem_Click(sender As Object, e As EventArgs) Handles ImportFileFourItem.Click
-        Dim selectedFolderName As String = FrmInfoView_Dyna.Cmb_FolderNames.SelectedItem.ToString
+        Dim selectedFolderName As String = MainForm.DataFolderComboBox.SelectedItem.ToString
         Dim filefolderpath As String = "" & selectedFolderName & "报表"
         Dim filename As String = ""
         If Not Directory.Exists(filefolderpath) Then
@@ -370,7 +370,7 @@ Public NotInheritable Class MainForm2
     End Sub
 
     Private Sub ImportFileFiveItem_Click(sender As Object, e As EventArgs) Handles ImportFileFiveItem.Click
-        Dim selectedFolderName As String = FrmInfoView_Dyna.Cmb_FolderNames.SelectedItem.ToString
+        Dim selectedFolderName As String = MainForm.DataFolderComboBox.SelectedItem.ToString
         Dim filefolderpath As String = "" & selectedFolderName & "报表"
         Dim filename As String = ""
         If Not Directory.Exists(filefolderpath) Then

@@ -20,8 +20,8 @@ Public NotInheritable Class MainForm3
         Try
             Dim dbName,
                 schema As String
-            dbName = MyServices.Forms.fm.CmbDB.SelectedItem.ToString
-            schema = MyServices.Forms.fm.txt1.Text.Trim
+            dbName = My.Forms.fm.CmbDB.SelectedItem.ToString
+            schema = My.Forms.fm.txt1.Text.Trim
 
             Dim sqPcon,
                 sqTcon,
@@ -31,7 +31,7 @@ Public NotInheritable Class MainForm3
             attachStr = "attach '" & sqTcon & "' as " & schema
 
             ' The cutoff month comes from fm's dt, not from this form's MonthPicker.
-            Dim selDate As Date = MyServices.Forms.fm.dt.Value
+            Dim selDate As Date = My.Forms.fm.dt.Value
             Dim y, m As Integer
             y = selDate.Year
             m = selDate.Month
@@ -63,7 +63,7 @@ Public NotInheritable Class MainForm3
             Dim lastDay As New DateTime(y, m, DateTime.DaysInMonth(y, m))
 
             Dim dbName As String
-            dbName = MyServices.Forms.fm.CmbDB.SelectedItem.ToString
+            dbName = My.Forms.fm.CmbDB.SelectedItem.ToString
 
             Dim path As String = "data source=" & "DB\" & dbName & "报表\"
 
@@ -145,8 +145,8 @@ Public NotInheritable Class MainForm3
             id = Long.Parse(IdTextBox.Text)
 
             Dim dbName, schema As String
-            dbName = MyServices.Forms.fm.CmbDB.SelectedItem.ToString
-            schema = MyServices.Forms.fm.txt1.Text.Trim
+            dbName = My.Forms.fm.CmbDB.SelectedItem.ToString
+            schema = My.Forms.fm.txt1.Text.Trim
 
             Dim sqPcon, sqTcon, attachStr As String
             sqPcon = "data source=" & "DB\" & dbName & ".db"
@@ -178,6 +178,6 @@ Public NotInheritable Class MainForm3
             adapter.Dispose()
         End If
         ' Closing this form brings the menu form back.
-        MyServices.Forms.MenuForm.Show()
+        My.Forms.MenuForm.Show()
     End Sub
 End Class
