@@ -9,16 +9,16 @@ Partial Module AccountFilters
     ''' </summary>
     Friend Sub RebuildBalances()
         ' A year must be selected; a null SelectedItem throws here.
-        Dim 年度 As String = My.Forms.aky.年度下拉框.SelectedItem.ToString()
+        Dim 年度 As String = My.Forms.MainForm.editions.SelectedItem.ToString()
         '查询条件
-        Dim 总账科目 As String = My.Forms.aky.总账科目文本框.Text.Trim
+        Dim 总账科目 As String = My.Forms.MainForm.PasswordTextBox.Text.Trim
 
         Dim s As String = StringTable.aag(1655813161) + 年度 + StringTable.aag(1655813155)
         Dim 连接字符串 As String = s + StringTable.aag(1655813535) + 年度 + StringTable.aag(1655813546)
         '余额连接字符串
         Dim ye As String = StringTable.aag(1655813448) + 连接字符串 + StringTable.aag(1655812808) + 总账科目
 
-        Dim 选择日期 As Date = My.Forms.aky.截至日期选择器.Value
+        Dim 选择日期 As Date = My.Forms.MainForm.PeriodPicker.Value
         Dim 年 As Integer = 选择日期.Year
         Dim 月 As Integer = 选择日期.Month
         Dim 年初 As New Date(年, 1, 1)

@@ -4,12 +4,12 @@ Imports System.Data.SQLite
 Partial Module AccountFilters
 	Friend Sub RebuildBalanceSummary()
 		' Throws if no account set is selected.
-		Dim 账套号 As String = 主窗口.账套号选择框.SelectedItem.ToString
-		Dim 密码 As String = 主窗口.密码输入框.Text.Trim
-		Dim 数据库 As String = "Data\" & 账套号 & "\Db"
-		Dim 数据库文件 As String = 数据库 & "\" & 账套号 & ".db"
+		Dim 账套号 As String = MainForm.editions.SelectedItem.ToString
+		Dim 密码 As String = MainForm.PasswordTextBox.Text.Trim
+		Dim 数据库 As String = "Data/" & 账套号 & "/Db"
+		Dim 数据库文件 As String = 数据库 & "/" & 账套号 & ".db"
 		Dim SQL数据源 As String = "Data Source=" & 数据库文件 & ";Password=" & 密码
-		Dim 年月 As DateTime = 主窗口.年月选择器.Value
+		Dim 年月 As DateTime = MainForm.PeriodPicker.Value
 		Dim 年份 As Integer = 年月.Year
 		Dim 月份 As Integer = 年月.Month
 		' First day of the chosen year, for example "20240101".
@@ -47,6 +47,14 @@ Partial Module AccountFilters
 			初始余额表.Merge(本期借方余额表)
 			初始余额表.Merge(本期贷方余额表)
 			初始余额表.Merge(年份累计借方余额表)
+			初始余额表.Merge(年份累计贷方余额表)
+			' No query returns these columns, so they are added empty before they are read.
+			For Each 列名 As String In {"总账科目", "明细科目"}
+				初始余额表.Columns.Add(列名, GetType(String))
+			Next
+			For Each 列名 As String In {"初始化本年累计借方发生额", "初始化本年累计贷方发生额", "累计借方发生额", "累计贷方发生额"}
+				初始余额表.Columns.Add(列名, GetType(Double))
+			Next
 			' Merge appends rows, so one account code can appear in several rows, each holding
 			' only some columns. Grouping by code and summing folds them into one record, and
 			' DBNull counts as 0.
@@ -148,12 +156,12 @@ VALUES ( @月, @科目, @明细, @借方, @期初借方, @期初贷方, @借方�
 	End Function
 
 	Public Sub ClearColumnForMonth()
-		Dim 账套号 As String = 主窗口.账套号选择框.SelectedItem.ToString
-		Dim 密码 As String = 主窗口.密码输入框.Text.Trim
-		Dim 数据库 As String = "Data\" & 账套号 & "\Db"
-		Dim 数据库文件 As String = 数据库 & "\" & 账套号 & ".db"
+		Dim 账套号 As String = MainForm.editions.SelectedItem.ToString
+		Dim 密码 As String = MainForm.PasswordTextBox.Text.Trim
+		Dim 数据库 As String = "Data/" & 账套号 & "/Db"
+		Dim 数据库文件 As String = 数据库 & "/" & 账套号 & ".db"
 		Dim SQL数据源 As String = "Data Source=" & 数据库文件 & ";Password=" & 密码
-		Dim 年月 As DateTime = 主窗口.年月选择器.Value
+		Dim 年月 As DateTime = MainForm.PeriodPicker.Value
 		Dim 年份 As Integer = 年月.Year
 		Dim 月份 As Integer = 年月.Month
 		Dim 终止日期 As String = New DateTime(年份, 月份, DateTime.DaysInMonth(年份, 月份)).ToString("yyyyMMdd")
@@ -163,7 +171,7 @@ VALUES ( @月, @科目, @明细, @借方, @期初借方, @期初贷方, @借方�
 			' they were.
 			Using 事务 As SQLiteTransaction = 连接.BeginTransaction
 				Try
-					Dim 适配器 As New SQLiteDataAdapter("SELECT 期末结余 FROM 本年借贷方累计 WHERE (年 = @月)", 连接)
+					Dim 适配器 As New SQLiteDataAdapter("SELECT 年, 科目编号, 期末结余 FROM 本年借贷方累计 WHERE (年 = @月)", 连接)
 					适配器.SelectCommand.Parameters.AddWithValue("@月", 终止日期)
 					' Gives the adapter the UPDATE command that Update relies on, even though the
 					' variable is never read.

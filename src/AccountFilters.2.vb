@@ -170,7 +170,7 @@ Partial Friend Module AccountFilters
     Public Sub FillMonthlySummary()
         Try
             Dim folder As String = My.Forms.MainForm.DataFolderComboBox.SelectedItem.ToString()
-            Dim summarySource As String = "数据源=" & folder & "摘要记录.db"
+            Dim summarySource As String = folder & "摘要记录.db"
             Dim accountSource As String = summarySource & ";数据源=" & folder & "科目表2.db"
             Dim connectionString As String = "Data Source=" & accountSource & ";Password="
             Dim selectedDate As Date = My.Forms.MainForm.PeriodPicker.Value
@@ -219,15 +219,14 @@ Partial Friend Module AccountFilters
                             Dim newRow As DataRow = combined.NewRow()
                             If i < debitTable.Rows.Count Then
                                 newRow("借方凭证字号") = debitTable.Rows(i)("凭证号")
-                                newRow("借方科目代码") = debitTable.Rows(i)("科目代码")
-                                newRow("借方科目") = debitTable.Rows(i)("借方科目")
+                                newRow("借方科目") = debitTable.Rows(i)("科目")
                                 newRow("借方子目") = debitTable.Rows(i)("子目")
                                 newRow("借方金额") = debitTable.Rows(i)("借方")
                             End If
                             If i < creditTable.Rows.Count Then
                                 newRow("贷方科目代码") = creditTable.Rows(i)("凭证号")
                                 newRow("贷方科目") = creditTable.Rows(i)("科目代码")
-                                newRow("贷方子目") = creditTable.Rows(i)("贷方子目")
+                                newRow("贷方子目") = creditTable.Rows(i)("子目")
                                 newRow("贷方凭证字号") = creditTable.Rows(i)("凭证号")
                                 newRow("贷方金额") = creditTable.Rows(i)("贷方")
                             End If

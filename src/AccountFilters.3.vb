@@ -14,7 +14,7 @@ Partial Module AccountFilters
             Dim Datatable2 As DataTable
             Dim strFile As String = MainForm.editions.SelectedItem.ToString
             Dim connectionStr As String = "Data Source=" & "\data\" & strFile & ".dll;Pooling=true;FailIfMissing=false"
-            Dim conn As String = connectionStr & "\data\" & strFile & ".dll"
+            Dim conn As String = "/data/" & strFile & ".dll"
             Dim strsql As String = ("Data Source=" & conn & ";" & "Max Buffer Size=65536;Pooling=true;FailIfMissing=true")
             Dim sql As String
             Dim incomeSum As Double
@@ -79,8 +79,8 @@ Partial Module AccountFilters
                         ' Income and freight are rounded separately before adding, so 0.004 plus
                         ' 0.004 writes 0 rather than 0.01. Both cells get the same sum. The grid
                         ' needs at least 49 rows and 14 columns or these writes throw.
-                        ReportForm.data_grid.Rows(47).Cells(12).Value = (incomeTotal + freightTotal)
-                        ReportForm.data_grid.Rows(48).Cells(13).Value = (freightTotal + incomeTotal)
+                        SummaryForm.SummaryGridView.Rows(47).Cells(12).Value = (incomeTotal + freightTotal)
+                        SummaryForm.SummaryGridView.Rows(48).Cells(13).Value = (freightTotal + incomeTotal)
                     End Using
                 End Using
             End Using
@@ -159,8 +159,8 @@ Partial Module AccountFilters
                         freightTotal = Math.Round(freightSum, 2)
                         ' Rounded separately, then added, and written to two cells. This needs at
                         ' least 49 grid rows.
-                        ReportForm.data_grid.Rows(47).Cells(12).Value = (incomeTotal + freightTotal)
-                        ReportForm.data_grid.Rows(48).Cells(13).Value = (freightTotal + incomeTotal)
+                        SummaryForm.SummaryGridView.Rows(47).Cells(12).Value = (incomeTotal + freightTotal)
+                        SummaryForm.SummaryGridView.Rows(48).Cells(13).Value = (freightTotal + incomeTotal)
                     End Using
                 End Using
             End Using
@@ -181,7 +181,7 @@ Partial Module AccountFilters
             Dim Datatable2 As DataTable
             Dim strFile As String = MainForm.editions.SelectedItem.ToString
             Dim connectionStr As String = "Data Source=" & "\data\" & strFile & ".dll;Pooling=true;FailIfMissing=false"
-            Dim conn As String = connectionStr & "\data\" & strFile & ".dll"
+            Dim conn As String = "/data/" & strFile & ".dll"
             Dim strsql As String = ("Data Source=" & conn & ";" & "Max Buffer Size=65536;Pooling=true;FailIfMissing=true")
             ' Only the year and month of show_date are used, so any day in the month gives the
             ' same range.
@@ -256,9 +256,9 @@ Partial Module AccountFilters
                         freightTotal = Math.Round(freightSum, 2)
                         ' Row 4 gets the combined total, and rows 5 and 6 get income and freight
                         ' alone. The grid needs at least 7 rows and 14 columns.
-                        ReportForm.data_grid.Rows(4).Cells(12).Value = (incomeTotal + freightTotal)
-                        ReportForm.data_grid.Rows(5).Cells(13).Value = (incomeTotal)
-                        ReportForm.data_grid.Rows(6).Cells(13).Value = (freightTotal)
+                        SummaryForm.SummaryGridView.Rows(4).Cells(12).Value = (incomeTotal + freightTotal)
+                        SummaryForm.SummaryGridView.Rows(5).Cells(13).Value = (incomeTotal)
+                        SummaryForm.SummaryGridView.Rows(6).Cells(13).Value = (freightTotal)
                     End Using
                 End Using
             End Using
@@ -347,9 +347,9 @@ Partial Module AccountFilters
                         freightTotal = Math.Round(freightSum, 2)
                         ' Row 4 gets the sum of the separately rounded totals, so it can differ by
                         ' 0.01 from rounding the raw sum.
-                        ReportForm.data_grid.Rows(4).Cells(12).Value = (incomeTotal + freightTotal)
-                        ReportForm.data_grid.Rows(5).Cells(13).Value = (incomeTotal)
-                        ReportForm.data_grid.Rows(6).Cells(13).Value = (freightTotal)
+                        SummaryForm.SummaryGridView.Rows(4).Cells(12).Value = (incomeTotal + freightTotal)
+                        SummaryForm.SummaryGridView.Rows(5).Cells(13).Value = (incomeTotal)
+                        SummaryForm.SummaryGridView.Rows(6).Cells(13).Value = (freightTotal)
                     End Using
                 End Using
             End Using

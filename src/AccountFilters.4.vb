@@ -10,7 +10,7 @@ Partial Module AccountFilters
     Public Sub FillPrimarySummaryRows()
         Try
             Dim 查询账套 As String
-            查询账套 = frm_账务损益主界面.cbx选择账套.SelectedItem.ToString
+            查询账套 = MainForm.editions.SelectedItem.ToString
 
             Dim str进账表 As String
             str进账表 = "" & 查询账套 & ""
@@ -36,7 +36,7 @@ Partial Module AccountFilters
             Dim resident As Double
             Dim school As Double
 
-            With frm_账务损益主界面.KryptonDateTimePicker1.Value
+            With MainForm.PeriodPicker.Value
                 yyear = .Year
                 ymonth = .Month
                 ' The cut-off is the last day of the picked month as yyyy-MM-dd text, e.g. any day
@@ -74,14 +74,14 @@ Partial Module AccountFilters
                     ' Each part is rounded before adding, so the total always equals the three
                     ' figures shown below it. For example, 10.004, 5.004 and 1.004 give 16.00
                     ' here, not the 16.01 the raw sum would round to.
-                    frm损益报表.损益表.Rows(7).Cells(12).Value = mondaylength + residentlength + _
+                    SummaryForm.SummaryGridView.Rows(7).Cells(12).Value = mondaylength + residentlength + _
                     schoollength
 
-                    frm损益报表.损益表.Rows(8).Cells(13).Value = mondaylength
+                    SummaryForm.SummaryGridView.Rows(8).Cells(13).Value = mondaylength
 
-                    frm损益报表.损益表.Rows(9).Cells(13).Value = residentlength
+                    SummaryForm.SummaryGridView.Rows(9).Cells(13).Value = residentlength
 
-                    frm损益报表.损益表.Rows(10).Cells(13).Value = schoollength
+                    SummaryForm.SummaryGridView.Rows(10).Cells(13).Value = schoollength
                 End Using
             End Using
         Catch ex As Exception
@@ -98,7 +98,7 @@ Partial Module AccountFilters
         Try
             ' The combo box must still have a selection. With none, SelectedItem is Nothing and
             ' this line throws before any query runs.
-            frm_账务损益主界面.cbx选择账套.SelectedItem.ToString()
+            MainForm.editions.SelectedItem.ToString()
 
             Dim str出账表 As String
             str出账表 = 查询账套
@@ -121,7 +121,7 @@ Partial Module AccountFilters
             Dim resident As Double
             Dim school As Double
 
-            With frm_账务损益主界面.KryptonDateTimePicker1.Value
+            With MainForm.PeriodPicker.Value
                 yyear = .Year
                 ymonth = .Month
                 param2 = New DateTime(yyear, ymonth, Date.DaysInMonth(yyear, ymonth)).ToString("yyyy-MM-dd")
@@ -147,14 +147,14 @@ Partial Module AccountFilters
                     school = Aggregate row As DataRow In dt Into Sum(If(IsDBNull(row("周三已结额")), 0.0, Convert.ToDouble(row("周三已结额"))))
                     schoollength = Math.Round(school, 2)
 
-                    frm损益报表.损益表.Rows(7).Cells(12).Value = mondaylength + residentlength + _
+                    SummaryForm.SummaryGridView.Rows(7).Cells(12).Value = mondaylength + residentlength + _
                     schoollength
 
-                    frm损益报表.损益表.Rows(8).Cells(13).Value = mondaylength
+                    SummaryForm.SummaryGridView.Rows(8).Cells(13).Value = mondaylength
 
-                    frm损益报表.损益表.Rows(9).Cells(13).Value = residentlength
+                    SummaryForm.SummaryGridView.Rows(9).Cells(13).Value = residentlength
 
-                    frm损益报表.损益表.Rows(10).Cells(13).Value = schoollength
+                    SummaryForm.SummaryGridView.Rows(10).Cells(13).Value = schoollength
                 End Using
             End Using
         Catch ex As Exception
@@ -169,7 +169,7 @@ Partial Module AccountFilters
     Public Sub FillSecondarySummaryRows()
         Try
             Dim 查询账套 As String
-            查询账套 = frm_账务损益主界面.cbx选择账套.SelectedItem.ToString
+            查询账套 = MainForm.editions.SelectedItem.ToString
 
             Dim str进账表 As String
             str进账表 = "" & 查询账套 & ""
@@ -195,7 +195,7 @@ Partial Module AccountFilters
             Dim airesident As Double
             Dim aischool As Double
 
-            With frm_账务损益主界面.KryptonDateTimePicker1.Value
+            With MainForm.PeriodPicker.Value
                 yyear = .Year
                 ymonth = .Month
                 param2 = New DateTime(yyear, ymonth, Date.DaysInMonth(yyear, ymonth)).ToString("yyyy-MM-dd")
@@ -222,14 +222,14 @@ Partial Module AccountFilters
                     aischool = Aggregate row As DataRow In dt Into Sum(If(IsDBNull(row("周三已结额")), 0.0, Convert.ToDouble(row("周三已结额"))))
                     aischoollength = Math.Round(aischool, 2)
 
-                    frm损益报表.损益表.Rows(11).Cells(12).Value = aimondaylength + airesidentlength + _
+                    SummaryForm.SummaryGridView.Rows(11).Cells(12).Value = aimondaylength + airesidentlength + _
                     aischoollength
 
-                    frm损益报表.损益表.Rows(12).Cells(13).Value = aimondaylength
+                    SummaryForm.SummaryGridView.Rows(12).Cells(13).Value = aimondaylength
 
-                    frm损益报表.损益表.Rows(13).Cells(13).Value = airesidentlength
+                    SummaryForm.SummaryGridView.Rows(13).Cells(13).Value = airesidentlength
 
-                    frm损益报表.损益表.Rows(14).Cells(13).Value = aischoollength
+                    SummaryForm.SummaryGridView.Rows(14).Cells(13).Value = aischoollength
                 End Using
             End Using
         Catch ex As Exception
@@ -242,7 +242,7 @@ Partial Module AccountFilters
     ''' </summary>
     Public Sub FillSecondarySummaryRowsFor(ByVal 查询账套 As String)
         Try
-            frm_账务损益主界面.cbx选择账套.SelectedItem.ToString()
+            MainForm.editions.SelectedItem.ToString()
 
             Dim str出账表 As String
             str出账表 = 查询账套
@@ -265,7 +265,7 @@ Partial Module AccountFilters
             Dim airesident As Double
             Dim aischool As Double
 
-            With frm_账务损益主界面.KryptonDateTimePicker1.Value
+            With MainForm.PeriodPicker.Value
                 yyear = .Year
                 ymonth = .Month
                 param2 = New DateTime(yyear, ymonth, Date.DaysInMonth(yyear, ymonth)).ToString("yyyy-MM-dd")
@@ -291,14 +291,14 @@ Partial Module AccountFilters
                     aischool = Aggregate row As DataRow In dt Into Sum(If(IsDBNull(row("周三已结额")), 0.0, Convert.ToDouble(row("周三已结额"))))
                     aischoollength = Math.Round(aischool, 2)
 
-                    frm损益报表.损益表.Rows(11).Cells(12).Value = aimondaylength + airesidentlength + _
+                    SummaryForm.SummaryGridView.Rows(11).Cells(12).Value = aimondaylength + airesidentlength + _
                     aischoollength
 
-                    frm损益报表.损益表.Rows(12).Cells(13).Value = aimondaylength
+                    SummaryForm.SummaryGridView.Rows(12).Cells(13).Value = aimondaylength
 
-                    frm损益报表.损益表.Rows(13).Cells(13).Value = airesidentlength
+                    SummaryForm.SummaryGridView.Rows(13).Cells(13).Value = airesidentlength
 
-                    frm损益报表.损益表.Rows(14).Cells(13).Value = aischoollength
+                    SummaryForm.SummaryGridView.Rows(14).Cells(13).Value = aischoollength
                 End Using
             End Using
         Catch ex As Exception
@@ -313,7 +313,7 @@ Partial Module AccountFilters
     Public Sub FillCombinedSummaryRows()
         Try
             Dim 查询账套 As String
-            查询账套 = frm_账务损益主界面.cbx选择账套.SelectedItem.ToString
+            查询账套 = MainForm.editions.SelectedItem.ToString
 
             Dim str进账表 As String
             str进账表 = "" & 查询账套 & ""
@@ -343,7 +343,7 @@ Partial Module AccountFilters
             Dim pimotortotal As Double
             Dim pinetincometotal As Double
 
-            With frm_账务损益主界面.KryptonDateTimePicker1.Value
+            With MainForm.PeriodPicker.Value
                 yyear = .Year
                 ymonth = .Month
             End With
@@ -424,11 +424,11 @@ Partial Module AccountFilters
 
                         ' Row 15 holds the sum of the two rounded totals, so it always matches
                         ' rows 16 and 17 as displayed.
-                        frm损益报表.损益表.Rows(15).Cells(12).Value = pimotor + pinetincome
+                        SummaryForm.SummaryGridView.Rows(15).Cells(12).Value = pimotor + pinetincome
 
-                        frm损益报表.损益表.Rows(16).Cells(13).Value = pimotor
+                        SummaryForm.SummaryGridView.Rows(16).Cells(13).Value = pimotor
 
-                        frm损益报表.损益表.Rows(17).Cells(13).Value = pinetincome
+                        SummaryForm.SummaryGridView.Rows(17).Cells(13).Value = pinetincome
                     End Using
                 End Using
             End Using

@@ -9,11 +9,11 @@ Partial Module AccountFilters
     ''' </summary>
     Public Sub WriteTotalsForSource(ByVal source As String)
         Try
-            Dim company As String = frmMain.cboCom.SelectedItem.ToString
+            Dim company As String = MainForm.editions.SelectedItem.ToString
             Dim dbSrc As String = source
             Dim constr As String = StringTable.GetString(1655813448) & dbSrc & StringTable.GetString(1655828088)
 
-            Dim selected As Date = frmMain.dtpTime.Value
+            Dim selected As Date = MainForm.PeriodPicker.Value
             Dim year As Integer = selected.Year
             Dim month As Integer = selected.Month
             ' Building the date from the year, the month and its day count drops the picker's time
@@ -91,9 +91,9 @@ Partial Module AccountFilters
 
                         ' These fixed indices tie the method to the report layout; moving grid
                         ' rows or columns means changing them.
-                        frmReport.dgvReport.Rows(15).Cells(12).Value = total1 + total2
-                        frmReport.dgvReport.Rows(16).Cells(13).Value = total1
-                        frmReport.dgvReport.Rows(17).Cells(13).Value = total2
+                        SummaryForm.SummaryGridView.Rows(15).Cells(12).Value = total1 + total2
+                        SummaryForm.SummaryGridView.Rows(16).Cells(13).Value = total1
+                        SummaryForm.SummaryGridView.Rows(17).Cells(13).Value = total2
                     End Using
                 End Using
             End Using
@@ -110,12 +110,12 @@ Partial Module AccountFilters
     ''' </summary>
     Public Sub WriteCurrentMonthTotals()
         Try
-            Dim company As String = frmMain.cboCom.SelectedItem.ToString
+            Dim company As String = MainForm.editions.SelectedItem.ToString
             Dim fileName As String = StringTable.GetString(1655813161) & company & StringTable.GetString(1655813155)
             Dim dbSrc As String = fileName & StringTable.GetString(1655813535) & company & StringTable.GetString(1655807776)
             Dim constr As String = StringTable.GetString(1655813448) & dbSrc & StringTable.GetString(1655828088)
 
-            Dim selected As Date = frmMain.dtpTime.Value
+            Dim selected As Date = MainForm.PeriodPicker.Value
             Dim year As Integer = selected.Year
             Dim month As Integer = selected.Month
             ' The month end goes to the query as formatted text, not a Date. Unlike the
@@ -177,9 +177,9 @@ Partial Module AccountFilters
                 Dim total2 As Double = Math.Round(sum2, 2)
 
                 ' Each value goes to its own cell, so the order of these writes does not matter.
-                frmReport.dgvReport.Rows(18).Cells(12).Value = total1
-                frmReport.dgvReport.Rows(20).Cells(13).Value = total1 + total2
-                frmReport.dgvReport.Rows(19).Cells(12).Value = total2
+                SummaryForm.SummaryGridView.Rows(18).Cells(12).Value = total1
+                SummaryForm.SummaryGridView.Rows(20).Cells(13).Value = total1 + total2
+                SummaryForm.SummaryGridView.Rows(19).Cells(12).Value = total2
             End Using
 
         Catch ex As Exception
@@ -193,11 +193,11 @@ Partial Module AccountFilters
     ''' </summary>
     Public Sub WriteMonthTotalsFor(ByVal source As String)
         Try
-            Dim company As String = frmMain.cboCom.SelectedItem.ToString
+            Dim company As String = MainForm.editions.SelectedItem.ToString
             Dim dbSrc As String = source
             Dim constr As String = StringTable.GetString(1655813448) & dbSrc & StringTable.GetString(1655828088)
 
-            Dim selected As Date = frmMain.dtpTime.Value
+            Dim selected As Date = MainForm.PeriodPicker.Value
             Dim year As Integer = selected.Year
             Dim month As Integer = selected.Month
             ' The format string must match the one used in WriteCurrentMonthTotals, or the two
@@ -254,9 +254,9 @@ Partial Module AccountFilters
                 Dim sum2 As Double = combined.AsEnumerable().Sum(Function(r As DataRow) If(IsDBNull(r(StringTable.GetString(1655829012))), 0, Convert.ToDouble(r(StringTable.GetString(1655829012)))))
                 Dim total2 As Double = Math.Round(sum2, 2)
 
-                frmReport.dgvReport.Rows(18).Cells(12).Value = total1
-                frmReport.dgvReport.Rows(20).Cells(13).Value = total1 + total2
-                frmReport.dgvReport.Rows(19).Cells(12).Value = total2
+                SummaryForm.SummaryGridView.Rows(18).Cells(12).Value = total1
+                SummaryForm.SummaryGridView.Rows(20).Cells(13).Value = total1 + total2
+                SummaryForm.SummaryGridView.Rows(19).Cells(12).Value = total2
             End Using
 
         Catch ex As Exception
@@ -271,12 +271,12 @@ Partial Module AccountFilters
     ''' </summary>
     Public Sub WriteNetBalanceRows()
         Try
-            Dim company As String = frmMain.cboCom.SelectedItem.ToString
+            Dim company As String = MainForm.editions.SelectedItem.ToString
             Dim fileName As String = StringTable.GetString(1655813161) & company & StringTable.GetString(1655813155)
             Dim dbSrc As String = fileName & StringTable.GetString(1655813535) & company & StringTable.GetString(1655807776)
             Dim constr As String = StringTable.GetString(1655813448) & dbSrc & StringTable.GetString(1655828088)
 
-            Dim selected As Date = frmMain.dtpTime.Value
+            Dim selected As Date = MainForm.PeriodPicker.Value
             Dim year As Integer = selected.Year
             Dim month As Integer = selected.Month
             Dim nextMonth As Date = New Date(year, month, Date.DaysInMonth(year, month)).Date
@@ -345,11 +345,11 @@ Partial Module AccountFilters
                         ' Row 21 holds total1 + total2 and row 22 holds total3. Rows 23 to 25
                         ' repeat all three negated: totals 100, 40 and 25 give 140, 25, -100, -40
                         ' and -25.
-                        frmReport.dgvReport.Rows(21).Cells(12).Value = total1 + total2
-                        frmReport.dgvReport.Rows(22).Cells(12).Value = total3
-                        frmReport.dgvReport.Rows(23).Cells(12).Value = -total1
-                        frmReport.dgvReport.Rows(24).Cells(12).Value = -total2
-                        frmReport.dgvReport.Rows(25).Cells(12).Value = -total3
+                        SummaryForm.SummaryGridView.Rows(21).Cells(12).Value = total1 + total2
+                        SummaryForm.SummaryGridView.Rows(22).Cells(12).Value = total3
+                        SummaryForm.SummaryGridView.Rows(23).Cells(12).Value = -total1
+                        SummaryForm.SummaryGridView.Rows(24).Cells(12).Value = -total2
+                        SummaryForm.SummaryGridView.Rows(25).Cells(12).Value = -total3
                     End Using
                 End Using
             End Using

@@ -5,11 +5,11 @@ Partial Module AccountFilters
         Dim pathText As String
         Dim connectionString As String
         Try
-            Dim selectedText = My.Forms.LedgerForm.ComboBox1.SelectedItem.ToString
+            Dim selectedText = My.Forms.MainForm.editions.SelectedItem.ToString
             pathText = databasePath
             connectionString = StringTable.GetString(1655813448) + pathText + (StringTable.GetString(1655828088))
             Dim sql As String
-            Dim selectedDate As DateTime = My.Forms.LedgerForm.MonthCalendar1.Value
+            Dim selectedDate As DateTime = My.Forms.MainForm.PeriodPicker.Value
             Dim selectedYear = selectedDate.Year
             Dim selectedMonth = selectedDate.Month
             ' The last day of the selected month at midnight; the time of the calendar value is
@@ -74,11 +74,11 @@ Partial Module AccountFilters
                         Dim cashbackTotal As Double = Math.Round(combinedTable.AsEnumerable().Sum(Function(row) If(IsDBNull(row(StringTable.GetString(1655829089))), 0, Convert.ToDouble(row(StringTable.GetString(1655829089))))), 2)
                         ' Fixed cells: rows 21 to 25 of column 12 must exist. Totals of 100.5 and
                         ' 20 give 120.5, then -100.5 and -20 below.
-                        My.Forms.ReportForm.DataGridView1.Rows(21).Cells(12).Value = firstTotal + secondTotal
-                        My.Forms.ReportForm.DataGridView1.Rows(22).Cells(12).Value = cashbackTotal
-                        My.Forms.ReportForm.DataGridView1.Rows(23).Cells(12).Value = -firstTotal
-                        My.Forms.ReportForm.DataGridView1.Rows(24).Cells(12).Value = -secondTotal
-                        My.Forms.ReportForm.DataGridView1.Rows(25).Cells(12).Value = -cashbackTotal
+                        My.Forms.SummaryForm.SummaryGridView.Rows(21).Cells(12).Value = firstTotal + secondTotal
+                        My.Forms.SummaryForm.SummaryGridView.Rows(22).Cells(12).Value = cashbackTotal
+                        My.Forms.SummaryForm.SummaryGridView.Rows(23).Cells(12).Value = -firstTotal
+                        My.Forms.SummaryForm.SummaryGridView.Rows(24).Cells(12).Value = -secondTotal
+                        My.Forms.SummaryForm.SummaryGridView.Rows(25).Cells(12).Value = -cashbackTotal
                     End Using
                 End Using
             End Using

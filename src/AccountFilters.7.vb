@@ -17,14 +17,14 @@ Partial Module AccountFilters
             Dim dbpath As String
             ' An account must be selected. With no selection, SelectedItem is Nothing, ToString
             ' throws, and the exception is rethrown to the caller.
-            accountItem = My.Forms.QueryForm.AccountComboBox.SelectedItem.ToString()
+            accountItem = My.Forms.MainForm.editions.SelectedItem.ToString()
             ' The query text and the connection string both embed the selected account text, so
             ' each account set reads through its own connection string.
             table_str = StringTable.aag(1655813161) & accountItem & StringTable.aag(1655813155)
             where_str = table_str & StringTable.aag(1655813535) & accountItem & StringTable.aag(1655807776)
             dbpath = StringTable.aag(1655813448) & where_str & StringTable.aag(1655828088)
 
-            Dim selectedMonth As DateTime = My.Forms.QueryForm.MonthPicker.Value
+            Dim selectedMonth As DateTime = My.Forms.MainForm.PeriodPicker.Value
             years = selectedMonth.Year
             months = selectedMonth.Month
 
@@ -192,27 +192,27 @@ Partial Module AccountFilters
                         ' Fixed grid layout: rows 26 to 38 of column 12 take the thirteen column
                         ' totals in order. The grid must already have at least 41 rows and 14
                         ' cells, or these writes throw.
-                        My.Forms.HandoverForm.HandoverGrid.Rows(26).Cells(12).Value = ysz1
-                        My.Forms.HandoverForm.HandoverGrid.Rows(27).Cells(12).Value = ysz2
+                        My.Forms.SummaryForm.SummaryGridView.Rows(26).Cells(12).Value = ysz1
+                        My.Forms.SummaryForm.SummaryGridView.Rows(27).Cells(12).Value = ysz2
                         ' The grand totals are added from the already rounded column totals and
                         ' are not rounded again. Row 39 holds the first list's seven totals and
                         ' row 40 the second list's six.
-                        My.Forms.HandoverForm.HandoverGrid.Rows(39).Cells(13).Value = ysz1 + ysz2 + ysz3 + ysz4 + ysz5 + ysz6 + ysz7
+                        My.Forms.SummaryForm.SummaryGridView.Rows(39).Cells(13).Value = ysz1 + ysz2 + ysz3 + ysz4 + ysz5 + ysz6 + ysz7
 
-                        My.Forms.HandoverForm.HandoverGrid.Rows(40).Cells(13).Value = ysz8 + ysz9 + ysz10 + ysz11 + ysz12 + ysz13
-                        My.Forms.HandoverForm.HandoverGrid.Rows(28).Cells(12).Value = ysz3
-                        My.Forms.HandoverForm.HandoverGrid.Rows(29).Cells(12).Value = ysz4
-                        My.Forms.HandoverForm.HandoverGrid.Rows(30).Cells(12).Value = ysz5
-                        My.Forms.HandoverForm.HandoverGrid.Rows(31).Cells(12).Value = ysz6
-                        My.Forms.HandoverForm.HandoverGrid.Rows(32).Cells(12).Value = ysz7
-                        My.Forms.HandoverForm.HandoverGrid.Rows(33).Cells(12).Value = ysz8
+                        My.Forms.SummaryForm.SummaryGridView.Rows(40).Cells(13).Value = ysz8 + ysz9 + ysz10 + ysz11 + ysz12 + ysz13
+                        My.Forms.SummaryForm.SummaryGridView.Rows(28).Cells(12).Value = ysz3
+                        My.Forms.SummaryForm.SummaryGridView.Rows(29).Cells(12).Value = ysz4
+                        My.Forms.SummaryForm.SummaryGridView.Rows(30).Cells(12).Value = ysz5
+                        My.Forms.SummaryForm.SummaryGridView.Rows(31).Cells(12).Value = ysz6
+                        My.Forms.SummaryForm.SummaryGridView.Rows(32).Cells(12).Value = ysz7
+                        My.Forms.SummaryForm.SummaryGridView.Rows(33).Cells(12).Value = ysz8
 
-                        My.Forms.HandoverForm.HandoverGrid.Rows(34).Cells(12).Value = ysz9
+                        My.Forms.SummaryForm.SummaryGridView.Rows(34).Cells(12).Value = ysz9
 
-                        My.Forms.HandoverForm.HandoverGrid.Rows(35).Cells(12).Value = ysz10
-                        My.Forms.HandoverForm.HandoverGrid.Rows(36).Cells(12).Value = ysz11
-                        My.Forms.HandoverForm.HandoverGrid.Rows(37).Cells(12).Value = ysz12
-                        My.Forms.HandoverForm.HandoverGrid.Rows(38).Cells(12).Value = ysz13
+                        My.Forms.SummaryForm.SummaryGridView.Rows(35).Cells(12).Value = ysz10
+                        My.Forms.SummaryForm.SummaryGridView.Rows(36).Cells(12).Value = ysz11
+                        My.Forms.SummaryForm.SummaryGridView.Rows(37).Cells(12).Value = ysz12
+                        My.Forms.SummaryForm.SummaryGridView.Rows(38).Cells(12).Value = ysz13
                     End Using
                 End Using
             End Using

@@ -12,11 +12,11 @@ Partial Module AccountFilters
     Public Sub FillMonthlyReport(ByVal ym As String)
         Try
             ' SelectedItem must not be Nothing, or ToString throws before any work is done.
-            Dim year As String = My.Forms.NoDaystat3.__n59840353fd96091b7fcaded9.SelectedItem.ToString()
+            Dim year As String = My.Forms.MainForm.editions.SelectedItem.ToString()
             ' The file comes from ym, but the date window comes from the date picker below. The
             ' two are separate inputs, so the caller must keep them on the same month.
             Dim dbpath As String = StringTable.aag(1655813448) + ym + StringTable.aag(1655828088)
-            Dim date1 As Date = My.Forms.NoDaystat3.__ndb528f5bcd5d25ecc3802a68.Value
+            Dim date1 As Date = My.Forms.MainForm.PeriodPicker.Value
             Dim year1 As Integer = date1.Year
             Dim month1 As Integer = date1.Month
             ' This builds the month's last day at midnight, and the next line moves it to the next
@@ -141,24 +141,24 @@ Partial Module AccountFilters
 
                         ' The grid positions are fixed. Rows 26 to 38 in column 12 hold the single
                         ' sums.
-                        My.Forms.gd.__n4c0b118130738701107c4eab.Rows(26).Cells(12).Value = s11
-                        My.Forms.gd.__n4c0b118130738701107c4eab.Rows(27).Cells(12).Value = s12
+                        My.Forms.SummaryForm.SummaryGridView.Rows(26).Cells(12).Value = s11
+                        My.Forms.SummaryForm.SummaryGridView.Rows(27).Cells(12).Value = s12
                         ' Row 39 adds all seven sums from the first query (s11 to s17), and row 40
                         ' adds all six from the second (s18 to s113). Both add the already rounded
                         ' values and are not rounded again.
-                        My.Forms.gd.__n4c0b118130738701107c4eab.Rows(39).Cells(13).Value = s11 + s12 + s13 + s14 + s15 + s16 + s17
-                        My.Forms.gd.__n4c0b118130738701107c4eab.Rows(40).Cells(13).Value = s18 + s19 + s110 + s111 + s112 + s113
-                        My.Forms.gd.__n4c0b118130738701107c4eab.Rows(28).Cells(12).Value = s13
-                        My.Forms.gd.__n4c0b118130738701107c4eab.Rows(29).Cells(12).Value = s14
-                        My.Forms.gd.__n4c0b118130738701107c4eab.Rows(30).Cells(12).Value = s15
-                        My.Forms.gd.__n4c0b118130738701107c4eab.Rows(31).Cells(12).Value = s16
-                        My.Forms.gd.__n4c0b118130738701107c4eab.Rows(32).Cells(12).Value = s17
-                        My.Forms.gd.__n4c0b118130738701107c4eab.Rows(33).Cells(12).Value = s18
-                        My.Forms.gd.__n4c0b118130738701107c4eab.Rows(34).Cells(12).Value = s19
-                        My.Forms.gd.__n4c0b118130738701107c4eab.Rows(35).Cells(12).Value = s110
-                        My.Forms.gd.__n4c0b118130738701107c4eab.Rows(36).Cells(12).Value = s111
-                        My.Forms.gd.__n4c0b118130738701107c4eab.Rows(37).Cells(12).Value = s112
-                        My.Forms.gd.__n4c0b118130738701107c4eab.Rows(38).Cells(12).Value = s113
+                        My.Forms.SummaryForm.SummaryGridView.Rows(39).Cells(13).Value = s11 + s12 + s13 + s14 + s15 + s16 + s17
+                        My.Forms.SummaryForm.SummaryGridView.Rows(40).Cells(13).Value = s18 + s19 + s110 + s111 + s112 + s113
+                        My.Forms.SummaryForm.SummaryGridView.Rows(28).Cells(12).Value = s13
+                        My.Forms.SummaryForm.SummaryGridView.Rows(29).Cells(12).Value = s14
+                        My.Forms.SummaryForm.SummaryGridView.Rows(30).Cells(12).Value = s15
+                        My.Forms.SummaryForm.SummaryGridView.Rows(31).Cells(12).Value = s16
+                        My.Forms.SummaryForm.SummaryGridView.Rows(32).Cells(12).Value = s17
+                        My.Forms.SummaryForm.SummaryGridView.Rows(33).Cells(12).Value = s18
+                        My.Forms.SummaryForm.SummaryGridView.Rows(34).Cells(12).Value = s19
+                        My.Forms.SummaryForm.SummaryGridView.Rows(35).Cells(12).Value = s110
+                        My.Forms.SummaryForm.SummaryGridView.Rows(36).Cells(12).Value = s111
+                        My.Forms.SummaryForm.SummaryGridView.Rows(37).Cells(12).Value = s112
+                        My.Forms.SummaryForm.SummaryGridView.Rows(38).Cells(12).Value = s113
                     End Using
                 End Using
             End Using
@@ -177,11 +177,11 @@ Partial Module AccountFilters
     Public Sub FillMonthlyAdjustments()
         Try
             ' A year must be selected, because it is used twice in the file path below.
-            Dim year As String = My.Forms.NoDaystat3.__n59840353fd96091b7fcaded9.SelectedItem.ToString()
+            Dim year As String = My.Forms.MainForm.editions.SelectedItem.ToString()
             Dim dbpath1 As String = StringTable.aag(1655813161) + (year) + StringTable.aag(1655813155)
             dbpath1 = dbpath1 + StringTable.aag(1655813535) + (year) + StringTable.aag(1655807776)
             Dim dbpath2 As String = StringTable.aag(1655813448) + dbpath1 + StringTable.aag(1655828088)
-            Dim date1 As Date = My.Forms.NoDaystat3.__ndb528f5bcd5d25ecc3802a68.Value
+            Dim date1 As Date = My.Forms.MainForm.PeriodPicker.Value
             Dim year1 As Integer = date1.Year
             Dim month1 As Integer = date1.Month
             ' The month window follows the same steps as in FillMonthlyReport. It runs from the
@@ -244,10 +244,10 @@ Partial Module AccountFilters
                         Dim s119 As Double = Math.Round(dtf.AsEnumerable().Sum(Function(row) If(IsDBNull(row(StringTable.aag(1655828538))), 0D, Convert.ToDouble(row(StringTable.aag(1655828538))))), 2)
                         ' Each sum is written twice, negated in rows 41 and 42 and as is in rows
                         ' 43 and 44. Each pair cancels to zero when added.
-                        My.Forms.gd.__n4c0b118130738701107c4eab.Rows(41).Cells(12).Value = -s118
-                        My.Forms.gd.__n4c0b118130738701107c4eab.Rows(42).Cells(12).Value = -s119
-                        My.Forms.gd.__n4c0b118130738701107c4eab.Rows(43).Cells(12).Value = s118
-                        My.Forms.gd.__n4c0b118130738701107c4eab.Rows(44).Cells(12).Value = s119
+                        My.Forms.SummaryForm.SummaryGridView.Rows(41).Cells(12).Value = -s118
+                        My.Forms.SummaryForm.SummaryGridView.Rows(42).Cells(12).Value = -s119
+                        My.Forms.SummaryForm.SummaryGridView.Rows(43).Cells(12).Value = s118
+                        My.Forms.SummaryForm.SummaryGridView.Rows(44).Cells(12).Value = s119
                     End Using
                 End Using
             End Using

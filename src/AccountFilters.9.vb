@@ -7,11 +7,11 @@ Module AccountFilters
         Try
             ' Throws when nothing is selected in ComboBox1, so the method stops before opening the
             ' database.
-            Form_SubGSBLRcj.ComboBox1.SelectedItem.ToString()
+            MainForm.editions.SelectedItem.ToString()
             Dim myname As String = myselectHb
             Dim connstr As String = "Data Source=" & myname & ";Version=3;"
 
-            Dim seldate As Date = Form_SubGSBLRcj.MonthCalendar1.Value
+            Dim seldate As Date = MainForm.PeriodPicker.Value
             Dim stryear As Integer = seldate.Year
             Dim strmonth As Integer = seldate.Month
 
@@ -95,13 +95,13 @@ Module AccountFilters
                         ' Rows 41 to 44 of column 12 hold each total twice with opposite signs, so
                         ' each pair nets to zero. The grid needs at least 45 rows and 13 columns
                         ' or this throws.
-                        FormJDPMFP.DataGridViewSubGSBLRcj.Rows(41).Cells(12).Value = -factorval
+                        SummaryForm.SummaryGridView.Rows(41).Cells(12).Value = -factorval
 
-                        FormJDPMFP.DataGridViewSubGSBLRcj.Rows(42).Cells(12).Value = -factorval2
+                        SummaryForm.SummaryGridView.Rows(42).Cells(12).Value = -factorval2
 
-                        FormJDPMFP.DataGridViewSubGSBLRcj.Rows(43).Cells(12).Value = factorval
+                        SummaryForm.SummaryGridView.Rows(43).Cells(12).Value = factorval
 
-                        FormJDPMFP.DataGridViewSubGSBLRcj.Rows(44).Cells(12).Value = factorval2
+                        SummaryForm.SummaryGridView.Rows(44).Cells(12).Value = factorval2
                     End Using
                 End Using
             End Using
@@ -116,11 +116,11 @@ Module AccountFilters
     Sub FillMonthlyTotalsFor(ByVal myselectHb As String)
 
         Try
-            Form_SubGSBLRcj.ComboBox1.SelectedItem.ToString()
+            MainForm.editions.SelectedItem.ToString()
             Dim myname As String = myselectHb
             Dim connstr As String = "Data Source=" & myname & ";Version=3;"
 
-            Dim seldate As Date = Form_SubGSBLRcj.MonthCalendar1.Value
+            Dim seldate As Date = MainForm.PeriodPicker.Value
             Dim stryear As Integer = seldate.Year
             Dim strmonth As Integer = seldate.Month
 
@@ -154,9 +154,9 @@ Module AccountFilters
 
                     ' The expense balance goes in as positive in column 13. The deposit balance
                     ' goes in negated one row up, in column 12.
-                    FormJDPMFP.DataGridViewSubGSBLRcj.Rows(46).Cells(13).Value = factorval
+                    SummaryForm.SummaryGridView.Rows(46).Cells(13).Value = factorval
 
-                    FormJDPMFP.DataGridViewSubGSBLRcj.Rows(45).Cells(12).Value = -factorval2
+                    SummaryForm.SummaryGridView.Rows(45).Cells(12).Value = -factorval2
                 End Using
             End Using
 
@@ -169,14 +169,14 @@ Module AccountFilters
     Sub FillMonthlyTotals()
 
         Try
-            Dim bianhao As String = Form_SubGSBLRcj.ComboBox1.SelectedItem.ToString()
-            Dim folder As String = "Data\" & bianhao & "\"
+            Dim bianhao As String = MainForm.editions.SelectedItem.ToString()
+            Dim folder As String = "Data/" & bianhao & "/"
             ' The path is relative to the working directory. For example, item A01 gives
-            ' Data\A01\账套A01.db.
+            ' Data/A01/账套A01.db.
             Dim dbpath As String = folder & "账套" & bianhao & ".db"
             Dim connstr As String = "Data Source=" & dbpath & ";Version=3;"
 
-            Dim seldate As Date = Form_SubGSBLRcj.MonthCalendar1.Value
+            Dim seldate As Date = MainForm.PeriodPicker.Value
             Dim stryear As Integer = seldate.Year
             Dim strmonth As Integer = seldate.Month
 
@@ -209,9 +209,9 @@ Module AccountFilters
                     mypeifenpeisum = ds36.AsEnumerable().Sum(Function(row) If(IsDBNull(row("保证金结余")), 0, Convert.ToDouble(row("保证金结余"))))
                     factorval2 = Math.Round(mypeifenpeisum, 2)
 
-                    FormJDPMFP.DataGridViewSubGSBLRcj.Rows(46).Cells(13).Value = factorval
+                    SummaryForm.SummaryGridView.Rows(46).Cells(13).Value = factorval
 
-                    FormJDPMFP.DataGridViewSubGSBLRcj.Rows(45).Cells(12).Value = -factorval2
+                    SummaryForm.SummaryGridView.Rows(45).Cells(12).Value = -factorval2
                 End Using
             End Using
 

@@ -32,6 +32,9 @@ Partial Class MainForm
         Me.txtYourName = New System.Windows.Forms.TextBox()
         Me.ButtonPanel = New System.Windows.Forms.FlowLayoutPanel()
         Me.MainForm2Button = New System.Windows.Forms.Button()
+        Me.SummaryButton = New System.Windows.Forms.Button()
+        Me.RebuildButton = New System.Windows.Forms.Button()
+        Me.ClearColumnButton = New System.Windows.Forms.Button()
         Me.SelectionPanel.SuspendLayout()
         Me.ButtonPanel.SuspendLayout()
         Me.SuspendLayout()
@@ -118,6 +121,9 @@ Partial Class MainForm
         'ButtonPanel
         '
         Me.ButtonPanel.Controls.Add(Me.MainForm2Button)
+        Me.ButtonPanel.Controls.Add(Me.SummaryButton)
+        Me.ButtonPanel.Controls.Add(Me.RebuildButton)
+        Me.ButtonPanel.Controls.Add(Me.ClearColumnButton)
         Me.ButtonPanel.Dock = System.Windows.Forms.DockStyle.Fill
         Me.ButtonPanel.Name = "ButtonPanel"
         '
@@ -126,6 +132,24 @@ Partial Class MainForm
         Me.MainForm2Button.AutoSize = True
         Me.MainForm2Button.Name = "MainForm2Button"
         Me.MainForm2Button.Text = "主界面"
+        '
+        'SummaryButton
+        '
+        Me.SummaryButton.AutoSize = True
+        Me.SummaryButton.Name = "SummaryButton"
+        Me.SummaryButton.Text = "汇总报表"
+        '
+        'RebuildButton
+        '
+        Me.RebuildButton.AutoSize = True
+        Me.RebuildButton.Name = "RebuildButton"
+        Me.RebuildButton.Text = "重建余额"
+        '
+        'ClearColumnButton
+        '
+        Me.ClearColumnButton.AutoSize = True
+        Me.ClearColumnButton.Name = "ClearColumnButton"
+        Me.ClearColumnButton.Text = "清空期末结余"
         '
         'MainForm
         '
@@ -156,4 +180,7 @@ Partial Class MainForm
     Friend WithEvents txtYourName As System.Windows.Forms.TextBox
     Friend WithEvents ButtonPanel As System.Windows.Forms.FlowLayoutPanel
     Friend WithEvents MainForm2Button As System.Windows.Forms.Button
+    Friend WithEvents SummaryButton As System.Windows.Forms.Button
+    Friend WithEvents RebuildButton As System.Windows.Forms.Button
+    Friend WithEvents ClearColumnButton As System.Windows.Forms.Button
 End Class

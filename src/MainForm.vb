@@ -21,4 +21,16 @@ Public Class MainForm
         MainForm2.Show()
     End Sub
 
+    Private Sub SummaryButton_Click(sender As Object, e As EventArgs) Handles SummaryButton.Click
+        SummaryForm.Show()
+    End Sub
+
+    Private Sub RebuildButton_Click(sender As Object, e As EventArgs) Handles RebuildButton.Click
+        AccountFilters.RebuildBalanceSummary()
+    End Sub
+
+    Private Sub ClearColumnButton_Click(sender As Object, e As EventArgs) Handles ClearColumnButton.Click
+        AccountFilters.ClearColumnForMonth()
+    End Sub
+
 End Class
