@@ -66,7 +66,7 @@ Public Class GridForm
             Dim sayings As String = My.Forms.客户详细信息.ComboBox1.SelectedItem.ToString
             Dim MainData As DataTable
             Dim Guest As String = My.Forms.客户详细信息.TextBox1.Text.Trim
-            Dim g_name As String = "货物数据\" + sayings + "\"
+            Dim g_name As String = "货物数据/" + sayings + "/"
             Dim g_n_c_name As String = g_name + "透视" + sayings + ".sqlite"
             Dim sqlFilePath As String = "Data Source=" + g_n_c_name + ";Password=" + Guest
             adpMain = New SQLiteDataAdapter("select * from 透视", sqlFilePath)
@@ -87,8 +87,8 @@ Public Class GridForm
     Public Sub ExportToExcel()
         Try
             Dim sayings As String = My.Forms.客户详细信息.ComboBox1.SelectedItem.ToString
-            Dim Folder As String = "货物数据\" + sayings + "\"
-            Dim ExcelFile As New FileInfo(Folder + "\\" + TitleLabel.Text + "信息报表.xlsx")
+            Dim Folder As String = "货物数据/" + sayings + "/"
+            Dim ExcelFile As New FileInfo(Folder + "/" + TitleLabel.Text + "信息报表.xlsx")
             If Not Directory.Exists(Folder) Then
                 MsgBox("没有找到文件夹：" & Folder)
                 Exit Sub

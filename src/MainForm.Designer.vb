@@ -32,6 +32,12 @@ Partial Class MainForm
         Me.txtYourName = New System.Windows.Forms.TextBox()
         Me.ButtonPanel = New System.Windows.Forms.FlowLayoutPanel()
         Me.MainForm2Button = New System.Windows.Forms.Button()
+        Me.UploadSelectorButton = New System.Windows.Forms.Button()
+        Me.FundsSelectorButton = New System.Windows.Forms.Button()
+        Me.LedgerSelectorButton = New System.Windows.Forms.Button()
+        Me.GoodsSelectorButton = New System.Windows.Forms.Button()
+        Me.EventsSelectorButton = New System.Windows.Forms.Button()
+        Me.DepositSelectorButton = New System.Windows.Forms.Button()
         Me.SummaryButton = New System.Windows.Forms.Button()
         Me.RebuildButton = New System.Windows.Forms.Button()
         Me.ClearColumnButton = New System.Windows.Forms.Button()
@@ -124,6 +130,12 @@ Partial Class MainForm
         Me.ButtonPanel.Controls.Add(Me.SummaryButton)
         Me.ButtonPanel.Controls.Add(Me.RebuildButton)
         Me.ButtonPanel.Controls.Add(Me.ClearColumnButton)
+        Me.ButtonPanel.Controls.Add(Me.UploadSelectorButton)
+        Me.ButtonPanel.Controls.Add(Me.FundsSelectorButton)
+        Me.ButtonPanel.Controls.Add(Me.LedgerSelectorButton)
+        Me.ButtonPanel.Controls.Add(Me.GoodsSelectorButton)
+        Me.ButtonPanel.Controls.Add(Me.EventsSelectorButton)
+        Me.ButtonPanel.Controls.Add(Me.DepositSelectorButton)
         Me.ButtonPanel.Dock = System.Windows.Forms.DockStyle.Fill
         Me.ButtonPanel.Name = "ButtonPanel"
         '
@@ -132,6 +144,42 @@ Partial Class MainForm
         Me.MainForm2Button.AutoSize = True
         Me.MainForm2Button.Name = "MainForm2Button"
         Me.MainForm2Button.Text = "主界面"
+        '
+        'UploadSelectorButton
+        '
+        Me.UploadSelectorButton.AutoSize = True
+        Me.UploadSelectorButton.Name = "UploadSelectorButton"
+        Me.UploadSelectorButton.Text = "上传"
+        '
+        'FundsSelectorButton
+        '
+        Me.FundsSelectorButton.AutoSize = True
+        Me.FundsSelectorButton.Name = "FundsSelectorButton"
+        Me.FundsSelectorButton.Text = "周周资金历史结果"
+        '
+        'LedgerSelectorButton
+        '
+        Me.LedgerSelectorButton.AutoSize = True
+        Me.LedgerSelectorButton.Name = "LedgerSelectorButton"
+        Me.LedgerSelectorButton.Text = "查看报表"
+        '
+        'GoodsSelectorButton
+        '
+        Me.GoodsSelectorButton.AutoSize = True
+        Me.GoodsSelectorButton.Name = "GoodsSelectorButton"
+        Me.GoodsSelectorButton.Text = "信息报表"
+        '
+        'EventsSelectorButton
+        '
+        Me.EventsSelectorButton.AutoSize = True
+        Me.EventsSelectorButton.Name = "EventsSelectorButton"
+        Me.EventsSelectorButton.Text = "财务大事记"
+        '
+        'DepositSelectorButton
+        '
+        Me.DepositSelectorButton.AutoSize = True
+        Me.DepositSelectorButton.Name = "DepositSelectorButton"
+        Me.DepositSelectorButton.Text = "客户存取款信息"
         '
         'SummaryButton
         '
@@ -180,6 +228,12 @@ Partial Class MainForm
     Friend WithEvents txtYourName As System.Windows.Forms.TextBox
     Friend WithEvents ButtonPanel As System.Windows.Forms.FlowLayoutPanel
     Friend WithEvents MainForm2Button As System.Windows.Forms.Button
+    Friend WithEvents UploadSelectorButton As System.Windows.Forms.Button
+    Friend WithEvents FundsSelectorButton As System.Windows.Forms.Button
+    Friend WithEvents LedgerSelectorButton As System.Windows.Forms.Button
+    Friend WithEvents GoodsSelectorButton As System.Windows.Forms.Button
+    Friend WithEvents EventsSelectorButton As System.Windows.Forms.Button
+    Friend WithEvents DepositSelectorButton As System.Windows.Forms.Button
     Friend WithEvents SummaryButton As System.Windows.Forms.Button
     Friend WithEvents RebuildButton As System.Windows.Forms.Button
     Friend WithEvents ClearColumnButton As System.Windows.Forms.Button

@@ -33,4 +33,28 @@ Public Class MainForm
         AccountFilters.ClearColumnForMonth()
     End Sub
 
+    Private Sub UploadSelectorButton_Click(sender As Object, e As EventArgs) Handles UploadSelectorButton.Click
+        总账簿.Show()
+    End Sub
+
+    Private Sub FundsSelectorButton_Click(sender As Object, e As EventArgs) Handles FundsSelectorButton.Click
+        fm.Show()
+    End Sub
+
+    Private Sub LedgerSelectorButton_Click(sender As Object, e As EventArgs) Handles LedgerSelectorButton.Click
+        主窗.Show()
+    End Sub
+
+    Private Sub GoodsSelectorButton_Click(sender As Object, e As EventArgs) Handles GoodsSelectorButton.Click
+        客户详细信息.Show()
+    End Sub
+
+    Private Sub EventsSelectorButton_Click(sender As Object, e As EventArgs) Handles EventsSelectorButton.Click
+        StartForm.Show()
+    End Sub
+
+    Private Sub DepositSelectorButton_Click(sender As Object, e As EventArgs) Handles DepositSelectorButton.Click
+        CustomerIn_Out_Form.Show()
+    End Sub
+
 End Class

@@ -26,9 +26,9 @@ Public NotInheritable Class MainForm3
             Dim sqPcon,
                 sqTcon,
                 attachStr As String
-            sqPcon = "data source=" & "DB\" & dbName & ".db"
+            sqPcon = "data source=" & "DB/" & dbName & ".db"
             sqTcon = sqPcon & ";Password=" & dbName & "YOUR_DB_PASSWORD_SUFFIX"
-            attachStr = "attach '" & sqTcon & "' as " & schema
+            attachStr = "attach '" & "DB/" & dbName & ".db" & "' as " & schema
 
             ' The cutoff month comes from fm's dt, not from this form's MonthPicker.
             Dim selDate As Date = My.Forms.fm.dt.Value
@@ -43,7 +43,10 @@ Public NotInheritable Class MainForm3
             ' and from amain.总表 stock-ins only, counted +1. Groups whose net quantity is zero are
             ' dropped. 结果2 = GLM+JGE−(JE+0.04×JDY), rounded to 2 places; e.g. GLM 100, JGE 50, JE
             ' 70, JDY 10 gives 79.60.
-            adapter = New SQLite.SQLiteDataAdapter("select *,round(GLM+JGE-(JE+0.04*JDY),2)as " & "'结果2'" & " from (select 帐号ID, 时间, 品名,名称 ,类型 as 项, 进价, 卖价, 折扣数, 合伙人,面值, 经手人, 客户, SUM(数量*(case 类型 when '卖' THEN 1 ELSE -1 END)) 数量, SUM(实价*数量*(case 类型 when '卖' TheN 1 ElSe -1 END)) 实价, ROUND(SUM(卖价*数量*折扣数*0.7*(case 类型 when '卖' THEn 1 eLsE -1 end)),2)JE ,SUM(JGE*数量*(case 类型 when '卖' THEN 1 ELSE -1 end))JGE,SUM(GLM*数量*(case 类型 when '卖' THEN 1 ELSE -1 end))GLM,SUM(JDY*数量*(case 类型 when '卖' THEN 1 ELSE -1 END))JDY from  总表 WHERE  时间<=@Date GROUP BY 品名,项,进价,卖价,折扣数,面值,合伙人 union all select 帐号ID, 时间, 品名,名称 ,类型 as 项 ,进价, 卖价, 折扣数, 合伙人,面值, 经手人, 客户,SUM(数量*(case 类型 when '卖' THEN -1  when '入'THEN 1 else 0 END)), SUM(实价*数量*(case 类型 when '卖' THEN -1  when '入' THEN 1  else 0 END)), ROUND(SUM(卖价*数量*折扣数*0.7*(case 类型 when '卖' THEN -1  when '入' THEN 1  else 0 END)),2)JE ,SUM(JGE*数量*(case 类型 when '卖' THEN -1  when '入' THEN 1  else 0 end))JGE,SUM(GLM*数量*(case 类型 when '卖' THEN -1  when '入' THEN 1  else 0 end))GLM,SUM(JDY*数量*(case 类型 when '卖' THEN -1  when '入' THEN 1  else 0 END))JDY from (select * from amain.总表 where 类型='入' and 时间<=@Date) group by 品名, 项,进价, 卖价,折扣数, 面值, 合伙人) as 数 WHERE 数量<>0  ORDER BY 品名,时间 ASC ", attachStr)
+            Dim connection As New SQLite.SQLiteConnection(sqTcon)
+            connection.Open()
+            Call New SQLite.SQLiteCommand(attachStr, connection).ExecuteNonQuery()
+            adapter = New SQLite.SQLiteDataAdapter("select *,round(GLM+JGE-(JE+0.04*JDY),2)as " & "'结果2'" & " from (select 帐号ID, 时间, 品名,名称 ,类型 as 项, 进价, 卖价, 折扣数, 合伙人,面值, 经手人, 客户, SUM(数量*(case 类型 when '卖' THEN 1 ELSE -1 END)) 数量, SUM(实价*数量*(case 类型 when '卖' TheN 1 ElSe -1 END)) 实价, ROUND(SUM(卖价*数量*折扣数*0.7*(case 类型 when '卖' THEn 1 eLsE -1 end)),2)JE ,SUM(JGE*数量*(case 类型 when '卖' THEN 1 ELSE -1 end))JGE,SUM(GLM*数量*(case 类型 when '卖' THEN 1 ELSE -1 end))GLM,SUM(JDY*数量*(case 类型 when '卖' THEN 1 ELSE -1 END))JDY from  总表 WHERE  时间<=@Date GROUP BY 品名,项,进价,卖价,折扣数,面值,合伙人 union all select 帐号ID, 时间, 品名,名称 ,类型 as 项 ,进价, 卖价, 折扣数, 合伙人,面值, 经手人, 客户,SUM(数量*(case 类型 when '卖' THEN -1  when '入'THEN 1 else 0 END)), SUM(实价*数量*(case 类型 when '卖' THEN -1  when '入' THEN 1  else 0 END)), ROUND(SUM(卖价*数量*折扣数*0.7*(case 类型 when '卖' THEN -1  when '入' THEN 1  else 0 END)),2)JE ,SUM(JGE*数量*(case 类型 when '卖' THEN -1  when '入' THEN 1  else 0 end))JGE,SUM(GLM*数量*(case 类型 when '卖' THEN -1  when '入' THEN 1  else 0 end))GLM,SUM(JDY*数量*(case 类型 when '卖' THEN -1  when '入' THEN 1  else 0 END))JDY from (select * from amain.总表 where 类型='入' and 时间<=@Date) group by 品名, 项,进价, 卖价,折扣数, 面值, 合伙人) as 数 WHERE 数量<>0  ORDER BY 品名,时间 ASC ", connection)
             adapter.SelectCommand.Parameters.AddWithValue("@Date", lastDay.ToString("MM/dd/yyyy"))
             Dim command = New SQLite.SQLiteCommandBuilder(adapter)
             Dim dt As New DataTable
@@ -65,11 +68,11 @@ Public NotInheritable Class MainForm3
             Dim dbName As String
             dbName = My.Forms.fm.CmbDB.SelectedItem.ToString
 
-            Dim path As String = "data source=" & "DB\" & dbName & "报表\"
+            Dim path As String = "DB/" & dbName & "报表/"
 
             ' id is never assigned here, so the name always ends in _第0.xlsx, e.g.
             ' 周周资金历史结果2024年3月_第0.xlsx.
-            Dim FileI As New System.IO.FileInfo(path & "\" & TitleLabel.Text & lastDay.ToString("yyyy年M月") & "_第" & id & ".xlsx")
+            Dim FileI As New System.IO.FileInfo(path & "/" & TitleLabel.Text & lastDay.ToString("yyyy年M月") & "_第" & id & ".xlsx")
             If System.IO.Directory.Exists(path) = False Then
                 MsgBox("未找到目录：" & path)
                 Exit Sub
@@ -115,9 +118,6 @@ Public NotInheritable Class MainForm3
         ' Users cannot edit cells; only code changes values.
         ResultGrid.EditMode = DataGridViewEditMode.EditProgrammatically
         ResultGrid.Columns("时间").DefaultCellStyle.Format = "yyyy年 M月 d日"
-        ResultGrid.Columns("第二时间").DefaultCellStyle.Format = "yyyy年 M月 d日"
-        ResultGrid.Columns("进货时间").DefaultCellStyle.Format = "yyyy年 M月 d日"
-        ResultGrid.Columns("盈利时间").DefaultCellStyle.Format = "yyyy年 M月 d日"
         For Each c As DataGridViewColumn In ResultGrid.Columns
             ' This keeps rows in the query's 品名, 时间 order.
             c.SortMode = DataGridViewColumnSortMode.NotSortable
@@ -149,12 +149,15 @@ Public NotInheritable Class MainForm3
             schema = My.Forms.fm.txt1.Text.Trim
 
             Dim sqPcon, sqTcon, attachStr As String
-            sqPcon = "data source=" & "DB\" & dbName & ".db"
+            sqPcon = "data source=" & "DB/" & dbName & ".db"
             sqTcon = sqPcon & ";Password=" & dbName & "YOUR_DB_PASSWORD_SUFFIX"
-            attachStr = "attach '" & sqTcon & "' as " & schema
+            attachStr = "attach '" & "DB/" & dbName & ".db" & "' as " & schema
 
+            Dim connection As New SQLite.SQLiteConnection(sqTcon)
+            connection.Open()
+            Call New SQLite.SQLiteCommand(attachStr, connection).ExecuteNonQuery()
             Dim searchAdapter As SQLite.SQLiteDataAdapter
-            searchAdapter = New SQLite.SQLiteDataAdapter("select * from 主表 WHERE  编号<=@Date and 帐号ID=@ID order by 帐号ID", attachStr)
+            searchAdapter = New SQLite.SQLiteDataAdapter("select * from 主表 WHERE  编号<=@Date and 帐号ID=@ID order by 帐号ID", connection)
             searchAdapter.SelectCommand.Parameters.AddWithValue("@Date", lastDay.ToString("MM/dd/yyyy"))
             searchAdapter.SelectCommand.Parameters.AddWithValue("@ID", id)
             Dim command = New SQLite.SQLiteCommandBuilder(searchAdapter)
@@ -178,6 +181,6 @@ Public NotInheritable Class MainForm3
             adapter.Dispose()
         End If
         ' Closing this form brings the menu form back.
-        My.Forms.MenuForm.Show()
+        My.Forms.MainForm.Show()
     End Sub
 End Class

@@ -41,8 +41,8 @@ Public Class ReportForm
     Sub ExportToExcel()
         Try
             Dim y As String = My.Forms.StartForm.ComboBox2.SelectedItem.ToString
-            Dim PATH As String = work_dir.Path + y + "\"
-            Dim newFile As New FileInfo(PATH + "\财务大事记" + TitleLabel.Text + Now.ToString("MMdd") + ".xlsx")
+            Dim PATH As String = work_dir.Path + y + "/"
+            Dim newFile As New FileInfo(PATH + "/财务大事记" + TitleLabel.Text + Now.ToString("MMdd") + ".xlsx")
             If Not Directory.Exists(PATH) Then
                 MsgBox("路径不存在" + PATH)
                 Exit Sub
@@ -86,6 +86,6 @@ Public Class ReportForm
     End Sub
 
     Private Sub ReportForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        My.Forms.窗体主菜单.Show()
+        My.Forms.MainForm.Show()
     End Sub
 End Class

@@ -46,10 +46,10 @@ Public Class UploadForm
         Try
             Dim selected_Item As String = 总账簿.学期选择框.SelectedItem.ToString()
             Dim searchTerm As String = 总账簿.查询文本框.Text.Trim()
-            Dim tableName As String = "D:\talsaren\" & selected_Item & "-表头"
+            Dim tableName As String = "D:/talsaren/" & selected_Item & "-表头"
             Dim detailName As String = tableName & "-" & selected_Item & "-明细表"
-            Dim selectQuery As String = "SELECT * FROM " & detailName & " WHERE [名称] LIKE '%" & searchTerm
-            adapter_selected = New SQLiteDataAdapter("", selectQuery)
+            Dim selectQuery As String = "SELECT * FROM " & detailName & " WHERE [名称] LIKE '%" & searchTerm & "%'"
+            adapter_selected = New SQLiteDataAdapter(selectQuery, "")
             Dim commandBuilder0 As New SQLiteCommandBuilder(adapter_selected)
             Dim dt As New DataTable()
             adapter_selected.Fill(dt)
@@ -62,7 +62,7 @@ Public Class UploadForm
         Try
             Dim selected_Item As String = 总账簿.学期选择框.SelectedItem.ToString()
             Dim entity As String
-            entity = "D:\talsaren\" + selected_Item + "\"
+            entity = "D:/talsaren/" + selected_Item + "/"
             Dim file As New FileInfo(entity + "文件上传——" + TitleLabel.Text + "-明细表.xlsx")
             If Not Directory.Exists(entity) Then
                 MsgBox("指定的文件夹路径不存在: " & entity)
@@ -147,6 +147,6 @@ Public Class UploadForm
         If adapter_selected IsNot Nothing Then
             adapter_selected.Dispose()
         End If
-        Execution.Show()
+        MainForm.Show()
     End Sub
 End Class

@@ -1,0 +1,409 @@
+' Selector windows: each holds the choices that its screen reads, and one button that shows the screen.
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class 总账簿
+    Inherits System.Windows.Forms.Form
+
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.SelectorPanel = New System.Windows.Forms.FlowLayoutPanel()
+        Me.学期选择框Label = New System.Windows.Forms.Label()
+        Me.学期选择框 = New System.Windows.Forms.ComboBox()
+        Me.查询文本框Label = New System.Windows.Forms.Label()
+        Me.查询文本框 = New System.Windows.Forms.TextBox()
+        Me.ShowButton = New System.Windows.Forms.Button()
+        Me.SelectorPanel.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'SelectorPanel
+        '
+        Me.SelectorPanel.Controls.Add(Me.学期选择框Label)
+        Me.SelectorPanel.Controls.Add(Me.学期选择框)
+        Me.SelectorPanel.Controls.Add(Me.查询文本框Label)
+        Me.SelectorPanel.Controls.Add(Me.查询文本框)
+        Me.SelectorPanel.Controls.Add(Me.ShowButton)
+        Me.SelectorPanel.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.SelectorPanel.FlowDirection = System.Windows.Forms.FlowDirection.TopDown
+        Me.SelectorPanel.Name = "SelectorPanel"
+        '
+        '学期选择框
+        '
+        Me.学期选择框Label.AutoSize = True
+        Me.学期选择框Label.Text = "学期"
+        Me.学期选择框.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.学期选择框.Name = "学期选择框"
+        Me.学期选择框.Size = New System.Drawing.Size(260, 21)
+        '
+        '查询文本框
+        '
+        Me.查询文本框Label.AutoSize = True
+        Me.查询文本框Label.Text = "查询"
+        Me.查询文本框.Name = "查询文本框"
+        Me.查询文本框.Size = New System.Drawing.Size(260, 21)
+        '
+        'ShowButton
+        '
+        Me.ShowButton.AutoSize = True
+        Me.ShowButton.Name = "ShowButton"
+        Me.ShowButton.Text = "上传"
+        '
+        '总账簿
+        '
+        Me.ClientSize = New System.Drawing.Size(300, 220)
+        Me.Controls.Add(Me.SelectorPanel)
+        Me.Name = "总账簿"
+        Me.Text = "总账簿"
+        Me.SelectorPanel.ResumeLayout(False)
+        Me.SelectorPanel.PerformLayout()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents SelectorPanel As System.Windows.Forms.FlowLayoutPanel
+    Friend WithEvents 学期选择框Label As System.Windows.Forms.Label
+    Friend WithEvents 学期选择框 As System.Windows.Forms.ComboBox
+    Friend WithEvents 查询文本框Label As System.Windows.Forms.Label
+    Friend WithEvents 查询文本框 As System.Windows.Forms.TextBox
+    Friend WithEvents ShowButton As System.Windows.Forms.Button
+End Class
+
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class fm
+    Inherits System.Windows.Forms.Form
+
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.SelectorPanel = New System.Windows.Forms.FlowLayoutPanel()
+        Me.CmbDBLabel = New System.Windows.Forms.Label()
+        Me.CmbDB = New System.Windows.Forms.ComboBox()
+        Me.txt1Label = New System.Windows.Forms.Label()
+        Me.txt1 = New System.Windows.Forms.TextBox()
+        Me.dtLabel = New System.Windows.Forms.Label()
+        Me.dt = New System.Windows.Forms.DateTimePicker()
+        Me.ShowButton = New System.Windows.Forms.Button()
+        Me.SelectorPanel.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'SelectorPanel
+        '
+        Me.SelectorPanel.Controls.Add(Me.CmbDBLabel)
+        Me.SelectorPanel.Controls.Add(Me.CmbDB)
+        Me.SelectorPanel.Controls.Add(Me.txt1Label)
+        Me.SelectorPanel.Controls.Add(Me.txt1)
+        Me.SelectorPanel.Controls.Add(Me.dtLabel)
+        Me.SelectorPanel.Controls.Add(Me.dt)
+        Me.SelectorPanel.Controls.Add(Me.ShowButton)
+        Me.SelectorPanel.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.SelectorPanel.FlowDirection = System.Windows.Forms.FlowDirection.TopDown
+        Me.SelectorPanel.Name = "SelectorPanel"
+        '
+        'CmbDB
+        '
+        Me.CmbDBLabel.AutoSize = True
+        Me.CmbDBLabel.Text = "数据库"
+        Me.CmbDB.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.CmbDB.Name = "CmbDB"
+        Me.CmbDB.Size = New System.Drawing.Size(260, 21)
+        '
+        'txt1
+        '
+        Me.txt1Label.AutoSize = True
+        Me.txt1Label.Text = "附加库名"
+        Me.txt1.Name = "txt1"
+        Me.txt1.Size = New System.Drawing.Size(260, 21)
+        '
+        'dt
+        '
+        Me.dtLabel.AutoSize = True
+        Me.dtLabel.Text = "截止月份"
+        Me.dt.Name = "dt"
+        Me.dt.Size = New System.Drawing.Size(260, 21)
+        '
+        'ShowButton
+        '
+        Me.ShowButton.AutoSize = True
+        Me.ShowButton.Name = "ShowButton"
+        Me.ShowButton.Text = "周周资金历史结果"
+        '
+        'fm
+        '
+        Me.ClientSize = New System.Drawing.Size(300, 220)
+        Me.Controls.Add(Me.SelectorPanel)
+        Me.Name = "fm"
+        Me.Text = "周周资金"
+        Me.SelectorPanel.ResumeLayout(False)
+        Me.SelectorPanel.PerformLayout()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents SelectorPanel As System.Windows.Forms.FlowLayoutPanel
+    Friend WithEvents CmbDBLabel As System.Windows.Forms.Label
+    Friend WithEvents CmbDB As System.Windows.Forms.ComboBox
+    Friend WithEvents txt1Label As System.Windows.Forms.Label
+    Friend WithEvents txt1 As System.Windows.Forms.TextBox
+    Friend WithEvents dtLabel As System.Windows.Forms.Label
+    Friend WithEvents dt As System.Windows.Forms.DateTimePicker
+    Friend WithEvents ShowButton As System.Windows.Forms.Button
+End Class
+
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class 主窗
+    Inherits System.Windows.Forms.Form
+
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.SelectorPanel = New System.Windows.Forms.FlowLayoutPanel()
+        Me.db_其它账本_查询Label = New System.Windows.Forms.Label()
+        Me.db_其它账本_查询 = New System.Windows.Forms.ComboBox()
+        Me.db_其它账本_日期Label = New System.Windows.Forms.Label()
+        Me.db_其它账本_日期 = New System.Windows.Forms.TextBox()
+        Me.库存_进销存账本_查看hhhhh = New System.Windows.Forms.Button()
+        Me.SelectorPanel.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'SelectorPanel
+        '
+        Me.SelectorPanel.Controls.Add(Me.db_其它账本_查询Label)
+        Me.SelectorPanel.Controls.Add(Me.db_其它账本_查询)
+        Me.SelectorPanel.Controls.Add(Me.db_其它账本_日期Label)
+        Me.SelectorPanel.Controls.Add(Me.db_其它账本_日期)
+        Me.SelectorPanel.Controls.Add(Me.库存_进销存账本_查看hhhhh)
+        Me.SelectorPanel.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.SelectorPanel.FlowDirection = System.Windows.Forms.FlowDirection.TopDown
+        Me.SelectorPanel.Name = "SelectorPanel"
+        '
+        'db_其它账本_查询
+        '
+        Me.db_其它账本_查询Label.AutoSize = True
+        Me.db_其它账本_查询Label.Text = "账本"
+        Me.db_其它账本_查询.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.db_其它账本_查询.Name = "db_其它账本_查询"
+        Me.db_其它账本_查询.Size = New System.Drawing.Size(260, 21)
+        '
+        'db_其它账本_日期
+        '
+        Me.db_其它账本_日期Label.AutoSize = True
+        Me.db_其它账本_日期Label.Text = "日期"
+        Me.db_其它账本_日期.Name = "db_其它账本_日期"
+        Me.db_其它账本_日期.Size = New System.Drawing.Size(260, 21)
+        '
+        '库存_进销存账本_查看hhhhh
+        '
+        Me.库存_进销存账本_查看hhhhh.AutoSize = True
+        Me.库存_进销存账本_查看hhhhh.Name = "库存_进销存账本_查看hhhhh"
+        Me.库存_进销存账本_查看hhhhh.Text = "查看报表"
+        '
+        '主窗
+        '
+        Me.ClientSize = New System.Drawing.Size(300, 220)
+        Me.Controls.Add(Me.SelectorPanel)
+        Me.Name = "主窗"
+        Me.Text = "其它账本"
+        Me.SelectorPanel.ResumeLayout(False)
+        Me.SelectorPanel.PerformLayout()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents SelectorPanel As System.Windows.Forms.FlowLayoutPanel
+    Friend WithEvents db_其它账本_查询Label As System.Windows.Forms.Label
+    Friend WithEvents db_其它账本_查询 As System.Windows.Forms.ComboBox
+    Friend WithEvents db_其它账本_日期Label As System.Windows.Forms.Label
+    Friend WithEvents db_其它账本_日期 As System.Windows.Forms.TextBox
+    Friend WithEvents 库存_进销存账本_查看hhhhh As System.Windows.Forms.Button
+End Class
+
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class 客户详细信息
+    Inherits System.Windows.Forms.Form
+
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.SelectorPanel = New System.Windows.Forms.FlowLayoutPanel()
+        Me.ComboBox1Label = New System.Windows.Forms.Label()
+        Me.ComboBox1 = New System.Windows.Forms.ComboBox()
+        Me.TextBox1Label = New System.Windows.Forms.Label()
+        Me.TextBox1 = New System.Windows.Forms.TextBox()
+        Me.ShowButton = New System.Windows.Forms.Button()
+        Me.SelectorPanel.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'SelectorPanel
+        '
+        Me.SelectorPanel.Controls.Add(Me.ComboBox1Label)
+        Me.SelectorPanel.Controls.Add(Me.ComboBox1)
+        Me.SelectorPanel.Controls.Add(Me.TextBox1Label)
+        Me.SelectorPanel.Controls.Add(Me.TextBox1)
+        Me.SelectorPanel.Controls.Add(Me.ShowButton)
+        Me.SelectorPanel.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.SelectorPanel.FlowDirection = System.Windows.Forms.FlowDirection.TopDown
+        Me.SelectorPanel.Name = "SelectorPanel"
+        '
+        'ComboBox1
+        '
+        Me.ComboBox1Label.AutoSize = True
+        Me.ComboBox1Label.Text = "货物数据"
+        Me.ComboBox1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ComboBox1.Name = "ComboBox1"
+        Me.ComboBox1.Size = New System.Drawing.Size(260, 21)
+        '
+        'TextBox1
+        '
+        Me.TextBox1Label.AutoSize = True
+        Me.TextBox1Label.Text = "密码"
+        Me.TextBox1.Name = "TextBox1"
+        Me.TextBox1.Size = New System.Drawing.Size(260, 21)
+        '
+        'ShowButton
+        '
+        Me.ShowButton.AutoSize = True
+        Me.ShowButton.Name = "ShowButton"
+        Me.ShowButton.Text = "信息报表"
+        '
+        '客户详细信息
+        '
+        Me.ClientSize = New System.Drawing.Size(300, 220)
+        Me.Controls.Add(Me.SelectorPanel)
+        Me.Name = "客户详细信息"
+        Me.Text = "客户详细信息"
+        Me.SelectorPanel.ResumeLayout(False)
+        Me.SelectorPanel.PerformLayout()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents SelectorPanel As System.Windows.Forms.FlowLayoutPanel
+    Friend WithEvents ComboBox1Label As System.Windows.Forms.Label
+    Friend WithEvents ComboBox1 As System.Windows.Forms.ComboBox
+    Friend WithEvents TextBox1Label As System.Windows.Forms.Label
+    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents ShowButton As System.Windows.Forms.Button
+End Class
+
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class StartForm
+    Inherits System.Windows.Forms.Form
+
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.SelectorPanel = New System.Windows.Forms.FlowLayoutPanel()
+        Me.ComboBox2Label = New System.Windows.Forms.Label()
+        Me.ComboBox2 = New System.Windows.Forms.ComboBox()
+        Me.TextBox1Label = New System.Windows.Forms.Label()
+        Me.TextBox1 = New System.Windows.Forms.TextBox()
+        Me.ShowButton = New System.Windows.Forms.Button()
+        Me.SelectorPanel.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'SelectorPanel
+        '
+        Me.SelectorPanel.Controls.Add(Me.ComboBox2Label)
+        Me.SelectorPanel.Controls.Add(Me.ComboBox2)
+        Me.SelectorPanel.Controls.Add(Me.TextBox1Label)
+        Me.SelectorPanel.Controls.Add(Me.TextBox1)
+        Me.SelectorPanel.Controls.Add(Me.ShowButton)
+        Me.SelectorPanel.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.SelectorPanel.FlowDirection = System.Windows.Forms.FlowDirection.TopDown
+        Me.SelectorPanel.Name = "SelectorPanel"
+        '
+        'ComboBox2
+        '
+        Me.ComboBox2Label.AutoSize = True
+        Me.ComboBox2Label.Text = "年度"
+        Me.ComboBox2.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ComboBox2.Name = "ComboBox2"
+        Me.ComboBox2.Size = New System.Drawing.Size(260, 21)
+        '
+        'TextBox1
+        '
+        Me.TextBox1Label.AutoSize = True
+        Me.TextBox1Label.Text = "条件"
+        Me.TextBox1.Name = "TextBox1"
+        Me.TextBox1.Size = New System.Drawing.Size(260, 21)
+        '
+        'ShowButton
+        '
+        Me.ShowButton.AutoSize = True
+        Me.ShowButton.Name = "ShowButton"
+        Me.ShowButton.Text = "财务大事记"
+        '
+        'StartForm
+        '
+        Me.ClientSize = New System.Drawing.Size(300, 220)
+        Me.Controls.Add(Me.SelectorPanel)
+        Me.Name = "StartForm"
+        Me.Text = "财务大事记"
+        Me.SelectorPanel.ResumeLayout(False)
+        Me.SelectorPanel.PerformLayout()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents SelectorPanel As System.Windows.Forms.FlowLayoutPanel
+    Friend WithEvents ComboBox2Label As System.Windows.Forms.Label
+    Friend WithEvents ComboBox2 As System.Windows.Forms.ComboBox
+    Friend WithEvents TextBox1Label As System.Windows.Forms.Label
+    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents ShowButton As System.Windows.Forms.Button
+End Class
+
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class CustomerIn_Out_Form
+    Inherits System.Windows.Forms.Form
+
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.SelectorPanel = New System.Windows.Forms.FlowLayoutPanel()
+        Me.ComboBox1Label = New System.Windows.Forms.Label()
+        Me.ComboBox1 = New System.Windows.Forms.ComboBox()
+        Me.TextBox1Label = New System.Windows.Forms.Label()
+        Me.TextBox1 = New System.Windows.Forms.TextBox()
+        Me.ShowButton = New System.Windows.Forms.Button()
+        Me.SelectorPanel.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'SelectorPanel
+        '
+        Me.SelectorPanel.Controls.Add(Me.ComboBox1Label)
+        Me.SelectorPanel.Controls.Add(Me.ComboBox1)
+        Me.SelectorPanel.Controls.Add(Me.TextBox1Label)
+        Me.SelectorPanel.Controls.Add(Me.TextBox1)
+        Me.SelectorPanel.Controls.Add(Me.ShowButton)
+        Me.SelectorPanel.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.SelectorPanel.FlowDirection = System.Windows.Forms.FlowDirection.TopDown
+        Me.SelectorPanel.Name = "SelectorPanel"
+        '
+        'ComboBox1
+        '
+        Me.ComboBox1Label.AutoSize = True
+        Me.ComboBox1Label.Text = "客户数据"
+        Me.ComboBox1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ComboBox1.Name = "ComboBox1"
+        Me.ComboBox1.Size = New System.Drawing.Size(260, 21)
+        '
+        'TextBox1
+        '
+        Me.TextBox1Label.AutoSize = True
+        Me.TextBox1Label.Text = "客户"
+        Me.TextBox1.Name = "TextBox1"
+        Me.TextBox1.Size = New System.Drawing.Size(260, 21)
+        '
+        'ShowButton
+        '
+        Me.ShowButton.AutoSize = True
+        Me.ShowButton.Name = "ShowButton"
+        Me.ShowButton.Text = "客户存取款信息"
+        '
+        'CustomerIn_Out_Form
+        '
+        Me.ClientSize = New System.Drawing.Size(300, 220)
+        Me.Controls.Add(Me.SelectorPanel)
+        Me.Name = "CustomerIn_Out_Form"
+        Me.Text = "客户存取款"
+        Me.SelectorPanel.ResumeLayout(False)
+        Me.SelectorPanel.PerformLayout()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents SelectorPanel As System.Windows.Forms.FlowLayoutPanel
+    Friend WithEvents ComboBox1Label As System.Windows.Forms.Label
+    Friend WithEvents ComboBox1 As System.Windows.Forms.ComboBox
+    Friend WithEvents TextBox1Label As System.Windows.Forms.Label
+    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents ShowButton As System.Windows.Forms.Button
+End Class
