@@ -24,7 +24,7 @@ Public Class HubTests
         Dim tables = "SELECT group_concat(name) FROM (SELECT name FROM sqlite_master WHERE type='table' ORDER BY name)"
         Ui.Run(Sub()
                    ShowHub()
-                   App.MainForm.MainForm2Button.PerformClick()
+                   Ui.Click(App.MainForm.MainForm2Button)
                    Assert.True(App.MainForm2.Visible)
                    Assert.True(App.MainForm.Visible)
                End Sub)

@@ -46,7 +46,7 @@ Public Class SummaryTests
             Ui.Shown.Clear()
             Ui.Run(Sub()
                        SelectMay()
-                       App.MainForm.SummaryButton.PerformClick()
+                       Ui.Click(App.MainForm.SummaryButton)
                    End Sub)
             Ui.Run(Sub()
                        Dim grid = App.SummaryForm.SummaryGridView
@@ -90,14 +90,14 @@ Public Class SummaryTests
                "INSERT INTO 本年借贷方累计 (年, 科目编号, 期末结余) VALUES ('20240531', '9999', 1), ('20240430', '1001', 42)")
         Ui.Run(Sub()
                    SelectMay()
-                   App.MainForm.RebuildButton.PerformClick()
+                   Ui.Click(App.MainForm.RebuildButton)
                End Sub)
         Assert.Equal(2L, Ui.Scalar(Balances, "SELECT COUNT(*) FROM 本年借贷方累计 WHERE 年 = '20240531'"))
         Assert.Equal({1000.0, 0.0, 200.0, 50.0, 270.0, 50.0},
                      {"期初结余", "期末结余", "本月借方", "本月贷方", "本年借方", "本年贷方"}.Select(Function(c) Row("1001", c)))
         Assert.Equal({0.0, 500.0, 0.0, 300.0, 0.0, 300.0},
                      {"期初结余", "期末结余", "本月借方", "本月贷方", "本年借方", "本年贷方"}.Select(Function(c) Row("2001", c)))
-        Ui.Run(Sub() App.MainForm.ClearColumnButton.PerformClick())
+        Ui.Run(Sub() Ui.Click(App.MainForm.ClearColumnButton))
         Assert.Equal(0L, Ui.Scalar(Balances, "SELECT COUNT(期末结余) FROM 本年借贷方累计 WHERE 年 = '20240531'"))
         Assert.Equal(42.0, Ui.Scalar(Balances, "SELECT 期末结余 FROM 本年借贷方累计 WHERE 年 = '20240430'"))
         Assert.Equal(1000.0, Row("1001", "期初结余"))

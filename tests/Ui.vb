@@ -72,6 +72,18 @@ Public NotInheritable Class Ui
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Clicks a button as the user does. PerformClick would skip a window that has not taken focus
+    ''' yet under Xvfb, so the button's own OnClick is raised.
+    ''' </summary>
+    Public Shared Sub Click(button As Button)
+        Try
+            GetType(Button).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(button, {EventArgs.Empty})
+        Catch ex As TargetInvocationException
+            Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(ex.InnerException).Throw()
+        End Try
+    End Sub
+
     Public Shared Function Scalar(database As String, query As String) As Object
         Using connection As New SQLiteConnection("Data Source=" & Path.Combine(Folder, database))
             connection.Open()
