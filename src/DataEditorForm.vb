@@ -58,10 +58,10 @@ Public Class DataEditorForm
     Public Sub ExportToExcel()
         Try
             Dim sProjectName As String = WorkBench.cbProject.SelectedItem.ToString
-            Dim sDBPath As String = ".\" & sProjectName & "\DB"
+            Dim sDBPath As String = "./" & sProjectName & "/DB"
             ' The workbook is named after the title label and sits in the project's DB folder. Any
             ' file already there under that name is deleted below.
-            Dim sExcelPath As FileInfo = New FileInfo(sDBPath & "\" & TitleLabel.Text & ".xlsx")
+            Dim sExcelPath As FileInfo = New FileInfo(sDBPath & "/" & TitleLabel.Text & ".xlsx")
             If Not Directory.Exists(sDBPath) Then
                 MsgBox("数据库路径不存在: " & sDBPath)
                 Exit Sub
@@ -112,7 +112,7 @@ Public Class DataEditorForm
             Dim sProject As String = WorkBench.cbProject.SelectedItem.ToString
             Dim sPara As String = WorkBench.tbPara.Text.Trim
             ' Paths are relative to the current directory. Project P opens .\P\DB\FactParam_P.db.
-            Dim sDBName = ".\" & sProject & "\DB\"
+            Dim sDBName = "./" & sProject & "/DB/"
 
             '因子参数库
             Dim sTable As String = sDBName & "FactParam_" & sProject & ".db"
@@ -144,7 +144,7 @@ Public Class DataEditorForm
         Try
             Dim sProject As String = WorkBench.cbProject.SelectedItem.ToString
             Dim sPara As String = WorkBench.tbPara.Text.Trim
-            Dim sDBPath As String = ".\" & sProject & "\DB\"
+            Dim sDBPath As String = "./" & sProject & "/DB/"
 
             '因子参数库
             Dim sTable As String = sDBPath & "FactParam_" & sProject & ".db"
@@ -252,7 +252,6 @@ Public Class DataEditorForm
             End If
 
             adapter.Update(ResultGrid.DataSource)
-            ResetDatabaseTable()
             Dim dt2 As New DataTable
             adapter.Fill(dt2)
             ResultGrid.DataSource = dt2
@@ -310,7 +309,7 @@ Public Class DataEditorForm
         Try
             Dim sProject As String = WorkBench.cbProject.SelectedItem.ToString
             Dim sPara As String = WorkBench.tbPara.Text.Trim
-            Dim sDBPath As String = ".\" & sProject & "\DB\"
+            Dim sDBPath As String = "./" & sProject & "/DB/"
 
             '因子参数库
             Dim sTable As String = sDBPath & "FactParam_" & sProject & ".db"
@@ -367,7 +366,7 @@ Public Class DataEditorForm
         If adapter IsNot Nothing Then
             adapter.Dispose()
         End If
-        Gy.Show()
+        MainForm.Show()
     End Sub
 
 End Class

@@ -32,6 +32,26 @@ Friend Module FormHelper
         ConfigureFormSize(f)
     End Sub
 
+    Friend Sub FormatForm(f As Form)
+        ConfigureFormSize(f)
+    End Sub
+
+    Friend Sub Form_Shape_Organizaer(f As Form)
+        ConfigureFormSize(f)
+    End Sub
+
+    Friend Sub ApplyFormStyle(f As Form)
+        ConfigureFormSize(f)
+    End Sub
+
+    Friend Sub SetForm(f As Form)
+        ConfigureFormSize(f)
+    End Sub
+
+    Friend Sub SetUI(f As Form)
+        ConfigureFormSize(f)
+    End Sub
+
 End Module
 
 ''' <summary>
@@ -46,6 +66,9 @@ Friend NotInheritable Class work_dir
 End Class
 
 Friend Module FormPlacement
+    ''' <summary>The folder of the branches' member databases (注册会员), relative to the working directory.</summary>
+    Friend Const Branch_Database_Path As String = "Branch"
+
     ''' <summary>
     ''' 设置窗体位置无标题: places the window over the working area of its screen, without a title bar.
     ''' </summary>

@@ -32,6 +32,11 @@ Partial Class MainForm
         Me.txtYourName = New System.Windows.Forms.TextBox()
         Me.ButtonPanel = New System.Windows.Forms.FlowLayoutPanel()
         Me.MainForm2Button = New System.Windows.Forms.Button()
+        Me.LoginSelectorButton = New System.Windows.Forms.Button()
+        Me.MembersSelectorButton = New System.Windows.Forms.Button()
+        Me.QuerySelectorButton = New System.Windows.Forms.Button()
+        Me.FactorSelectorButton = New System.Windows.Forms.Button()
+        Me.UserManagementButton = New System.Windows.Forms.Button()
         Me.UploadSelectorButton = New System.Windows.Forms.Button()
         Me.FundsSelectorButton = New System.Windows.Forms.Button()
         Me.LedgerSelectorButton = New System.Windows.Forms.Button()
@@ -136,6 +141,11 @@ Partial Class MainForm
         Me.ButtonPanel.Controls.Add(Me.GoodsSelectorButton)
         Me.ButtonPanel.Controls.Add(Me.EventsSelectorButton)
         Me.ButtonPanel.Controls.Add(Me.DepositSelectorButton)
+        Me.ButtonPanel.Controls.Add(Me.LoginSelectorButton)
+        Me.ButtonPanel.Controls.Add(Me.MembersSelectorButton)
+        Me.ButtonPanel.Controls.Add(Me.QuerySelectorButton)
+        Me.ButtonPanel.Controls.Add(Me.FactorSelectorButton)
+        Me.ButtonPanel.Controls.Add(Me.UserManagementButton)
         Me.ButtonPanel.Dock = System.Windows.Forms.DockStyle.Fill
         Me.ButtonPanel.Name = "ButtonPanel"
         '
@@ -144,6 +154,36 @@ Partial Class MainForm
         Me.MainForm2Button.AutoSize = True
         Me.MainForm2Button.Name = "MainForm2Button"
         Me.MainForm2Button.Text = "主界面"
+        '
+        'LoginSelectorButton
+        '
+        Me.LoginSelectorButton.AutoSize = True
+        Me.LoginSelectorButton.Name = "LoginSelectorButton"
+        Me.LoginSelectorButton.Text = "创立账务系统"
+        '
+        'MembersSelectorButton
+        '
+        Me.MembersSelectorButton.AutoSize = True
+        Me.MembersSelectorButton.Name = "MembersSelectorButton"
+        Me.MembersSelectorButton.Text = "注册会员"
+        '
+        'QuerySelectorButton
+        '
+        Me.QuerySelectorButton.AutoSize = True
+        Me.QuerySelectorButton.Name = "QuerySelectorButton"
+        Me.QuerySelectorButton.Text = "查询信息"
+        '
+        'FactorSelectorButton
+        '
+        Me.FactorSelectorButton.AutoSize = True
+        Me.FactorSelectorButton.Name = "FactorSelectorButton"
+        Me.FactorSelectorButton.Text = "因子参数"
+        '
+        'UserManagementButton
+        '
+        Me.UserManagementButton.AutoSize = True
+        Me.UserManagementButton.Name = "UserManagementButton"
+        Me.UserManagementButton.Text = "删除用户"
         '
         'UploadSelectorButton
         '
@@ -228,6 +268,11 @@ Partial Class MainForm
     Friend WithEvents txtYourName As System.Windows.Forms.TextBox
     Friend WithEvents ButtonPanel As System.Windows.Forms.FlowLayoutPanel
     Friend WithEvents MainForm2Button As System.Windows.Forms.Button
+    Friend WithEvents LoginSelectorButton As System.Windows.Forms.Button
+    Friend WithEvents MembersSelectorButton As System.Windows.Forms.Button
+    Friend WithEvents QuerySelectorButton As System.Windows.Forms.Button
+    Friend WithEvents FactorSelectorButton As System.Windows.Forms.Button
+    Friend WithEvents UserManagementButton As System.Windows.Forms.Button
     Friend WithEvents UploadSelectorButton As System.Windows.Forms.Button
     Friend WithEvents FundsSelectorButton As System.Windows.Forms.Button
     Friend WithEvents LedgerSelectorButton As System.Windows.Forms.Button

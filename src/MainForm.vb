@@ -57,4 +57,24 @@ Public Class MainForm
         CustomerIn_Out_Form.Show()
     End Sub
 
+    Private Sub LoginSelectorButton_Click(sender As Object, e As EventArgs) Handles LoginSelectorButton.Click
+        LoginForm.Show()
+    End Sub
+
+    Private Sub MembersSelectorButton_Click(sender As Object, e As EventArgs) Handles MembersSelectorButton.Click
+        Form1.Show()
+    End Sub
+
+    Private Sub QuerySelectorButton_Click(sender As Object, e As EventArgs) Handles QuerySelectorButton.Click
+        SelectForm.Show()
+    End Sub
+
+    Private Sub FactorSelectorButton_Click(sender As Object, e As EventArgs) Handles FactorSelectorButton.Click
+        WorkBench.Show()
+    End Sub
+
+    Private Sub UserManagementButton_Click(sender As Object, e As EventArgs) Handles UserManagementButton.Click
+        UserManagementForm.Show()
+    End Sub
+
 End Class

@@ -25,8 +25,8 @@ Public Class MonthlyReportForm
             ' and the database file.
             Dim queryCol As String = My.Forms.LoginForm.ComboBox1.SelectedItem.ToString
             Dim queryStr As String = My.Forms.LoginForm.TextBox1.Text.Trim
-            Dim dataDir As String = ".\" + queryCol + "\Database"
-            Dim dataSource As String = dataDir + "\" + queryCol + ".s3db"
+            Dim dataDir As String = "./" + queryCol + "/Database"
+            Dim dataSource As String = dataDir + "/" + queryCol + ".s3db"
             Dim connStr As String = "Data Source=" + dataSource + ";Initial Catalog=" + queryStr
             Dim sel As Date = My.Forms.LoginForm.DateTimePicker1.Value
             Dim year As Integer = sel.Year
@@ -54,8 +54,8 @@ Public Class MonthlyReportForm
             Dim endDate As Date = DateTimePicker2.Value
             Dim spcDir As String
             Dim queryCol As String = My.Forms.LoginForm.ComboBox1.SelectedItem.ToString
-            spcDir = ".\" + queryCol + "\Spc"
-            Dim xlsFile As New FileInfo(spcDir + "\" + lblTitle.Text + dateStart.ToString("yyyy-MM-dd") + "至" + endDate.ToString("yyyy-MM-dd") + ".xlsx")
+            spcDir = "./" + queryCol + "/Spc"
+            Dim xlsFile As New FileInfo(spcDir + "/" + lblTitle.Text + dateStart.ToString("yyyy-MM-dd") + "至" + endDate.ToString("yyyy-MM-dd") + ".xlsx")
             ' The folder is never created here; export stops if it is missing.
             If Not Directory.Exists(spcDir) Then
                 MsgBox("没有找到目录:" + spcDir)
@@ -127,8 +127,8 @@ Public Class MonthlyReportForm
             End If
             Dim queryCol As String = My.Forms.LoginForm.ComboBox1.SelectedItem.ToString
             Dim queryStr As String = My.Forms.LoginForm.TextBox1.Text.Trim
-            Dim dataDir As String = ".\" + queryCol + "\Database"
-            Dim dataSource As String = dataDir + "\" + queryCol + ".s3db"
+            Dim dataDir As String = "./" + queryCol + "/Database"
+            Dim dataSource As String = dataDir + "/" + queryCol + ".s3db"
             Dim connStr As String = "Data Source=" + dataSource + ";Initial Catalog=" + queryStr
             ' Code is compared as text, so this range works only because both bounds use the
             ' fixed-width yyyy-MM-dd form, in which text order equals date order.

@@ -50,8 +50,8 @@ Public NotInheritable Class MonthlyReportForm2
             Dim day As Date = New Date(year, month, Date.DaysInMonth(year, month))
 
             Dim date0 As String = Form1.ComboBox1.SelectedItem.ToString
-            tmpFilePath = Branch_Database_Path & "\" & date0 & "\"
-            tmpFilInfo = New System.IO.FileInfo(tmpFilePath & "\" & TitleLabel.Text & day.ToString("MM.dd") & "-注册会员.xlsx")
+            tmpFilePath = Branch_Database_Path & "/" & date0 & "/"
+            tmpFilInfo = New System.IO.FileInfo(tmpFilePath & "/" & TitleLabel.Text & day.ToString("MM.dd") & "-注册会员.xlsx")
 
             If Not System.IO.Directory.Exists(tmpFilePath) Then
                 MsgBox("目录不存在" & tmpFilePath)

@@ -169,7 +169,7 @@ Public Class MonthlyReportForm3
         If daa IsNot Nothing Then
             daa.Dispose()
         End If
-        My.Forms.MenuForm.Show()
+        My.Forms.MainForm.Show()
     End Sub
 
     Private Sub ResultsGrid_CellDoubleClick(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles ResultsGrid.CellDoubleClick

@@ -42,3 +42,15 @@ End Class
 Public Class FrmBackups
     Inherits Form
 End Class
+
+Public Class OperationForm
+    Inherits Form
+End Class
+
+Public Class EditForm
+    Inherits Form
+End Class
+
+Public Class deleteUserSuccess
+    Inherits Form
+End Class

@@ -407,3 +407,306 @@ Partial Class CustomerIn_Out_Form
     Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
     Friend WithEvents ShowButton As System.Windows.Forms.Button
 End Class
+
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class LoginForm
+    Inherits System.Windows.Forms.Form
+
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.SelectorPanel = New System.Windows.Forms.FlowLayoutPanel()
+        Me.ComboBox1Label = New System.Windows.Forms.Label()
+        Me.ComboBox1 = New System.Windows.Forms.ComboBox()
+        Me.TextBox1Label = New System.Windows.Forms.Label()
+        Me.TextBox1 = New System.Windows.Forms.TextBox()
+        Me.DateTimePicker1Label = New System.Windows.Forms.Label()
+        Me.DateTimePicker1 = New System.Windows.Forms.DateTimePicker()
+        Me.ShowButton = New System.Windows.Forms.Button()
+        Me.SelectorPanel.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'SelectorPanel
+        '
+        Me.SelectorPanel.Controls.Add(Me.ComboBox1Label)
+        Me.SelectorPanel.Controls.Add(Me.ComboBox1)
+        Me.SelectorPanel.Controls.Add(Me.TextBox1Label)
+        Me.SelectorPanel.Controls.Add(Me.TextBox1)
+        Me.SelectorPanel.Controls.Add(Me.DateTimePicker1Label)
+        Me.SelectorPanel.Controls.Add(Me.DateTimePicker1)
+        Me.SelectorPanel.Controls.Add(Me.ShowButton)
+        Me.SelectorPanel.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.SelectorPanel.FlowDirection = System.Windows.Forms.FlowDirection.TopDown
+        Me.SelectorPanel.Name = "SelectorPanel"
+        '
+        'ComboBox1
+        '
+        Me.ComboBox1Label.AutoSize = True
+        Me.ComboBox1Label.Text = "账本"
+        Me.ComboBox1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ComboBox1.Name = "ComboBox1"
+        Me.ComboBox1.Size = New System.Drawing.Size(260, 21)
+        '
+        'TextBox1
+        '
+        Me.TextBox1Label.AutoSize = True
+        Me.TextBox1Label.Text = "查询"
+        Me.TextBox1.Name = "TextBox1"
+        Me.TextBox1.Size = New System.Drawing.Size(260, 21)
+        '
+        'DateTimePicker1
+        '
+        Me.DateTimePicker1Label.AutoSize = True
+        Me.DateTimePicker1Label.Text = "月份"
+        Me.DateTimePicker1.Name = "DateTimePicker1"
+        Me.DateTimePicker1.Size = New System.Drawing.Size(260, 21)
+        '
+        'ShowButton
+        '
+        Me.ShowButton.AutoSize = True
+        Me.ShowButton.Name = "ShowButton"
+        Me.ShowButton.Text = "创立账务系统"
+        '
+        'LoginForm
+        '
+        Me.ClientSize = New System.Drawing.Size(300, 220)
+        Me.Controls.Add(Me.SelectorPanel)
+        Me.Name = "LoginForm"
+        Me.Text = "创立账务系统"
+        Me.SelectorPanel.ResumeLayout(False)
+        Me.SelectorPanel.PerformLayout()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents SelectorPanel As System.Windows.Forms.FlowLayoutPanel
+    Friend WithEvents ComboBox1Label As System.Windows.Forms.Label
+    Friend WithEvents ComboBox1 As System.Windows.Forms.ComboBox
+    Friend WithEvents TextBox1Label As System.Windows.Forms.Label
+    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents DateTimePicker1Label As System.Windows.Forms.Label
+    Friend WithEvents DateTimePicker1 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents ShowButton As System.Windows.Forms.Button
+End Class
+
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.SelectorPanel = New System.Windows.Forms.FlowLayoutPanel()
+        Me.ComboBox1Label = New System.Windows.Forms.Label()
+        Me.ComboBox1 = New System.Windows.Forms.ComboBox()
+        Me.TextBox6Label = New System.Windows.Forms.Label()
+        Me.TextBox6 = New System.Windows.Forms.TextBox()
+        Me.DateTimePicker1Label = New System.Windows.Forms.Label()
+        Me.DateTimePicker1 = New System.Windows.Forms.DateTimePicker()
+        Me.ShowButton = New System.Windows.Forms.Button()
+        Me.SelectorPanel.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'SelectorPanel
+        '
+        Me.SelectorPanel.Controls.Add(Me.ComboBox1Label)
+        Me.SelectorPanel.Controls.Add(Me.ComboBox1)
+        Me.SelectorPanel.Controls.Add(Me.TextBox6Label)
+        Me.SelectorPanel.Controls.Add(Me.TextBox6)
+        Me.SelectorPanel.Controls.Add(Me.DateTimePicker1Label)
+        Me.SelectorPanel.Controls.Add(Me.DateTimePicker1)
+        Me.SelectorPanel.Controls.Add(Me.ShowButton)
+        Me.SelectorPanel.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.SelectorPanel.FlowDirection = System.Windows.Forms.FlowDirection.TopDown
+        Me.SelectorPanel.Name = "SelectorPanel"
+        '
+        'ComboBox1
+        '
+        Me.ComboBox1Label.AutoSize = True
+        Me.ComboBox1Label.Text = "分店"
+        Me.ComboBox1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ComboBox1.Name = "ComboBox1"
+        Me.ComboBox1.Size = New System.Drawing.Size(260, 21)
+        '
+        'TextBox6
+        '
+        Me.TextBox6Label.AutoSize = True
+        Me.TextBox6Label.Text = "条件"
+        Me.TextBox6.Name = "TextBox6"
+        Me.TextBox6.Size = New System.Drawing.Size(260, 21)
+        '
+        'DateTimePicker1
+        '
+        Me.DateTimePicker1Label.AutoSize = True
+        Me.DateTimePicker1Label.Text = "月份"
+        Me.DateTimePicker1.Name = "DateTimePicker1"
+        Me.DateTimePicker1.Size = New System.Drawing.Size(260, 21)
+        '
+        'ShowButton
+        '
+        Me.ShowButton.AutoSize = True
+        Me.ShowButton.Name = "ShowButton"
+        Me.ShowButton.Text = "注册会员"
+        '
+        'Form1
+        '
+        Me.ClientSize = New System.Drawing.Size(300, 220)
+        Me.Controls.Add(Me.SelectorPanel)
+        Me.Name = "Form1"
+        Me.Text = "注册会员"
+        Me.SelectorPanel.ResumeLayout(False)
+        Me.SelectorPanel.PerformLayout()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents SelectorPanel As System.Windows.Forms.FlowLayoutPanel
+    Friend WithEvents ComboBox1Label As System.Windows.Forms.Label
+    Friend WithEvents ComboBox1 As System.Windows.Forms.ComboBox
+    Friend WithEvents TextBox6Label As System.Windows.Forms.Label
+    Friend WithEvents TextBox6 As System.Windows.Forms.TextBox
+    Friend WithEvents DateTimePicker1Label As System.Windows.Forms.Label
+    Friend WithEvents DateTimePicker1 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents ShowButton As System.Windows.Forms.Button
+End Class
+
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class SelectForm
+    Inherits System.Windows.Forms.Form
+
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.SelectorPanel = New System.Windows.Forms.FlowLayoutPanel()
+        Me.yearSelectLabel = New System.Windows.Forms.Label()
+        Me.yearSelect = New System.Windows.Forms.ComboBox()
+        Me.searchTextBoxLabel = New System.Windows.Forms.Label()
+        Me.searchTextBox = New System.Windows.Forms.TextBox()
+        Me.datePickerLabel = New System.Windows.Forms.Label()
+        Me.datePicker = New System.Windows.Forms.DateTimePicker()
+        Me.ShowButton = New System.Windows.Forms.Button()
+        Me.SelectorPanel.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'SelectorPanel
+        '
+        Me.SelectorPanel.Controls.Add(Me.yearSelectLabel)
+        Me.SelectorPanel.Controls.Add(Me.yearSelect)
+        Me.SelectorPanel.Controls.Add(Me.searchTextBoxLabel)
+        Me.SelectorPanel.Controls.Add(Me.searchTextBox)
+        Me.SelectorPanel.Controls.Add(Me.datePickerLabel)
+        Me.SelectorPanel.Controls.Add(Me.datePicker)
+        Me.SelectorPanel.Controls.Add(Me.ShowButton)
+        Me.SelectorPanel.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.SelectorPanel.FlowDirection = System.Windows.Forms.FlowDirection.TopDown
+        Me.SelectorPanel.Name = "SelectorPanel"
+        '
+        'yearSelect
+        '
+        Me.yearSelectLabel.AutoSize = True
+        Me.yearSelectLabel.Text = "年度"
+        Me.yearSelect.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.yearSelect.Name = "yearSelect"
+        Me.yearSelect.Size = New System.Drawing.Size(260, 21)
+        '
+        'searchTextBox
+        '
+        Me.searchTextBoxLabel.AutoSize = True
+        Me.searchTextBoxLabel.Text = "条件"
+        Me.searchTextBox.Name = "searchTextBox"
+        Me.searchTextBox.Size = New System.Drawing.Size(260, 21)
+        '
+        'datePicker
+        '
+        Me.datePickerLabel.AutoSize = True
+        Me.datePickerLabel.Text = "月份"
+        Me.datePicker.Name = "datePicker"
+        Me.datePicker.Size = New System.Drawing.Size(260, 21)
+        '
+        'ShowButton
+        '
+        Me.ShowButton.AutoSize = True
+        Me.ShowButton.Name = "ShowButton"
+        Me.ShowButton.Text = "查询信息"
+        '
+        'SelectForm
+        '
+        Me.ClientSize = New System.Drawing.Size(300, 220)
+        Me.Controls.Add(Me.SelectorPanel)
+        Me.Name = "SelectForm"
+        Me.Text = "查询信息"
+        Me.SelectorPanel.ResumeLayout(False)
+        Me.SelectorPanel.PerformLayout()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents SelectorPanel As System.Windows.Forms.FlowLayoutPanel
+    Friend WithEvents yearSelectLabel As System.Windows.Forms.Label
+    Friend WithEvents yearSelect As System.Windows.Forms.ComboBox
+    Friend WithEvents searchTextBoxLabel As System.Windows.Forms.Label
+    Friend WithEvents searchTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents datePickerLabel As System.Windows.Forms.Label
+    Friend WithEvents datePicker As System.Windows.Forms.DateTimePicker
+    Friend WithEvents ShowButton As System.Windows.Forms.Button
+End Class
+
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class WorkBench
+    Inherits System.Windows.Forms.Form
+
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.SelectorPanel = New System.Windows.Forms.FlowLayoutPanel()
+        Me.cbProjectLabel = New System.Windows.Forms.Label()
+        Me.cbProject = New System.Windows.Forms.ComboBox()
+        Me.tbParaLabel = New System.Windows.Forms.Label()
+        Me.tbPara = New System.Windows.Forms.TextBox()
+        Me.ShowButton = New System.Windows.Forms.Button()
+        Me.SelectorPanel.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'SelectorPanel
+        '
+        Me.SelectorPanel.Controls.Add(Me.cbProjectLabel)
+        Me.SelectorPanel.Controls.Add(Me.cbProject)
+        Me.SelectorPanel.Controls.Add(Me.tbParaLabel)
+        Me.SelectorPanel.Controls.Add(Me.tbPara)
+        Me.SelectorPanel.Controls.Add(Me.ShowButton)
+        Me.SelectorPanel.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.SelectorPanel.FlowDirection = System.Windows.Forms.FlowDirection.TopDown
+        Me.SelectorPanel.Name = "SelectorPanel"
+        '
+        'cbProject
+        '
+        Me.cbProjectLabel.AutoSize = True
+        Me.cbProjectLabel.Text = "项目"
+        Me.cbProject.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cbProject.Name = "cbProject"
+        Me.cbProject.Size = New System.Drawing.Size(260, 21)
+        '
+        'tbPara
+        '
+        Me.tbParaLabel.AutoSize = True
+        Me.tbParaLabel.Text = "参数"
+        Me.tbPara.Name = "tbPara"
+        Me.tbPara.Size = New System.Drawing.Size(260, 21)
+        '
+        'ShowButton
+        '
+        Me.ShowButton.AutoSize = True
+        Me.ShowButton.Name = "ShowButton"
+        Me.ShowButton.Text = "因子参数"
+        '
+        'WorkBench
+        '
+        Me.ClientSize = New System.Drawing.Size(300, 220)
+        Me.Controls.Add(Me.SelectorPanel)
+        Me.Name = "WorkBench"
+        Me.Text = "因子参数"
+        Me.SelectorPanel.ResumeLayout(False)
+        Me.SelectorPanel.PerformLayout()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents SelectorPanel As System.Windows.Forms.FlowLayoutPanel
+    Friend WithEvents cbProjectLabel As System.Windows.Forms.Label
+    Friend WithEvents cbProject As System.Windows.Forms.ComboBox
+    Friend WithEvents tbParaLabel As System.Windows.Forms.Label
+    Friend WithEvents tbPara As System.Windows.Forms.TextBox
+    Friend WithEvents ShowButton As System.Windows.Forms.Button
+End Class

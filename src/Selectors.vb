@@ -71,6 +71,54 @@ Public Class CustomerIn_Out_Form
 
 End Class
 
+Public Class LoginForm
+
+    Private Sub LoginForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        SelectorFolders.Fill(ComboBox1, "./", False)
+    End Sub
+
+    Private Sub ShowButton_Click(sender As Object, e As EventArgs) Handles ShowButton.Click
+        MonthlyReportForm.Show()
+    End Sub
+
+End Class
+
+Public Class Form1
+
+    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        SelectorFolders.Fill(ComboBox1, Branch_Database_Path, False)
+    End Sub
+
+    Private Sub ShowButton_Click(sender As Object, e As EventArgs) Handles ShowButton.Click
+        MonthlyReportForm2.Show()
+    End Sub
+
+End Class
+
+Public Class SelectForm
+
+    Private Sub SelectForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        SelectorFolders.Fill(yearSelect, "data/", False)
+    End Sub
+
+    Private Sub ShowButton_Click(sender As Object, e As EventArgs) Handles ShowButton.Click
+        MonthlyReportForm3.Show()
+    End Sub
+
+End Class
+
+Public Class WorkBench
+
+    Private Sub WorkBench_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        SelectorFolders.Fill(cbProject, "./", False)
+    End Sub
+
+    Private Sub ShowButton_Click(sender As Object, e As EventArgs) Handles ShowButton.Click
+        DataEditorForm.Show()
+    End Sub
+
+End Class
+
 ''' <summary>
 ''' Fills a selector's combo box with what the folder that its screen reads holds: the names of
 ''' its sub-folders, or of its .db files, and selects the first.
