@@ -109,14 +109,15 @@ Public Class ScreenTests
                    App.MainForm.Show()
                    Ui.Click(App.MainForm.UploadSelectorButton)
                    Assert.Equal("2024秋", App.总账簿.学期选择框.SelectedItem)
-                   ' The load's message is shown, then Load reads a column that the empty grid lacks and
-                   ' throws; under Mono the window may be disposed on the way out.
                    Try
                        Ui.Click(App.总账簿.ShowButton)
-                   Catch ex As Exception
+                   Catch ex As NullReferenceException
+                       Ui.Shown.Add(ex.Message)
                    End Try
                End Sub)
-        Assert.Contains("Data Source", Ui.Shown.Single())
+        ' The load's message, then Load reads a column that the empty grid lacks.
+        Assert.Contains("Data Source", Ui.Shown(0))
+        Assert.Equal(2, Ui.Shown.Count)
     End Sub
 
 End Class

@@ -29,6 +29,8 @@ Public NotInheritable Class Ui
                 Dim answerer As New System.Windows.Forms.Timer With {.Interval = 50}
                 AddHandler answerer.Tick, AddressOf AnswerDialogs
                 answerer.Start()
+                ' As the program's own handler does, an error left by a window's handler is shown.
+                AddHandler Application.ThreadException, Sub(sender, e) Shown.Add(e.Exception.Message)
                 ready.Set()
                 Application.Run()
             End Sub)
