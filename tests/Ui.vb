@@ -79,8 +79,13 @@ Public NotInheritable Class Ui
     ''' yet under Xvfb, so the button's own OnClick is raised.
     ''' </summary>
     Public Shared Sub Click(button As Button)
+        Raise(button, "OnClick", EventArgs.Empty)
+    End Sub
+
+    ''' <summary>Raises a control's event through its protected On* method, as its input does.</summary>
+    Public Shared Sub Raise(control As Control, method As String, args As EventArgs)
         Try
-            GetType(Button).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(button, {EventArgs.Empty})
+            control.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {args.GetType()}, Nothing).Invoke(control, {args})
         Catch ex As TargetInvocationException
             Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(ex.InnerException).Throw()
         End Try
