@@ -46,7 +46,7 @@ Public Class UploadForm
         Try
             Dim selected_Item As String = 总账簿.学期选择框.SelectedItem.ToString()
             Dim searchTerm As String = 总账簿.查询文本框.Text.Trim()
-            Dim tableName As String = "D:/talsaren/" & selected_Item & "-表头"
+            Dim tableName As String = "D:\talsaren\" & selected_Item & "-表头"
             Dim detailName As String = tableName & "-" & selected_Item & "-明细表"
             Dim selectQuery As String = "SELECT * FROM " & detailName & " WHERE [名称] LIKE '%" & searchTerm & "%'"
             adapter_selected = New SQLiteDataAdapter(selectQuery, "")
