@@ -12,7 +12,7 @@ Public Class UserManagementForm
             Dim access密码 As String = StringCipher.Decrypt(My.Settings.s密码, "zzydsgs")
             Dim tbTM密码 As String = PasswordBox.Text.Trim()
 
-            If InputBox.Text = String.Empty Then
+            If PasswordBox.Text = String.Empty Then
                 MsgBox("警告密码不能为空，请重新输入！")
                 Return
             End If
@@ -32,7 +32,7 @@ Public Class UserManagementForm
             My.Forms.deleteUserSuccess.Show()
 
         Catch ex As Exception
-            MsgBox("对不起，警告密码输出错误，请重新输入！")
+            MsgBox(ex.Message)
         End Try
 
 
