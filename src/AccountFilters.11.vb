@@ -33,14 +33,15 @@ Partial Module AccountFilters
 			Dim 本期贷方构建 As New SQLiteCommandBuilder(本期贷方)
 			Dim 本期贷方余额表 As New DataTable
 			本期贷方.Fill(本期贷方余额表)
-			Dim 年份累计借方 As New SQLiteDataAdapter("SELECT Code AS 科目编号, SUM(Debit) AS 本年累计借方发生额 FROM 凭证记录 WHERE (Year = @年) GROUP BY Code ORDER BY Code", 连接)
+			Dim 年份累计借方 As New SQLiteDataAdapter("SELECT Code AS 科目编号, SUM(Debit) AS 本年累计借方发生额 FROM 凭证记录 WHERE (Year = @年) AND (Date <= @月) GROUP BY Code ORDER BY Code", 连接)
 			年份累计借方.SelectCommand.Parameters.AddWithValue("@年", 起始日期)
 			年份累计借方.SelectCommand.Parameters.AddWithValue("@月", 终止日期)
 			Dim 年份累计借方构建 As New SQLiteCommandBuilder(年份累计借方)
 			Dim 年份累计借方余额表 As New DataTable
 			年份累计借方.Fill(年份累计借方余额表)
-			Dim 年份累计贷方 As New SQLiteDataAdapter("SELECT Code AS 科目编号, SUM(Credit) AS 本年累计贷方发生额 FROM 凭证记录 WHERE (Year = @年) GROUP BY Code ORDER BY Code", 连接)
+			Dim 年份累计贷方 As New SQLiteDataAdapter("SELECT Code AS 科目编号, SUM(Credit) AS 本年累计贷方发生额 FROM 凭证记录 WHERE (Year = @年) AND (Date <= @月) GROUP BY Code ORDER BY Code", 连接)
 			年份累计贷方.SelectCommand.Parameters.AddWithValue("@年", 起始日期)
+			年份累计贷方.SelectCommand.Parameters.AddWithValue("@月", 终止日期)
 			Dim 年份累计贷方构建 As New SQLiteCommandBuilder(年份累计贷方)
 			Dim 年份累计贷方余额表 As New DataTable
 			年份累计贷方.Fill(年份累计贷方余额表)

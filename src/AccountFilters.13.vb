@@ -40,7 +40,7 @@ Partial Module AccountFilters
         Dim 科目名称 As String = MainForm.PasswordTextBox.Text.Trim
         Dim 账套文件夹路径 As String = "" & 会计账套源数据路径 & ""
         Dim 数据库路径 As String = 账套文件夹路径 & "" & 会计账套源数据路径 & ".db"
-        Dim 连接字符串 As String = "Data Source=" & 数据库路径 & ";Version=3;" & 科目名称
+        Dim 连接字符串 As String = "Data Source=" & 数据库路径 & ";Version=3;"
 
         ' The strict "<" leaves out the query date's own row. Sorted newest first, the first row
         ' is the latest cumulative figure before that date, which is the opening figure.
@@ -51,6 +51,7 @@ order by date desc"
             数据库连接.Open()
 
             Using 命令 As New SQLiteCommand(查询SQL代码, 数据库连接)
+                命令.Parameters.AddWithValue("@科目名称", 科目名称)
                 命令.Parameters.AddWithValue("@查询日期", DateTime.ToString("yyyy-MM-dd"))
 
                 Using 数据读取器 As SQLiteDataReader = 命令.ExecuteReader()
@@ -77,7 +78,7 @@ order by date desc"
         Dim 科目名称 As String = MainForm.PasswordTextBox.Text.Trim
         Dim 账套文件夹路径 As String = "" & 会计账套源数据路径 & ""
         Dim 数据库路径 As String = 账套文件夹路径 & "" & 会计账套源数据路径 & ".db"
-        Dim 连接字符串 As String = "Data Source=" & 数据库路径 & ";Version=3;" & 科目名称
+        Dim 连接字符串 As String = "Data Source=" & 数据库路径 & ";Version=3;"
 
         ' "<=" includes the query date's own row, so a row dated on that day gives the closing
         ' figure.
@@ -88,6 +89,7 @@ order by date desc"
             数据库连接.Open()
 
             Using 命令 As New SQLiteCommand(查询SQL代码, 数据库连接)
+                命令.Parameters.AddWithValue("@科目名称", 科目名称)
                 命令.Parameters.AddWithValue("@查询日期", DateTime.ToString("yyyy-MM-dd"))
 
                 Using 数据读取器 As SQLiteDataReader = 命令.ExecuteReader()
@@ -111,7 +113,7 @@ order by date desc"
         Dim 科目名称 As String = MainForm.PasswordTextBox.Text.Trim
         Dim 账套文件夹路径 As String = "" & 会计账套源数据路径 & ""
         Dim 数据库路径 As String = 账套文件夹路径 & "" & 会计账套源数据路径 & ".db"
-        Dim 连接字符串 As String = "Data Source=" & 数据库路径 & ";Version=3;" & 科目名称
+        Dim 连接字符串 As String = "Data Source=" & 数据库路径 & ";Version=3;"
 
         ' This uses the same inclusive query as GetDayDifferenceTotals, so both return the same
         ' figure for the same date.
@@ -122,6 +124,7 @@ order by date desc"
             数据库连接.Open()
 
             Using 命令 As New SQLiteCommand(查询SQL代码, 数据库连接)
+                命令.Parameters.AddWithValue("@科目名称", 科目名称)
                 命令.Parameters.AddWithValue("@查询日期", DateTime.ToString("yyyy-MM-dd"))
 
                 Using 数据读取器 As SQLiteDataReader = 命令.ExecuteReader()
@@ -145,7 +148,7 @@ order by date desc"
         Dim 科目名称 As String = MainForm.PasswordTextBox.Text.Trim
         Dim 账套文件夹路径 As String = "" & 会计账套源数据路径 & ""
         Dim 数据库路径 As String = 账套文件夹路径 & "" & 会计账套源数据路径 & ".db"
-        Dim 连接字符串 As String = "Data Source=" & 数据库路径 & ";Version=3;" & 科目名称
+        Dim 连接字符串 As String = "Data Source=" & 数据库路径 & ";Version=3;"
 
         Dim 查询SQL代码 As String = ""
 
@@ -231,7 +234,7 @@ order by date desc"
         Dim 搜索框内容 As String = MainForm.PasswordTextBox.Text.Trim
         Dim 账套文件夹路径 As String = "" & 会计账套源数据路径 & ""
         Dim 数据库路径 As String = 账套文件夹路径 & "" & 会计账套源数据路径 & ".db"
-        Dim 连接字符串 As String = "Data Source=" & 数据库路径 & ";Version=3;" & 搜索框内容
+        Dim 连接字符串 As String = New SQLiteConnectionStringBuilder With {.DataSource = 数据库路径, .Version = 3, .Password = 搜索框内容}.ConnectionString
         Dim 年份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Year
         Dim 月份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Month
         Dim 月末日期 As Date = New Date(年份, 月份, DateTime.DaysInMonth(年份, 月份))
@@ -263,7 +266,7 @@ order by date desc"
         Dim 搜索框内容 As String = MainForm.PasswordTextBox.Text.Trim
         Dim 账套文件夹路径 As String = "" & 会计账套源数据路径 & ""
         Dim 数据库路径 As String = 账套文件夹路径 & "" & 会计账套源数据路径 & ".db"
-        Dim 连接字符串 As String = "Data Source=" & 数据库路径 & ";Version=3;" & 搜索框内容
+        Dim 连接字符串 As String = New SQLiteConnectionStringBuilder With {.DataSource = 数据库路径, .Version = 3, .Password = 搜索框内容}.ConnectionString
         Dim 年份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Year
         Dim 月份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Month
         Dim 月末日期 As Date = New Date(年份, 月份, DateTime.DaysInMonth(年份, 月份))
@@ -295,7 +298,7 @@ order by date desc"
         Dim 搜索框内容 As String = MainForm.PasswordTextBox.Text.Trim
         Dim 账套文件夹路径 As String = "" & 会计账套源数据路径 & ""
         Dim 数据库路径 As String = 账套文件夹路径 & "" & 会计账套源数据路径 & ".db"
-        Dim 连接字符串 As String = "Data Source=" & 数据库路径 & ";Version=3;" & 搜索框内容
+        Dim 连接字符串 As String = New SQLiteConnectionStringBuilder With {.DataSource = 数据库路径, .Version = 3, .Password = 搜索框内容}.ConnectionString
         Dim 年份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Year
         Dim 月份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Month
         Dim 季度 As Integer = ((月份 - 1) \ 3) + 1

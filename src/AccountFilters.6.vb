@@ -5,7 +5,7 @@ Partial Module AccountFilters
         Dim pathText As String
         Dim connectionString As String
         Try
-            Dim selectedText = My.Forms.MainForm.editions.SelectedItem.ToString
+            Dim selectedText = Convert.ToString(My.Forms.MainForm.editions.SelectedItem)
             pathText = databasePath
             connectionString = StringTable.GetString(1655813448) + pathText + (StringTable.GetString(1655828088))
             Dim sql As String

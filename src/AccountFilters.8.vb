@@ -191,9 +191,8 @@ Partial Module AccountFilters
             Dim monthlastday As DateTime = reportMonthDate.Date
             monthlastday = monthlastday.AddDays(1)
             Dim monthlastday1 As DateTime = monthlastday.AddSeconds(-1)
-            ' This is two seconds before the next month starts (23:59:58). It bounds only the
-            ' second query, one second earlier than the first.
-            Dim monthlastday2 As DateTime = monthlastday.AddSeconds(-2)
+            ' This bounds the second query at the same 23:59:59 as the first.
+            Dim monthlastday2 As DateTime = monthlastday.AddSeconds(-1)
             ' The first day is derived from monthlastday1, so it stays in the picker's month.
             monthfirstday = DateSerial(monthlastday1.Year, monthlastday1.Month, 1)
             Using conn As SQLiteConnection = New SQLiteConnection(dbpath2)
@@ -210,7 +209,7 @@ Partial Module AccountFilters
                     sql = StringTable.aag(1655818026)
                     Using adapter11 As SQLiteDataAdapter = New SQLiteDataAdapter(sql, conn)
                         adapter11.SelectCommand.Parameters.AddWithValue(StringTable.aag(1655809713), monthfirstday)
-                        ' The second query's upper bound is 23:59:58, not 23:59:59.
+                        ' The second query's upper bound is 23:59:59 too.
                         adapter11.SelectCommand.Parameters.AddWithValue(StringTable.aag(1655809729), monthlastday2)
                         Dim cmd11 As SQLiteCommandBuilder = New SQLiteCommandBuilder(adapter11)
                         Dim dt11 As DataTable = New DataTable()

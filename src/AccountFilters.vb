@@ -20,11 +20,11 @@ Partial Friend Module AccountFilters
         Dim iRow As Integer
         Dim iCol As Integer
         Dim iSize As Integer = TargetDGV.Rows.Count
-        ' The first dimension is an upper bound, not a length. With a header, row 0 holds the
-        ' titles and data starts at row 1.
+        ' iSize is the number of rows, so the upper bound is iSize - 1. With a header, row 0 holds
+        ' the titles and data starts at row 1.
         If ShouldHeader Then iSize = TargetDGV.Rows.Count + 1
         Dim iHeader As Integer
-        Dim ReturnArray(iSize, TargetDGV.ColumnCount - 1) As Object
+        Dim ReturnArray(iSize - 1, TargetDGV.ColumnCount - 1) As Object
         If ShouldHeader Then
             ' This offset stays 0 without a header, so data then starts at row 0.
             iHeader = 1

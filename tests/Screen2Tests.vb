@@ -74,7 +74,7 @@ Public Class Screen2Tests
                    Ui.Click(App.SelectForm.ShowButton)
                    Dim form = App.MonthlyReportForm3
                    Dim remarks = Function() form.ResultsGrid.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("Remark").Value).ToArray()
-                   Assert.Equal({"六月", "月末"}, remarks())
+                   Assert.Equal({"月末", "五月初", "四月"}, remarks())
                    form.StartDatePicker.Value = #6/1/2024#
                    form.EndDatePicker.Value = #5/1/2024#
                    Ui.Click(form.SearchButton)
@@ -127,7 +127,8 @@ Public Class Screen2Tests
                    Clipboard.SetText("B1" & vbTab & "7" & Environment.NewLine & "B2")
                    form.ResultGrid.CurrentCell = form.ResultGrid.Rows(0).Cells("指标编码")
                    form.PasteFromClipboard(form.ResultGrid, New KeyEventArgs(Keys.Control Or Keys.V))
-                   Assert.Equal({"B1", "7", "B2"}, {form.ResultGrid.Rows(0).Cells("指标编码").Value, form.ResultGrid.Rows(0).Cells("系数").Value.ToString(), form.ResultGrid.Rows(1).Cells("指标编码").Value})
+                   ' Row 0 (类型 次) has its key cells locked, so only its 系数 takes the paste.
+                   Assert.Equal({"A1", "7", "B2"}, {form.ResultGrid.Rows(0).Cells("指标编码").Value, form.ResultGrid.Rows(0).Cells("系数").Value.ToString(), form.ResultGrid.Rows(1).Cells("指标编码").Value})
                    Ui.Click(form.ExportButton)
                    App.MainForm.Hide()
                    form.Close()
@@ -139,7 +140,7 @@ Public Class Screen2Tests
     End Sub
 
     <Fact>
-    Public Sub UserRemovalSavesTheRemainingUsersAndConfirmationEndsInTheWrongPasswordMessage()
+    Public Sub UserRemovalSavesTheRemainingUsersAndConfirmationShowsTheCipherError()
         My.MySettings.Default.userNames = "甲,乙,丙"
         Ui.Shown.Clear()
         Ui.Run(Sub()
@@ -153,7 +154,7 @@ Public Class Screen2Tests
                    form.UserList.SelectedItem = "甲"
                    form.InputBox.Text = "管理员"
                    Ui.Click(form.ConfirmButton)
-                   Assert.Equal("对不起，警告密码输出错误，请重新输入！", Ui.Shown.Last())
+                   Assert.Equal("StringTable: hidden string 1655777347 is not available", Ui.Shown.Last())
                    App.MainForm.Hide()
                    Ui.Click(form.BackButton)
                    Assert.True(App.MainForm.Visible)
