@@ -50,7 +50,7 @@ Partial Friend Module AccountFilters
             Dim folder As String = My.Forms.MainForm.DataFolderComboBox.SelectedItem.ToString()
             ' Trim means spaces typed around the password in the text box are ignored.
             Dim password As String = My.Forms.MainForm.PasswordTextBox.Text.Trim()
-            Dim summarySource As String = "数据源=" & folder & "摘要记录.db"
+            Dim summarySource As String = folder & "摘要记录.db"
             Dim ledgerSource As String = summarySource & ";数据源=" & folder & "账簿表.db"
             Dim connectionString As String = "Data Source=" & ledgerSource & ";Password=" & password
             Using connection As New SQLiteConnection(connectionString)
@@ -79,7 +79,7 @@ Partial Friend Module AccountFilters
         Try
             Dim folder As String = My.Forms.MainForm.DataFolderComboBox.SelectedItem.ToString()
             Dim password As String = My.Forms.MainForm.PasswordTextBox.Text.Trim()
-            Dim summarySource As String = "数据源=" & folder & "摘要记录.db"
+            Dim summarySource As String = folder & "摘要记录.db"
             Dim ledgerSource As String = summarySource & ";数据源=" & folder & "账簿表.db"
             Dim connectionString As String = "Data Source=" & ledgerSource & ";Password=" & password
 
@@ -105,7 +105,7 @@ Partial Friend Module AccountFilters
         Try
             Dim folder As String = My.Forms.MainForm.DataFolderComboBox.SelectedItem.ToString()
             Dim password As String = My.Forms.MainForm.PasswordTextBox.Text.Trim()
-            Dim summarySource As String = "数据源=" & folder & "摘要记录.db"
+            Dim summarySource As String = folder & "摘要记录.db"
             Dim ledgerSource As String = summarySource & ";数据源=" & folder & "账簿表.db"
             Dim connectionString As String = "Data Source=" & ledgerSource & ";Password=" & password
             Using connection As New SQLiteConnection(connectionString)
@@ -133,16 +133,16 @@ Partial Friend Module AccountFilters
     Public Function GetNetBalance(day As Date) As Double
         Dim folder As String = My.Forms.MainForm.DataFolderComboBox.SelectedItem.ToString()
         Dim password As String = My.Forms.MainForm.PasswordTextBox.Text.Trim()
-        Dim summarySource As String = "数据源=" & folder & "摘要记录.db"
+        Dim summarySource As String = folder & "摘要记录.db"
         Dim ledgerSource As String = summarySource & ";数据源=" & folder & "账簿表.db"
         Dim connectionString As String = "Data Source=" & ledgerSource & ";Password=" & password
         Dim debit As Double = 0
         Dim credit As Double = 0
         Using connection As New SQLiteConnection(connectionString)
             connection.Open()
-            ' The account code is fixed, so the grouped query yields at most one row, and only
-            ' that row is read.
-            Using command As New SQLiteCommand("SELECT b.借方,b.贷方 FROM 凭证表 a , 分录表 b WHERE b.凭证序号 = a.序号 and b.科目代码=@科目代码 and a.日期 like @date || '%' group by b.科目代码", connection)
+            ' The account code is fixed, so the grouped query yields at most one row: the month's
+            ' debit and credit totals of that account.
+            Using command As New SQLiteCommand("SELECT SUM(b.借方),SUM(b.贷方) FROM 凭证表 a , 分录表 b WHERE b.凭证序号 = a.序号 and b.科目代码=@科目代码 and a.日期 like @date || '%' group by b.科目代码", connection)
                 command.Parameters.AddWithValue("@科目代码", "320103")
 
                 command.Parameters.AddWithValue("@date", day.ToString("yyyy-MM"))
@@ -186,7 +186,7 @@ Partial Friend Module AccountFilters
             Dim startDate As Date = DateSerial(endDate.Year, endDate.Month, 1)
             Using connection As New SQLiteConnection(connectionString)
                 connection.Open()
-                Dim sql As String = ("SELECT a.日期, a.凭证号, b.项目, b.科目, b.子目, b.借方, b.贷方 FROM 凭证表 a INNER JOIN 分录表 b ON a.序号 = b.凭证序号 WHERE a.日期 BETWEEN @StartDate AND @EndDate ORDER BY a.序号, b.序号")
+                Dim sql As String = ("SELECT a.日期, a.凭证号, b.项目, b.科目代码, b.科目, b.子目, b.借方, b.贷方 FROM 凭证表 a INNER JOIN 分录表 b ON a.序号 = b.凭证序号 WHERE a.日期 BETWEEN @StartDate AND @EndDate ORDER BY a.序号, b.序号")
                 Using debitAdapter As New SQLiteDataAdapter(sql, connection)
                     debitAdapter.SelectCommand.Parameters.AddWithValue("@StartDate", startDate)
                     debitAdapter.SelectCommand.Parameters.AddWithValue("@EndDate", endDate)
@@ -219,13 +219,14 @@ Partial Friend Module AccountFilters
                             Dim newRow As DataRow = combined.NewRow()
                             If i < debitTable.Rows.Count Then
                                 newRow("借方凭证字号") = debitTable.Rows(i)("凭证号")
+                                newRow("借方科目代码") = debitTable.Rows(i)("科目代码")
                                 newRow("借方科目") = debitTable.Rows(i)("科目")
                                 newRow("借方子目") = debitTable.Rows(i)("子目")
                                 newRow("借方金额") = debitTable.Rows(i)("借方")
                             End If
                             If i < creditTable.Rows.Count Then
-                                newRow("贷方科目代码") = creditTable.Rows(i)("凭证号")
-                                newRow("贷方科目") = creditTable.Rows(i)("科目代码")
+                                newRow("贷方科目代码") = creditTable.Rows(i)("科目代码")
+                                newRow("贷方科目") = creditTable.Rows(i)("科目")
                                 newRow("贷方子目") = creditTable.Rows(i)("子目")
                                 newRow("贷方凭证字号") = creditTable.Rows(i)("凭证号")
                                 newRow("贷方金额") = creditTable.Rows(i)("贷方")
@@ -277,7 +278,7 @@ Partial Friend Module AccountFilters
             Dim startDate As Date = DateSerial(endDate.Year, endDate.Month, 1)
             Using connection As New SQLiteConnection(connectionString)
                 connection.Open()
-                Dim sql As String = ("SELECT a.日期, a.凭证号, b.项目, b.科目, b.子目, b.借方, b.贷方 FROM 凭证表 a INNER JOIN 分录表 b ON a.序号 = b.凭证序号 WHERE a.日期 BETWEEN @StartDate AND @EndDate ORDER BY a.序号, b.序号")
+                Dim sql As String = ("SELECT a.日期, a.凭证号, b.项目, b.科目代码, b.科目, b.子目, b.借方, b.贷方 FROM 凭证表 a INNER JOIN 分录表 b ON a.序号 = b.凭证序号 WHERE a.日期 BETWEEN @StartDate AND @EndDate ORDER BY a.序号, b.序号")
                 Using debitAdapter As New SQLiteDataAdapter(sql, connection)
                     debitAdapter.SelectCommand.Parameters.AddWithValue("@StartDate", startDate)
                     debitAdapter.SelectCommand.Parameters.AddWithValue("@EndDate", endDate)
@@ -308,14 +309,14 @@ Partial Friend Module AccountFilters
                             If i < debitTable.Rows.Count Then
                                 newRow("借方凭证字号") = debitTable.Rows(i)("凭证号")
                                 newRow("借方科目代码") = debitTable.Rows(i)("科目代码")
-                                newRow("借方科目") = debitTable.Rows(i)("借方科目")
+                                newRow("借方科目") = debitTable.Rows(i)("科目")
                                 newRow("借方子目") = debitTable.Rows(i)("子目")
                                 newRow("借方金额") = debitTable.Rows(i)("借方")
                             End If
                             If i < creditTable.Rows.Count Then
-                                newRow("贷方科目代码") = creditTable.Rows(i)("凭证号")
-                                newRow("贷方科目") = creditTable.Rows(i)("科目代码")
-                                newRow("贷方子目") = creditTable.Rows(i)("贷方子目")
+                                newRow("贷方科目代码") = creditTable.Rows(i)("科目代码")
+                                newRow("贷方科目") = creditTable.Rows(i)("科目")
+                                newRow("贷方子目") = creditTable.Rows(i)("子目")
                                 newRow("贷方凭证字号") = creditTable.Rows(i)("凭证号")
                                 newRow("贷方金额") = creditTable.Rows(i)("贷方")
                             End If

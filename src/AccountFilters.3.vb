@@ -57,9 +57,9 @@ Partial Module AccountFilters
                                 DataRow3("账号") = Datatable1.Rows(rowcount)("account_id")
                                 DataRow3("摘要") = Datatable1.Rows(rowcount)("摘要")
                                 DataRow3("收入") = Datatable1.Rows(rowcount)("income")
-                                ' The summed income total is taken from the expenses column of
+                                ' The summed income total is taken from the income column of
                                 ' main_data.
-                                DataRow3("总收入") = Datatable1.Rows(rowcount)("expenses")
+                                DataRow3("总收入") = Datatable1.Rows(rowcount)("income")
                             End If
                             If rowcount < Datatable2.Rows.Count Then
                                 DataRow3("支出") = Datatable2.Rows(rowcount)("create_date")
@@ -93,9 +93,9 @@ Partial Module AccountFilters
     ''' </summary>
     Public Sub UpdateTotalsForConnection(ByVal ds As String)
         Try
-            ' The combobox selection is read here too, so this call still throws when nothing is
-            ' selected, even though ds names the database.
-            Dim strFile As String = MainForm.editions.SelectedItem.ToString
+            ' The combobox selection is read here too; with nothing selected it is empty, since ds
+            ' names the database.
+            Dim strFile As String = Convert.ToString(MainForm.editions.SelectedItem)
             Dim strFile2 As String = ds
             ' With FailIfMissing=true, Open fails on a missing file instead of creating an empty
             ' database.
@@ -142,7 +142,7 @@ Partial Module AccountFilters
                                 DataRow3("账号") = Datatable1.Rows(rowcount)("account_id")
                                 DataRow3("摘要") = Datatable1.Rows(rowcount)("摘要")
                                 DataRow3("收入") = Datatable1.Rows(rowcount)("income")
-                                DataRow3("总收入") = Datatable1.Rows(rowcount)("expenses")
+                                DataRow3("总收入") = Datatable1.Rows(rowcount)("income")
                             End If
                             If rowcount < Datatable2.Rows.Count Then
                                 DataRow3("支出") = Datatable2.Rows(rowcount)("create_date")
@@ -276,9 +276,9 @@ Partial Module AccountFilters
             Dim DataRow3 As DataRow
             Dim Datatable1 As DataTable
             Dim Datatable2 As DataTable
-            ' The selection is read even here, so this still throws when DataBaseCombobox has
-            ' nothing selected.
-            Dim strFile As String = MainForm.editions.SelectedItem.ToString
+            ' The selection is read even here; with nothing selected in DataBaseCombobox it is
+            ' empty.
+            Dim strFile As String = Convert.ToString(MainForm.editions.SelectedItem)
             Dim strFile2 As String = ds
             Dim strsql As String = ("Data Source=" & strFile2 & ";" & "Max Buffer Size=65536;Pooling=true;FailIfMissing=true")
             Dim selectedDate = MainForm.PeriodPicker.Value

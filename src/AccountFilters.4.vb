@@ -49,10 +49,9 @@ Partial Module AccountFilters
             Using cn As New SQLiteConnection(str资产表)
                 cn.Open()
 
-                ' The date condition binds only to the second SELECT, so every 进账表 row is counted
-                ' whatever its date, and only 出账表 rows stop at month end. UNION also drops rows
-                ' that match in every column, so two such records count once.
-                Using da As New SQLiteDataAdapter("select * from 进账表 union select * from 出账表 where 交易时间<= @param2", cn)
+                ' Rows of both tables stop at month end, and UNION ALL keeps rows that match in every
+                ' column, so two such records count twice.
+                Using da As New SQLiteDataAdapter("select * from 进账表 where 交易时间<= @param2 union all select * from 出账表 where 交易时间<= @param2", cn)
 
                     da.SelectCommand.Parameters.AddWithValue("@param2", param2)
 
@@ -96,9 +95,8 @@ Partial Module AccountFilters
     ''' </summary>
     Public Sub FillPrimarySummaryRowsFor(ByVal 查询账套 As String)
         Try
-            ' The combo box must still have a selection. With none, SelectedItem is Nothing and
-            ' this line throws before any query runs.
-            MainForm.editions.SelectedItem.ToString()
+            ' The combo box selection is read but not used, so with none the queries still run.
+            Convert.ToString(MainForm.editions.SelectedItem)
 
             Dim str出账表 As String
             str出账表 = 查询账套
@@ -130,7 +128,7 @@ Partial Module AccountFilters
             Using cn As New SQLiteConnection(str资产表)
                 cn.Open()
 
-                Using da As New SQLiteDataAdapter("select * from 进账表 union select * from 出账表 where 交易时间<= @param2", cn)
+                Using da As New SQLiteDataAdapter("select * from 进账表 where 交易时间<= @param2 union all select * from 出账表 where 交易时间<= @param2", cn)
 
                     da.SelectCommand.Parameters.AddWithValue("@param2", param2)
 
@@ -204,9 +202,9 @@ Partial Module AccountFilters
             Using cn As New SQLiteConnection(str资产表)
                 cn.Open()
 
-                ' As in FillPrimarySummaryRows, the date filter applies only to 出账境外表, and UNION
-                ' collapses identical rows.
-                Using da As New SQLiteDataAdapter("select * from 进账境外表 union select * from 出账境外表 where 交易时间<= @param2", cn)
+                ' As in FillPrimarySummaryRows, the date filter applies to both tables, and UNION ALL
+                ' keeps identical rows.
+                Using da As New SQLiteDataAdapter("select * from 进账境外表 where 交易时间<= @param2 union all select * from 出账境外表 where 交易时间<= @param2", cn)
                     da.SelectCommand.Parameters.AddWithValue("@param2", param2)
 
                     Dim builder As New SQLiteCommandBuilder(da)
@@ -242,7 +240,7 @@ Partial Module AccountFilters
     ''' </summary>
     Public Sub FillSecondarySummaryRowsFor(ByVal 查询账套 As String)
         Try
-            MainForm.editions.SelectedItem.ToString()
+            Convert.ToString(MainForm.editions.SelectedItem)
 
             Dim str出账表 As String
             str出账表 = 查询账套
@@ -274,7 +272,7 @@ Partial Module AccountFilters
             Using cn As New SQLiteConnection(str资产表)
                 cn.Open()
 
-                Using da As New SQLiteDataAdapter("select * from 进账境外表 union select * from 出账境外表 where 交易时间<= @param2", cn)
+                Using da As New SQLiteDataAdapter("select * from 进账境外表 where 交易时间<= @param2 union all select * from 出账境外表 where 交易时间<= @param2", cn)
 
                     da.SelectCommand.Parameters.AddWithValue("@param2", param2)
 

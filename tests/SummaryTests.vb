@@ -30,7 +30,7 @@ Public Class SummaryTests
         Ui.Sql(Sales,
                "CREATE TABLE main_data (create_date TEXT, account_id TEXT, 摘要 TEXT, income REAL, expenses REAL, payment_id TEXT, creat_time TEXT, amount REAL)",
                "CREATE TABLE balance_data (create_date TEXT, account_id TEXT, 操作员 TEXT, freight REAL, total_freight REAL, payment_id TEXT, occur_freight REAL, amount REAL)",
-               "INSERT INTO main_data VALUES ('2024-05-03', 'A', '', 0, 11, '', '', 300), ('2024-05-20', 'A', '', 0, 22, '', '', 200.5), ('2024-04-03', 'A', '', 0, 33, '', '', 7000)",
+               "INSERT INTO main_data VALUES ('2024-05-03', 'A', '', 1, 11, '', '', 300), ('2024-05-20', 'A', '', 2, 22, '', '', 200.5), ('2024-04-03', 'A', '', 4, 33, '', '', 7000)",
                "INSERT INTO balance_data VALUES ('2024-05-10', 'A', '', 0, 5, '', 0, 30), ('2024-07-01', 'A', '', 0, 6, '', 0, 900)")
         Ui.Sql(Rent,
                "CREATE TABLE 租金分配表 (租金状态 TEXT, 租金分配情况 TEXT, 已分配 REAL, 未分配 REAL, 租金分配情况JC TEXT, 已分配JC REAL, 未分配JC REAL)",
@@ -60,8 +60,8 @@ Public Class SummaryTests
                        Assert.Equal({-200.0, -60.0, 200.0, 60.0}, {cell(41, 12), cell(42, 12), cell(43, 12), cell(44, 12)})
                        ' 基础资料, every row (its query has no date condition).
                        Assert.Equal({-300.0, 12.5}, {cell(45, 12), cell(46, 13)})
-                       ' main_data.expenses and balance_data.total_freight of every row.
-                       Assert.Equal({77.0, 77.0}, {cell(47, 12), cell(48, 13)})
+                       ' main_data.income and balance_data.total_freight of every row.
+                       Assert.Equal({18.0, 18.0}, {cell(47, 12), cell(48, 13)})
                        App.SummaryForm.Close()
                    End Sub)
             ' .4's three blocks have an emptied connection string; .5's two and .7 read hidden strings.
@@ -85,7 +85,8 @@ Public Class SummaryTests
                "INSERT INTO 期初 VALUES ('1001', 1000, 0), ('2001', 0, 500), ('3001', 0, 0)",
                "CREATE TABLE 凭证记录 (Code TEXT, Date TEXT, Year TEXT, Debit REAL, Credit REAL)",
                "INSERT INTO 凭证记录 VALUES ('1001', '20240531', '20240101', 200, 0), ('1001', '20240531', '20240101', 0, 50), ('2001', '20240531', '20240101', 0, 300), " &
-               "('1001', '20240430', '20240101', 70, 0), ('1001', '20231231', '20230101', 999, 0), ('3001', '20240531', '20240101', 5, 0)",
+               "('1001', '20240430', '20240101', 70, 0), ('1001', '20231231', '20230101', 999, 0), ('3001', '20240531', '20240101', 5, 0), " &
+               "('1001', '20240630', '20240101', 400, 0), ('2001', '20240630', '20240101', 0, 600)",
                "CREATE TABLE 本年借贷方累计 (年 TEXT, 科目名称 TEXT, 明细科目 TEXT, 科目编号 TEXT, 期初借方 REAL, 期初贷方 REAL, 累计借方 REAL, 累计贷方 REAL, 期初结余 REAL, 期末结余 REAL, 本月借方 REAL, 本月贷方 REAL, 本年借方 REAL, 本年贷方 REAL, PRIMARY KEY (年, 科目编号))",
                "INSERT INTO 本年借贷方累计 (年, 科目编号, 期末结余) VALUES ('20240531', '9999', 1), ('20240430', '1001', 42)")
         Ui.Run(Sub()
