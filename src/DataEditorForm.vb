@@ -33,9 +33,9 @@ Public Class DataEditorForm
                         Dim columns = lines(row).Split(vbTab)
 
                         For col = 0 To columns.Length - 1
-                            ' Cells beyond the last row or column are dropped. The grid never
-                            ' grows to fit a paste.
-                            If currentRow + row < ResultGrid.RowCount And currentColumn + col < ResultGrid.ColumnCount Then
+                            ' Cells beyond the last row or column, and locked cells, are dropped. The
+                            ' grid never grows to fit a paste.
+                            If currentRow + row < ResultGrid.RowCount And currentColumn + col < ResultGrid.ColumnCount AndAlso Not ResultGrid.Rows(currentRow + row).Cells(currentColumn + col).ReadOnly Then
                                 ResultGrid.Rows(currentRow + row).Cells(currentColumn + col).Value = columns(col)
                             End If
 

@@ -40,7 +40,7 @@ Public Class GridForm
 
                     For i As Integer = 0 To lines.Length - 1
                         Dim values() As String = lines(i).Split(vbTab)
-                        If startRowIndex + i < DataGrid.RowCount AndAlso startColIndex < DataGrid.ColumnCount Then
+                        If startRowIndex + i < DataGrid.RowCount AndAlso startColIndex < DataGrid.ColumnCount AndAlso Not DataGrid.Rows(startRowIndex + i).Cells(startColIndex).ReadOnly Then
                             Dim dataValue As String = If(values.Length > 0, values(0), String.Empty)
                             Dim numericValue As Double
                             ' Empty or non-numeric text is stored as 0, never left blank.
@@ -128,9 +128,13 @@ Public Class GridForm
         Me.WindowState = FormWindowState.Maximized
         LoadData()
         ' This runs after LoadData because the columns named below only exist once the table is
-        ' bound. With AllowUserToAddRows off, RowCount counts only data rows, which the paste
-        ' bounds check relies on.
+        ' bound; a failed load binds none. With AllowUserToAddRows off, RowCount counts only data
+        ' rows, which the paste bounds check relies on.
         ConfigureGrid()
+        If DataGrid.DataSource Is Nothing Then
+            Me.ResumeLayout()
+            Exit Sub
+        End If
         DataGrid.Columns("编码").Visible = False
         DataGrid.Columns("入库").ReadOnly = True
         DataGrid.Columns("出库").ReadOnly = True

@@ -143,9 +143,8 @@ Public NotInheritable Class MainForm2
         ' The chosen date is moved to the last day of its month at midnight. Day 10 of a 30-day
         ' month gives day 30, and a leap-year February gives day 29.
         Dim monthEnd As New DateTime(year, month, DateTime.DaysInMonth(year, month))
-        ' A folder must be selected in Cmb_FolderNames. With no selection, SelectedItem is Nothing
-        ' and ToString throws, and this handler has no Try.
-        selectedFolderName = MainForm.DataFolderComboBox.SelectedItem.ToString
+        ' With no folder selected in Cmb_FolderNames, the folder name is empty.
+        selectedFolderName = Convert.ToString(MainForm.DataFolderComboBox.SelectedItem)
         filefolderpath = "" & selectedFolderName & ""
         monthText = monthEnd.ToString("")
         filename = monthText & ""
@@ -229,9 +228,9 @@ Public NotInheritable Class MainForm2
 #Region "【三级菜单】"
 
     Private Sub ImportFileOneItem_Click(sender As Object, e As EventArgs) Handles ImportFileOneItem.Click
-        ' A folder must be selected in Cmb_FolderNames. With no selection, SelectedItem is Nothing
-        ' and ToString throws.
-        Dim selectedFolderName As String = MainForm.DataFolderComboBox.SelectedItem.ToString
+        ' With no folder selected in Cmb_FolderNames, the folder name is empty and the folder is
+        ' not found.
+        Dim selectedFolderName As String = Convert.ToString(MainForm.DataFolderComboBox.SelectedItem)
         Dim filefolderpath As String = "" & selectedFolderName & "报表"
         Dim filename As String = "供应商列表"
         ' The report folder must already exist, because this handler does not create it.
@@ -261,9 +260,14 @@ Public NotInheritable Class MainForm2
                 Exit Sub
             End If
         End If
-        ' Copy throws if the target is open in another program or cannot be written, and this
-        ' handler has no Try.
-        System.IO.File.Copy(Templatepath, filepath, True)
+        ' Copy fails if the target is open in another program or cannot be written; the reason is
+        ' shown.
+        Try
+            System.IO.File.Copy(Templatepath, filepath, True)
+        Catch ex As IOException
+            MsgBox(ex.Message)
+            Exit Sub
+        End Try
 
         MsgBox("运行一览：" & filepath)
     End Sub
@@ -273,7 +277,7 @@ Public NotInheritable Class MainForm2
     ''' name.
     ''' </summary>
     Private Sub ImportFileTwoItem_Click(sender As Object, e As EventArgs) Handles ImportFileTwoItem.Click
-        Dim selectedFolderName As String = MainForm.DataFolderComboBox.SelectedItem.ToString
+        Dim selectedFolderName As String = Convert.ToString(MainForm.DataFolderComboBox.SelectedItem)
         Dim filefolderpath As String = "" & selectedFolderName & "报表"
         Dim filename As String = "出入库账单"
         If Not Directory.Exists(filefolderpath) Then
@@ -298,7 +302,12 @@ Public NotInheritable Class MainForm2
                 Exit Sub
             End If
         End If
-        System.IO.File.Copy(Templatepath, filepath, True)
+        Try
+            System.IO.File.Copy(Templatepath, filepath, True)
+        Catch ex As IOException
+            MsgBox(ex.Message)
+            Exit Sub
+        End Try
 
         MsgBox("运行一览：" & filepath)
     End Sub
@@ -308,7 +317,7 @@ Public NotInheritable Class MainForm2
     ''' name.
     ''' </summary>
     Private Sub ImportFileThreeItem_Click(sender As Object, e As EventArgs) Handles ImportFileThreeItem.Click
-        Dim selectedFolderName As String = MainForm.DataFolderComboBox.SelectedItem.ToString
+        Dim selectedFolderName As String = Convert.ToString(MainForm.DataFolderComboBox.SelectedItem)
         Dim filefolderpath As String = "" & selectedFolderName & "报表"
         Dim filename As String = "商品出库单"
         If Not Directory.Exists(filefolderpath) Then
@@ -333,13 +342,18 @@ Public NotInheritable Class MainForm2
                 Exit Sub
             End If
         End If
-        System.IO.File.Copy(Templatepath, filepath, True)
+        Try
+            System.IO.File.Copy(Templatepath, filepath, True)
+        Catch ex As IOException
+            MsgBox(ex.Message)
+            Exit Sub
+        End Try
 
         MsgBox("运行一览：" & filepath)
     End Sub
 
     Private Sub ImportFileFourItem_Click(sender As Object, e As EventArgs) Handles ImportFileFourItem.Click
-        Dim selectedFolderName As String = MainForm.DataFolderComboBox.SelectedItem.ToString
+        Dim selectedFolderName As String = Convert.ToString(MainForm.DataFolderComboBox.SelectedItem)
         Dim filefolderpath As String = "" & selectedFolderName & "报表"
         Dim filename As String = ""
         If Not Directory.Exists(filefolderpath) Then
@@ -364,13 +378,18 @@ Public NotInheritable Class MainForm2
                 Exit Sub
             End If
         End If
-        System.IO.File.Copy(Templatepath, filepath, True)
+        Try
+            System.IO.File.Copy(Templatepath, filepath, True)
+        Catch ex As IOException
+            MsgBox(ex.Message)
+            Exit Sub
+        End Try
 
         MsgBox("" & filepath)
     End Sub
 
     Private Sub ImportFileFiveItem_Click(sender As Object, e As EventArgs) Handles ImportFileFiveItem.Click
-        Dim selectedFolderName As String = MainForm.DataFolderComboBox.SelectedItem.ToString
+        Dim selectedFolderName As String = Convert.ToString(MainForm.DataFolderComboBox.SelectedItem)
         Dim filefolderpath As String = "" & selectedFolderName & "报表"
         Dim filename As String = ""
         If Not Directory.Exists(filefolderpath) Then
@@ -395,7 +414,12 @@ Public NotInheritable Class MainForm2
                 Exit Sub
             End If
         End If
-        System.IO.File.Copy(Templatepath, filepath, True)
+        Try
+            System.IO.File.Copy(Templatepath, filepath, True)
+        Catch ex As IOException
+            MsgBox(ex.Message)
+            Exit Sub
+        End Try
 
         MsgBox("" & filepath)
     End Sub

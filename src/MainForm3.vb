@@ -46,8 +46,8 @@ Public NotInheritable Class MainForm3
             Dim connection As New SQLite.SQLiteConnection(sqTcon)
             connection.Open()
             Call New SQLite.SQLiteCommand(attachStr, connection).ExecuteNonQuery()
-            adapter = New SQLite.SQLiteDataAdapter("select *,round(GLM+JGE-(JE+0.04*JDY),2)as " & "'结果2'" & " from (select 帐号ID, 时间, 品名,名称 ,类型 as 项, 进价, 卖价, 折扣数, 合伙人,面值, 经手人, 客户, SUM(数量*(case 类型 when '卖' THEN 1 ELSE -1 END)) 数量, SUM(实价*数量*(case 类型 when '卖' TheN 1 ElSe -1 END)) 实价, ROUND(SUM(卖价*数量*折扣数*0.7*(case 类型 when '卖' THEn 1 eLsE -1 end)),2)JE ,SUM(JGE*数量*(case 类型 when '卖' THEN 1 ELSE -1 end))JGE,SUM(GLM*数量*(case 类型 when '卖' THEN 1 ELSE -1 end))GLM,SUM(JDY*数量*(case 类型 when '卖' THEN 1 ELSE -1 END))JDY from  总表 WHERE  时间<=@Date GROUP BY 品名,项,进价,卖价,折扣数,面值,合伙人 union all select 帐号ID, 时间, 品名,名称 ,类型 as 项 ,进价, 卖价, 折扣数, 合伙人,面值, 经手人, 客户,SUM(数量*(case 类型 when '卖' THEN -1  when '入'THEN 1 else 0 END)), SUM(实价*数量*(case 类型 when '卖' THEN -1  when '入' THEN 1  else 0 END)), ROUND(SUM(卖价*数量*折扣数*0.7*(case 类型 when '卖' THEN -1  when '入' THEN 1  else 0 END)),2)JE ,SUM(JGE*数量*(case 类型 when '卖' THEN -1  when '入' THEN 1  else 0 end))JGE,SUM(GLM*数量*(case 类型 when '卖' THEN -1  when '入' THEN 1  else 0 end))GLM,SUM(JDY*数量*(case 类型 when '卖' THEN -1  when '入' THEN 1  else 0 END))JDY from (select * from amain.总表 where 类型='入' and 时间<=@Date) group by 品名, 项,进价, 卖价,折扣数, 面值, 合伙人) as 数 WHERE 数量<>0  ORDER BY 品名,时间 ASC ", connection)
-            adapter.SelectCommand.Parameters.AddWithValue("@Date", lastDay.ToString("MM/dd/yyyy"))
+            adapter = New SQLite.SQLiteDataAdapter("select *,round(GLM+JGE-(JE+0.04*JDY),2)as " & "'结果2'" & " from (select 帐号ID, 时间, 品名,名称 ,类型 as 项, 进价, 卖价, 折扣数, 合伙人,面值, 经手人, 客户, SUM(数量*(case 类型 when '卖' THEN 1 ELSE -1 END)) 数量, SUM(实价*数量*(case 类型 when '卖' TheN 1 ElSe -1 END)) 实价, ROUND(SUM(卖价*数量*折扣数*0.7*(case 类型 when '卖' THEn 1 eLsE -1 end)),2)JE ,SUM(JGE*数量*(case 类型 when '卖' THEN 1 ELSE -1 end))JGE,SUM(GLM*数量*(case 类型 when '卖' THEN 1 ELSE -1 end))GLM,SUM(JDY*数量*(case 类型 when '卖' THEN 1 ELSE -1 END))JDY from  总表 WHERE  substr(时间,7,4)||substr(时间,1,2)||substr(时间,4,2)<=@Date GROUP BY 品名,项,进价,卖价,折扣数,面值,合伙人 union all select 帐号ID, 时间, 品名,名称 ,类型 as 项 ,进价, 卖价, 折扣数, 合伙人,面值, 经手人, 客户,SUM(数量*(case 类型 when '卖' THEN -1  when '入'THEN 1 else 0 END)), SUM(实价*数量*(case 类型 when '卖' THEN -1  when '入' THEN 1  else 0 END)), ROUND(SUM(卖价*数量*折扣数*0.7*(case 类型 when '卖' THEN -1  when '入' THEN 1  else 0 END)),2)JE ,SUM(JGE*数量*(case 类型 when '卖' THEN -1  when '入' THEN 1  else 0 end))JGE,SUM(GLM*数量*(case 类型 when '卖' THEN -1  when '入' THEN 1  else 0 end))GLM,SUM(JDY*数量*(case 类型 when '卖' THEN -1  when '入' THEN 1  else 0 END))JDY from (select * from amain.总表 where 类型='入' and substr(时间,7,4)||substr(时间,1,2)||substr(时间,4,2)<=@Date) group by 品名, 项,进价, 卖价,折扣数, 面值, 合伙人) as 数 WHERE 数量<>0  ORDER BY 品名,时间 ASC ", connection)
+            adapter.SelectCommand.Parameters.AddWithValue("@Date", lastDay.ToString("yyyyMMdd"))
             Dim command = New SQLite.SQLiteCommandBuilder(adapter)
             Dim dt As New DataTable
             adapter.Fill(dt)
@@ -110,9 +110,13 @@ Public NotInheritable Class MainForm3
         WindowState = FormWindowState.Maximized
 
         ' Grid columns are created from the bound DataTable, so the formatting below needs
-        ' LoadData to run first. If it failed, Columns("时间") returns Nothing.
+        ' LoadData to run first. If it failed, no table is bound and there is nothing to format.
         LoadData()
         ConfigureGrid()
+        If ResultGrid.DataSource Is Nothing Then
+            ResumeLayout()
+            Exit Sub
+        End If
 
 
         ' Users cannot edit cells; only code changes values.
@@ -157,8 +161,8 @@ Public NotInheritable Class MainForm3
             connection.Open()
             Call New SQLite.SQLiteCommand(attachStr, connection).ExecuteNonQuery()
             Dim searchAdapter As SQLite.SQLiteDataAdapter
-            searchAdapter = New SQLite.SQLiteDataAdapter("select * from 主表 WHERE  编号<=@Date and 帐号ID=@ID order by 帐号ID", connection)
-            searchAdapter.SelectCommand.Parameters.AddWithValue("@Date", lastDay.ToString("MM/dd/yyyy"))
+            searchAdapter = New SQLite.SQLiteDataAdapter("select * from 主表 WHERE  substr(编号,7,4)||substr(编号,1,2)||substr(编号,4,2)<=@Date and 帐号ID=@ID order by 帐号ID", connection)
+            searchAdapter.SelectCommand.Parameters.AddWithValue("@Date", lastDay.ToString("yyyyMMdd"))
             searchAdapter.SelectCommand.Parameters.AddWithValue("@ID", id)
             Dim command = New SQLite.SQLiteCommandBuilder(searchAdapter)
             Dim dt As New DataTable

@@ -98,10 +98,14 @@ Public Class MainForm4
         ''禁用编辑
         LoadData()
         ' The styling and named-column formats run after LoadData, since those columns exist only
-        ' once the table is bound.
+        ' once the table is bound; a failed load binds none.
         StyleGrid()
         ' Cells can be edited only from code, never by the user.
         Me.DataGrid.EditMode = DataGridViewEditMode.EditProgrammatically
+        If DataGrid.DataSource Is Nothing Then
+            Me.ResumeLayout()
+            Exit Sub
+        End If
 
         ''金额列显示
         DataGrid.Columns("TotalIncome").DefaultCellStyle.Format = "#,##0.00"

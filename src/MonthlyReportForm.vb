@@ -90,6 +90,11 @@ Public Class MonthlyReportForm
         Search()
         DataGridViewFormat()
         DataGridView1.EditMode = DataGridViewEditMode.EditProgrammatically
+        ' A failed search binds no table, so there are no columns to format.
+        If DataGridView1.DataSource Is Nothing Then
+            Me.ResumeLayout()
+            Exit Sub
+        End If
         ' These column names must exist in the loaded table, or the lookup throws here in Load.
         DataGridView1.Columns.Item("Qty").DefaultCellStyle.Format = "#,##0.00"
         DataGridView1.Columns.Item("Price").DefaultCellStyle.Format = "#,##0.00"
@@ -145,7 +150,7 @@ Public Class MonthlyReportForm
     End Sub
 
     Private Sub MonthlyReportForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        adp.Dispose()
+        adp?.Dispose()
         My.Forms.MainForm.Show()
     End Sub
     ''' <summary>

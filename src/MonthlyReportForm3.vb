@@ -33,7 +33,7 @@ Public Class MonthlyReportForm3
             Dim lastDayOfMonth As New DateTime(fyrs, fmos, DateTime.DaysInMonth(fyrs, fmos))
             ' Dates are compared as "yyyy-MM-dd" text, which sorts the same as the dates because
             ' every part is zero-padded. Within one date, rows inserted later come first.
-            daa = New SQLiteDataAdapter("SELECT * FROM Credits WHERE (Date >= @difyrs) ORDER BY Date DESC, ROWID DESC", connectionString)
+            daa = New SQLiteDataAdapter("SELECT * FROM Credits WHERE (Date <= @difyrs) ORDER BY Date DESC, ROWID DESC", connectionString)
             daa.SelectCommand.Parameters.AddWithValue("@difyrs", lastDayOfMonth.ToString("yyyy-MM-dd"))
             Dim scb As SQLiteCommandBuilder = New SQLiteCommandBuilder(daa)
 
@@ -96,11 +96,16 @@ Public Class MonthlyReportForm3
 
         Me.WindowState = FormWindowState.Maximized
 
-        ' The named columns below exist only after LoadResults has bound the table.
+        ' The named columns below exist only after LoadResults has bound the table; a failed load
+        ' binds none, and the window stays empty.
         LoadResults()
         ConfigureResultsGrid()
         ' Users cannot type into cells. Remarks are changed through the double-click handler.
         ResultsGrid.EditMode = DataGridViewEditMode.EditProgrammatically
+        If ResultsGrid.DataSource Is Nothing Then
+            ResumeLayout()
+            Exit Sub
+        End If
 
         ResultsGrid.Columns("Credit").DefaultCellStyle.Format = "N2"
         ResultsGrid.Columns("Debit").DefaultCellStyle.Format = "N2"

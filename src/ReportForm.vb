@@ -70,10 +70,15 @@ Public Class ReportForm
         LoadData()
         ConfigureGrid()
         DataGrid.EditMode = DataGridViewEditMode.EditProgrammatically  '只读属性
+        ' A failed load binds no table, so there are no columns to format.
+        If DataGrid.DataSource Is Nothing Then
+            Me.ResumeLayout()
+            Exit Sub
+        End If
         DataGrid.Columns("日期").DefaultCellStyle.Format = "MM月dd日"
         DataGrid.Columns("序号").DefaultCellStyle.Format = "MM月dd日"
         DataGrid.Columns("大事记").DefaultCellStyle.Format = "MM月dd日"
-        DataGrid.Columns("次数").DefaultCellStyle.Format = "MM月dd日"
+        If DataGrid.Columns.Contains("次数") Then DataGrid.Columns("次数").DefaultCellStyle.Format = "MM月dd日"
         '表格列不能被排序
         For Each Column As DataGridViewColumn In DataGrid.Columns
             Column.SortMode = DataGridViewColumnSortMode.NotSortable

@@ -52,7 +52,7 @@ Public Class ReportForm2
                     Dim Cells As String() = Rows(i).Split(ControlChars.Tab)
 
                     ' As long as you are not trying to paste cell data outside the valid range, assign the values.
-                    If MyRow + i < Me.DataGrid.RowCount AndAlso MyColumn < Me.DataGrid.ColumnCount Then
+                    If MyRow + i < Me.DataGrid.RowCount AndAlso MyColumn < Me.DataGrid.ColumnCount AndAlso Not Me.DataGrid.Rows(MyRow + i).Cells(MyColumn).ReadOnly Then
                         ' Assign all of the column strings to the data grid.
 
                         Dim strVal As String = If(Cells.Length > 0, Cells(0), String.Empty)
@@ -152,8 +152,12 @@ Public Class ReportForm2
         WindowState = FormWindowState.Maximized '最大窗体
         LoadData()
         ' Columns are generated from the bound table, so grid and column settings must follow
-        ' LoadData.
+        ' LoadData; a failed load binds none.
         ConfigureGrid()
+        If DataGrid.DataSource Is Nothing Then
+            ResumeLayout()
+            Exit Sub
+        End If
 
         '客户及其不可编辑
         DataGrid.Columns("").ReadOnly = True

@@ -55,6 +55,11 @@ Public NotInheritable Class SubItemEditor
 
         _clickSubItem = _clickItem.GetSubItemAt(e.X, e.Y)
 
+        ' Right of the last column, full-row selection finds the row but no sub-item.
+        If _clickSubItem Is Nothing Then
+            Exit Sub
+        End If
+
         Dim subItemIndex As Integer = _clickItem.SubItems.IndexOf(_clickSubItem)
         RaiseEvent BeforeEditorShow(_clickItem, subItemIndex, _editorCancel)
 

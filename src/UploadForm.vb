@@ -25,7 +25,7 @@ Public Class UploadForm
                     Dim startColumn As Integer = DataGrid.CurrentCell.ColumnIndex
                     For i As Integer = 0 To rows.Length - 1
                         Dim cells As String() = rows(i).Split(New Char() {ControlChars.Tab})
-                        If startRow + i < DataGrid.RowCount AndAlso startColumn < DataGrid.ColumnCount Then
+                        If startRow + i < DataGrid.RowCount AndAlso startColumn < DataGrid.ColumnCount AndAlso Not DataGrid.Rows(startRow + i).Cells(startColumn).ReadOnly Then
                             Dim pasteValue As String = If(cells.Length > 0, cells(0), String.Empty)
                             Dim doubleValue As Double
                             Dim isNumeric As Boolean = Double.TryParse(pasteValue, doubleValue)
@@ -93,6 +93,11 @@ Public Class UploadForm
         Me.WindowState = FormWindowState.Maximized
         LoadData()
         ConfigureGrid()
+        ' A failed load binds no table, so there are no columns to set.
+        If DataGrid.DataSource Is Nothing Then
+            Me.ResumeLayout()
+            Exit Sub
+        End If
         '设置列属性
         DataGrid.Columns("ID").ReadOnly = True
         DataGrid.Columns("名称").ReadOnly = True

@@ -103,6 +103,14 @@ Public Class HubTests
                    App.MainForm2.ImportFileOneItem.PerformClick()
                End Sub)
         Assert.Equal("系统找不到指定的文件夹:Data/set2/报表", Ui.Shown.Last())
+        ' With no folder selected, the report item finds no folder and 打印 goes on to its record check.
+        Ui.Run(Sub()
+                   App.MainForm.DataFolderComboBox.SelectedIndex = -1
+                   App.MainForm2.ImportFileOneItem.PerformClick()
+                   Assert.Equal("系统找不到指定的文件夹:报表", Ui.Shown.Last())
+                   Assert.Contains("hidden string", Assert.Throws(Of InvalidOperationException)(Sub() App.MainForm2.PrintItem.PerformClick()).Message)
+                   App.MainForm.DataFolderComboBox.SelectedIndex = 0
+               End Sub)
     End Sub
 
 End Class

@@ -39,7 +39,8 @@ Public Class ScreenTests
                      "CREATE TABLE 总表 (" & columns & ")",
                      "INSERT INTO 总表 VALUES (1, '05/01/2024', '苹果', 'A', '卖', 1, 2, 1, 'p', 1, 'h', 'c', 10, 5, 1, 2, 0), " &
                      "(1, '05/02/2024', '苹果', 'A', '入', 1, 2, 1, 'p', 1, 'h', 'c', 4, 5, 1, 2, 0), " &
-                     "(1, '06/02/2024', '梨', 'B', '卖', 1, 2, 1, 'p', 1, 'h', 'c', 3, 5, 1, 2, 0)",
+                     "(1, '06/02/2024', '梨', 'B', '卖', 1, 2, 1, 'p', 1, 'h', 'c', 3, 5, 1, 2, 0), " &
+                     "(1, '12/20/2023', '香蕉', 'C', '卖', 1, 2, 1, 'p', 1, 'h', 'c', 2, 5, 1, 2, 0)",
                      "CREATE TABLE 主表 (编号 TEXT, 帐号ID INTEGER, 摘要 TEXT)",
                      "INSERT INTO 主表 VALUES ('05/03/2024', 7, '甲'), ('05/03/2024', 8, '乙'), ('07/01/2024', 7, '丙')")
         Directory.CreateDirectory(Path.Combine(Ui.Folder, "DB", "acct报表"))
@@ -52,8 +53,9 @@ Public Class ScreenTests
                    Assert.Equal("acct", App.fm.CmbDB.SelectedItem)
                    Ui.Click(App.fm.ShowButton)
                    Dim grid = App.MainForm3.ResultGrid
-                   ' 苹果 sold 10 and stocked 4 from 总表 (-4), and the 4 stocked again from amain.总表.
-                   Assert.Equal({"卖:10", "入:-4", "入:4"}, grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("项").Value & ":" & r.Cells("数量").Value))
+                   ' 苹果 sold 10 and stocked 4 from 总表 (-4), and the 4 stocked again from amain.总表;
+                   ' 香蕉 of the year before, and not 梨 of June.
+                   Assert.Equal({"卖:10", "入:-4", "入:4", "卖:2"}, grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("项").Value & ":" & r.Cells("数量").Value))
                    ' 结果2 = GLM + JGE - (JE + 0.04 * JDY) = 20 + 10 - 14.
                    Assert.Equal(16.0, grid.Rows(0).Cells("结果2").Value)
                    App.MainForm3.MonthPicker.Value = #5/15/2024#
@@ -87,6 +89,8 @@ Public Class ScreenTests
                    Assert.False(form.DataGrid.Columns("编码").Visible)
                    Paste("2.25" & Environment.NewLine & "x", form.DataGrid, 0, form.DataGrid.Columns("单价").Index, AddressOf form.OnGridKeyDown)
                    Assert.Equal({2.25, 0.0}, {form.DataGrid.Rows(0).Cells("单价").Value, form.DataGrid.Rows(1).Cells("单价").Value})
+                   Paste("9", form.DataGrid, 0, form.DataGrid.Columns("库存").Index, AddressOf form.OnGridKeyDown)
+                   Assert.Equal(6.0, form.DataGrid.Rows(0).Cells("库存").Value)
                    ' Leaving the grid for the button commits the pasted row, as focus does for the user.
                    form.BindingContext(form.DataGrid.DataSource).EndCurrentEdit()
                    Ui.Click(form.RefreshButton)
@@ -101,23 +105,55 @@ Public Class ScreenTests
         Assert.Equal({"螺丝", "B"}, {exported(1, 1), exported(2, 5)})
     End Sub
 
-    <Fact>
-    Public Sub UploadLoadEndsInTheErrorOfItsEmptiedConnection()
-        Directory.CreateDirectory(Path.Combine(Ui.Folder, "D:", "talsaren", "2024秋"))
+    ''' <summary>Opens a screen from its selector; its load fails with one message and it opens empty.</summary>
+    Private Shared Sub OpensEmptyAfterItsMessage(open As Action, screen As Func(Of Form), selector As Func(Of Form))
         Ui.Shown.Clear()
         Ui.Run(Sub()
                    App.MainForm.Show()
-                   Ui.Click(App.MainForm.UploadSelectorButton)
-                   Assert.Equal("2024秋", App.总账簿.学期选择框.SelectedItem)
-                   Try
-                       Ui.Click(App.总账簿.ShowButton)
-                   Catch ex As NullReferenceException
-                       Ui.Shown.Add(ex.Message)
-                   End Try
+                   open()
+                   Assert.True(screen().Visible)
+                   App.MainForm.Hide()
+                   screen().Close()
+                   selector().Close()
                End Sub)
-        ' The load's message, then Load reads a column that the empty grid lacks.
+        Assert.True(Ui.Shown.Count = 1, screen().Name & ": " & String.Join(" | ", Ui.Shown))
+    End Sub
+
+    <Fact>
+    Public Sub ScreensWhoseLoadFailsShowTheErrorAndOpenEmpty()
+        Directory.CreateDirectory(Path.Combine(Ui.Folder, "D:", "talsaren", "2024秋"))
+        MakeDatabase("货物数据/仓库B/透视仓库B.sqlite", "pw", "CREATE TABLE 透视 (编码 INTEGER PRIMARY KEY, 入库 REAL, 出库 REAL, 库存 REAL, 仓储 TEXT)")
+        ' The upload's connection string is emptied in the source.
+        OpensEmptyAfterItsMessage(Sub()
+                                      Ui.Click(App.MainForm.UploadSelectorButton)
+                                      Ui.Click(App.总账簿.ShowButton)
+                                  End Sub, Function() App.UploadForm, Function() App.总账簿)
         Assert.Contains("Data Source", Ui.Shown(0))
-        Assert.Equal(2, Ui.Shown.Count)
+        OpensEmptyAfterItsMessage(Sub()
+                                      Ui.Click(App.MainForm.GoodsSelectorButton)
+                                      App.客户详细信息.ComboBox1.SelectedItem = "仓库B"
+                                      App.客户详细信息.TextBox1.Text = "wrong"
+                                      Ui.Click(App.客户详细信息.ShowButton)
+                                  End Sub, Function() App.GridForm, Function() App.客户详细信息)
+        OpensEmptyAfterItsMessage(Sub()
+                                      Ui.Click(App.MainForm.LedgerSelectorButton)
+                                      Ui.Click(App.主窗.库存_进销存账本_查看hhhhh)
+                                  End Sub, Function() App.MainForm4, Function() App.主窗)
+        OpensEmptyAfterItsMessage(Sub()
+                                      Ui.Click(App.MainForm.EventsSelectorButton)
+                                      Ui.Click(App.StartForm.ShowButton)
+                                  End Sub, Function() App.ReportForm, Function() App.StartForm)
+        OpensEmptyAfterItsMessage(Sub()
+                                      Ui.Click(App.MainForm.DepositSelectorButton)
+                                      Ui.Click(App.CustomerIn_Out_Form.ShowButton)
+                                  End Sub, Function() App.ReportForm2, Function() App.CustomerIn_Out_Form)
+        ' With no account book selected, closing still shows the hub.
+        OpensEmptyAfterItsMessage(Sub()
+                                      Ui.Click(App.MainForm.LoginSelectorButton)
+                                      App.LoginForm.ComboBox1.SelectedIndex = -1
+                                      Ui.Click(App.LoginForm.ShowButton)
+                                  End Sub, Function() App.MonthlyReportForm, Function() App.LoginForm)
+        Ui.Run(Sub() Assert.True(App.MainForm.Visible))
     End Sub
 
 End Class
