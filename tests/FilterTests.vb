@@ -3,7 +3,8 @@ Imports LedgerEntry = AccountFilters.LedgerEntry
 
 ''' <summary>
 ''' The rules behind the month-end exports: the filters and the Calculate*/Get* helpers of
-''' AccountFilters.12 to .14 on Records and Logs set here, for the month picked on the hub.
+''' AccountFilters.RecordsAndExport, .AccountAmounts and .PriorYearAmounts on Records and Logs
+''' set here, for the month picked on the hub.
 ''' </summary>
 Public Class FilterTests
 
