@@ -13,10 +13,10 @@ Partial Module AccountFilters
         '查询条件
         Dim 总账科目 As String = My.Forms.MainForm.PasswordTextBox.Text.Trim
 
-        Dim s As String = StringTable.aag(1655813161) + 年度 + StringTable.aag(1655813155)
-        Dim 连接字符串 As String = s + StringTable.aag(1655813535) + 年度 + StringTable.aag(1655813546)
+        Dim s As String = StringTable.GetString(1655813161) + 年度 + StringTable.GetString(1655813155)
+        Dim 连接字符串 As String = s + StringTable.GetString(1655813535) + 年度 + StringTable.GetString(1655813546)
         '余额连接字符串
-        Dim ye As String = StringTable.aag(1655813448) + 连接字符串 + StringTable.aag(1655812808) + 总账科目
+        Dim ye As String = StringTable.GetString(1655813448) + 连接字符串 + StringTable.GetString(1655812808) + 总账科目
 
         Dim 选择日期 As Date = My.Forms.MainForm.PeriodPicker.Value
         Dim 年 As Integer = 选择日期.Year
@@ -24,42 +24,42 @@ Partial Module AccountFilters
         Dim 年初 As New Date(年, 1, 1)
         ' The last day of the chosen month, for example the 29th for February of a leap year.
         Dim 月末 As New Date(年, 月, Date.DaysInMonth(年, 月))
-        Dim 起始日期 As String = 年初.ToString(StringTable.aag(1655814181))
-        Dim 截至日期 As String = 月末.ToString(StringTable.aag(1655814181))
+        Dim 起始日期 As String = 年初.ToString(StringTable.GetString(1655814181))
+        Dim 截至日期 As String = 月末.ToString(StringTable.GetString(1655814181))
 
         Using conn = New SQLite.SQLiteConnection(ye)
             conn.Open()
             '科目余额
-            Dim da_ye1 As New System.Data.SQLite.SQLiteDataAdapter(StringTable.aag(1655816937), conn)
+            Dim da_ye1 As New System.Data.SQLite.SQLiteDataAdapter(StringTable.GetString(1655816937), conn)
             Dim cb_ye1 = New System.Data.SQLite.SQLiteCommandBuilder(da_ye1)
             Dim dt_ye1 As New DataTable()
 
             da_ye1.Fill(dt_ye1)
 
-            Dim da_ye2 As New System.Data.SQLite.SQLiteDataAdapter(StringTable.aag(1655816817), conn)
-            da_ye2.SelectCommand.Parameters.AddWithValue(StringTable.aag(1655820793), 截至日期)
+            Dim da_ye2 As New System.Data.SQLite.SQLiteDataAdapter(StringTable.GetString(1655816817), conn)
+            da_ye2.SelectCommand.Parameters.AddWithValue(StringTable.GetString(1655820793), 截至日期)
             Dim cb_ye2 = New System.Data.SQLite.SQLiteCommandBuilder(da_ye2)
             Dim dt_ye2 As New DataTable()
 
             da_ye2.Fill(dt_ye2)
 
-            Dim da_ye3 As New System.Data.SQLite.SQLiteDataAdapter(StringTable.aag(1655817031), conn)
-            da_ye3.SelectCommand.Parameters.AddWithValue(StringTable.aag(1655820793), 截至日期)
+            Dim da_ye3 As New System.Data.SQLite.SQLiteDataAdapter(StringTable.GetString(1655817031), conn)
+            da_ye3.SelectCommand.Parameters.AddWithValue(StringTable.GetString(1655820793), 截至日期)
             Dim cb_ye3 = New System.Data.SQLite.SQLiteCommandBuilder(da_ye3)
             Dim dt_ye3 As New DataTable()
 
             da_ye3.Fill(dt_ye3)
 
-            Dim da_ye5 As New System.Data.SQLite.SQLiteDataAdapter(StringTable.aag(1655816222), conn)
-            da_ye5.SelectCommand.Parameters.AddWithValue(StringTable.aag(1655816691), 起始日期)
-            da_ye5.SelectCommand.Parameters.AddWithValue(StringTable.aag(1655820793), 截至日期)
+            Dim da_ye5 As New System.Data.SQLite.SQLiteDataAdapter(StringTable.GetString(1655816222), conn)
+            da_ye5.SelectCommand.Parameters.AddWithValue(StringTable.GetString(1655816691), 起始日期)
+            da_ye5.SelectCommand.Parameters.AddWithValue(StringTable.GetString(1655820793), 截至日期)
             Dim cb_ye5 = New System.Data.SQLite.SQLiteCommandBuilder(da_ye5)
             Dim dt_ye5 As New DataTable()
 
             da_ye5.Fill(dt_ye5)
 
-            Dim da_ye6 As New System.Data.SQLite.SQLiteDataAdapter(StringTable.aag(1655816454), conn)
-            da_ye6.SelectCommand.Parameters.AddWithValue(StringTable.aag(1655816691), 起始日期)
+            Dim da_ye6 As New System.Data.SQLite.SQLiteDataAdapter(StringTable.GetString(1655816454), conn)
+            da_ye6.SelectCommand.Parameters.AddWithValue(StringTable.GetString(1655816691), 起始日期)
             Dim cb_ye6 = New System.Data.SQLite.SQLiteCommandBuilder(da_ye6)
             Dim dt_ye6 As New DataTable()
 
@@ -74,20 +74,20 @@ Partial Module AccountFilters
             dt_ye1.Merge(dt_ye5)
 
             '按总帐科目分组，一行展示一组内容
-            Dim dr_groups As IEnumerable(Of IGrouping(Of String, DataRow)) = dt_ye1.AsEnumerable().GroupBy(Function(row) row.Field(Of String)(StringTable.aag(1655812414)))
+            Dim dr_groups As IEnumerable(Of IGrouping(Of String, DataRow)) = dt_ye1.AsEnumerable().GroupBy(Function(row) row.Field(Of String)(StringTable.GetString(1655812414)))
             Dim sum_boies = From dr_group In dr_groups
                             Select New 账务信息 With {
                                       .总账科目 = dr_group.Key,
-                                   .初始化借方余额 = dr_group.Sum(Function(dr) dr.Field(Of Double?)(StringTable.aag(1655812453)).GetValueOrDefault()),
-                                   .初始化贷方余额 = dr_group.Sum(Function(dr) dr.Field(Of Double?)(StringTable.aag(1655812464)).GetValueOrDefault()),
-                                   .初始化本年累计借方发生额 = dr_group.Sum(Function(dr) dr.Field(Of Double?)(StringTable.aag(1655815981)).GetValueOrDefault()),
-                                   .初始化本年累计贷方发生额 = dr_group.Sum(Function(dr) dr.Field(Of Double?)(StringTable.aag(1655815986)).GetValueOrDefault()),
-                                   .累计借方发生额 = dr_group.Sum(Function(dr) dr.Field(Of Double?)(StringTable.aag(1655814253)).GetValueOrDefault()),
-                                   .累计贷方发生额 = dr_group.Sum(Function(dr) dr.Field(Of Double?)(StringTable.aag(1655814264)).GetValueOrDefault()),
-                                   .本月借方发生额 = dr_group.Sum(Function(dr) dr.Field(Of Double?)(StringTable.aag(1655814589)).GetValueOrDefault()),
-                                   .本月贷方发生额 = dr_group.Sum(Function(dr) dr.Field(Of Double?)(StringTable.aag(1655814600)).GetValueOrDefault()),
-                                   .本年累计借方发生额 = dr_group.Sum(Function(dr) dr.Field(Of Double?)(StringTable.aag(1655814615)).GetValueOrDefault()),
-                                   .本年累计贷方发生额 = dr_group.Sum(Function(dr) dr.Field(Of Double?)(StringTable.aag(1655814654)).GetValueOrDefault())
+                                   .初始化借方余额 = dr_group.Sum(Function(dr) dr.Field(Of Double?)(StringTable.GetString(1655812453)).GetValueOrDefault()),
+                                   .初始化贷方余额 = dr_group.Sum(Function(dr) dr.Field(Of Double?)(StringTable.GetString(1655812464)).GetValueOrDefault()),
+                                   .初始化本年累计借方发生额 = dr_group.Sum(Function(dr) dr.Field(Of Double?)(StringTable.GetString(1655815981)).GetValueOrDefault()),
+                                   .初始化本年累计贷方发生额 = dr_group.Sum(Function(dr) dr.Field(Of Double?)(StringTable.GetString(1655815986)).GetValueOrDefault()),
+                                   .累计借方发生额 = dr_group.Sum(Function(dr) dr.Field(Of Double?)(StringTable.GetString(1655814253)).GetValueOrDefault()),
+                                   .累计贷方发生额 = dr_group.Sum(Function(dr) dr.Field(Of Double?)(StringTable.GetString(1655814264)).GetValueOrDefault()),
+                                   .本月借方发生额 = dr_group.Sum(Function(dr) dr.Field(Of Double?)(StringTable.GetString(1655814589)).GetValueOrDefault()),
+                                   .本月贷方发生额 = dr_group.Sum(Function(dr) dr.Field(Of Double?)(StringTable.GetString(1655814600)).GetValueOrDefault()),
+                                   .本年累计借方发生额 = dr_group.Sum(Function(dr) dr.Field(Of Double?)(StringTable.GetString(1655814615)).GetValueOrDefault()),
+                                   .本年累计贷方发生额 = dr_group.Sum(Function(dr) dr.Field(Of Double?)(StringTable.GetString(1655814654)).GetValueOrDefault())
                                }
 
             ' The grouping query is deferred and runs only here.
@@ -98,10 +98,10 @@ Partial Module AccountFilters
             ' Old balance rows for this period end are removed before any new row is written;
             ' running this again for the same date replaces rather than duplicates.
             Using cmd_del_sh As New SQLiteCommand(conn)
-                cmd_del_sh.CommandText = StringTable.aag(1655816553)
+                cmd_del_sh.CommandText = StringTable.GetString(1655816553)
 
 
-                cmd_del_sh.Parameters.AddWithValue(StringTable.aag(1655820793), 截至日期)
+                cmd_del_sh.Parameters.AddWithValue(StringTable.GetString(1655820793), 截至日期)
                 cmd_del_sh.ExecuteNonQuery()
             End Using
             Using cmd_up_sh As New SQLiteCommand(conn)
@@ -109,7 +109,7 @@ Partial Module AccountFilters
 
                     ' Rows without an account form their own group under a null key and are not
                     ' written.
-                    If dr(StringTable.aag(1655812414)) IsNot DBNull.Value Then
+                    If dr(StringTable.GetString(1655812414)) IsNot DBNull.Value Then
 
 
                         '初始化金额
@@ -123,12 +123,12 @@ Partial Module AccountFilters
 
                         ' Amounts are rounded to two decimals before the zero test, so tiny
                         ' residues count as zero.
-                        jfye = CDbl(Math.Round(Convert.ToDouble(dr(StringTable.aag(1655812453))), 2))
-                        dfye = CDbl(Math.Round(Convert.ToDouble(dr(StringTable.aag(1655812464))), 2))
-                        bnljjfe = CDbl(Math.Round(Convert.ToDouble(dr(StringTable.aag(1655815981))), 2))
-                        bnljdfe = CDbl(Math.Round(Convert.ToDouble(dr(StringTable.aag(1655815986))), 2))
-                        yjff = CDbl(Math.Round(Convert.ToDouble(dr(StringTable.aag(1655814253))), 2))
-                        yjfa = CDbl(Math.Round(Convert.ToDouble(dr(StringTable.aag(1655814264))), 2))
+                        jfye = CDbl(Math.Round(Convert.ToDouble(dr(StringTable.GetString(1655812453))), 2))
+                        dfye = CDbl(Math.Round(Convert.ToDouble(dr(StringTable.GetString(1655812464))), 2))
+                        bnljjfe = CDbl(Math.Round(Convert.ToDouble(dr(StringTable.GetString(1655815981))), 2))
+                        bnljdfe = CDbl(Math.Round(Convert.ToDouble(dr(StringTable.GetString(1655815986))), 2))
+                        yjff = CDbl(Math.Round(Convert.ToDouble(dr(StringTable.GetString(1655814253))), 2))
+                        yjfa = CDbl(Math.Round(Convert.ToDouble(dr(StringTable.GetString(1655814264))), 2))
 
                         ' Accounts whose six rounded opening and cumulative amounts are all zero
                         ' get no row; the monthly amounts are not checked, so a month with only
@@ -142,12 +142,12 @@ Partial Module AccountFilters
                         ' The same command is reused for every account, so parameters must be
                         ' cleared or they would pile up across rows.
                         cmd_up_sh.Parameters.Clear()
-                        cmd_up_sh.Parameters.AddWithValue(StringTable.aag(1655820793), 截至日期)
-                        cmd_up_sh.Parameters.AddWithValue(StringTable.aag(1655815431), dr.Item(StringTable.aag(1655812414)))
-                        cmd_up_sh.Parameters.AddWithValue(StringTable.aag(1655819942), Math.Round(dr.Item(StringTable.aag(1655812453)), 2))
-                        cmd_up_sh.Parameters.AddWithValue(StringTable.aag(1655819971), Math.Round(dr.Item(StringTable.aag(1655812464)), 2))
-                        cmd_up_sh.Parameters.AddWithValue(StringTable.aag(1655820008), Math.Round(dr.Item(StringTable.aag(1655814253)), 2))
-                        cmd_up_sh.Parameters.AddWithValue(StringTable.aag(1655820017), Math.Round(dr.Item(StringTable.aag(1655814264)), 2))
+                        cmd_up_sh.Parameters.AddWithValue(StringTable.GetString(1655820793), 截至日期)
+                        cmd_up_sh.Parameters.AddWithValue(StringTable.GetString(1655815431), dr.Item(StringTable.GetString(1655812414)))
+                        cmd_up_sh.Parameters.AddWithValue(StringTable.GetString(1655819942), Math.Round(dr.Item(StringTable.GetString(1655812453)), 2))
+                        cmd_up_sh.Parameters.AddWithValue(StringTable.GetString(1655819971), Math.Round(dr.Item(StringTable.GetString(1655812464)), 2))
+                        cmd_up_sh.Parameters.AddWithValue(StringTable.GetString(1655820008), Math.Round(dr.Item(StringTable.GetString(1655814253)), 2))
+                        cmd_up_sh.Parameters.AddWithValue(StringTable.GetString(1655820017), Math.Round(dr.Item(StringTable.GetString(1655814264)), 2))
 
                         '计算开始至截止日期之间的期末
                         Dim qm1 As Double
@@ -156,28 +156,28 @@ Partial Module AccountFilters
                         ' credit 200 give -50, so 0 is written here and 50 on the credit side.
                         qm1 = jfye - dfye + yjff - yjfa
                         qm1 = If(qm1 < 0, 0, qm1)
-                        cmd_up_sh.Parameters.AddWithValue(StringTable.aag(1655819806), CDbl(Math.Round(qm1, 2)))
+                        cmd_up_sh.Parameters.AddWithValue(StringTable.GetString(1655819806), CDbl(Math.Round(qm1, 2)))
 
                         Dim qmd2 As Double
                         qmd2 = dfye - jfye + yjfa - yjff
                         qmd2 = If(qmd2 < 0, 0, qmd2)
-                        cmd_up_sh.Parameters.AddWithValue(StringTable.aag(1655819813), CDbl(Math.Round(qmd2, 2)))
+                        cmd_up_sh.Parameters.AddWithValue(StringTable.GetString(1655819813), CDbl(Math.Round(qmd2, 2)))
 
-                        cmd_up_sh.Parameters.AddWithValue(StringTable.aag(1655819824), Math.Round(dr.Item(StringTable.aag(1655814589)), 2))
-                        cmd_up_sh.Parameters.AddWithValue(StringTable.aag(1655819865), Math.Round(dr.Item(StringTable.aag(1655814600)), 2))
+                        cmd_up_sh.Parameters.AddWithValue(StringTable.GetString(1655819824), Math.Round(dr.Item(StringTable.GetString(1655814589)), 2))
+                        cmd_up_sh.Parameters.AddWithValue(StringTable.GetString(1655819865), Math.Round(dr.Item(StringTable.GetString(1655814600)), 2))
 
                         ' dt_ye6 is used only for its row count: with no rows, the initialized
                         ' year-to-date amounts are added to the queried year-to-date totals;
                         ' otherwise the totals are written as queried.
                         If dt_ye6.Rows.Count = 0 Then
-                            cmd_up_sh.Parameters.AddWithValue(StringTable.aag(1655819878), Math.Round(dr.Item(StringTable.aag(1655814615)), 2) + bnljjfe)
-                            cmd_up_sh.Parameters.AddWithValue(StringTable.aag(1655820171), Math.Round(dr.Item(StringTable.aag(1655814654)), 2) + bnljdfe)
+                            cmd_up_sh.Parameters.AddWithValue(StringTable.GetString(1655819878), Math.Round(dr.Item(StringTable.GetString(1655814615)), 2) + bnljjfe)
+                            cmd_up_sh.Parameters.AddWithValue(StringTable.GetString(1655820171), Math.Round(dr.Item(StringTable.GetString(1655814654)), 2) + bnljdfe)
                         Else
-                            cmd_up_sh.Parameters.AddWithValue(StringTable.aag(1655819878), Math.Round(dr.Item(StringTable.aag(1655814615)), 2))
-                            cmd_up_sh.Parameters.AddWithValue(StringTable.aag(1655820171), Math.Round(dr.Item(StringTable.aag(1655814654)), 2))
+                            cmd_up_sh.Parameters.AddWithValue(StringTable.GetString(1655819878), Math.Round(dr.Item(StringTable.GetString(1655814615)), 2))
+                            cmd_up_sh.Parameters.AddWithValue(StringTable.GetString(1655820171), Math.Round(dr.Item(StringTable.GetString(1655814654)), 2))
                         End If
 
-                        cmd_up_sh.CommandText = StringTable.aag(1655820204)
+                        cmd_up_sh.CommandText = StringTable.GetString(1655820204)
                         cmd_up_sh.ExecuteNonQuery()
                     End If
                 Next

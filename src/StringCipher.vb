@@ -2,7 +2,7 @@ Module StringCipher
     ''AES加密函数
     Friend Function Encrypt(ByVal text As String, ByVal password As String) As String
         ''创建一个AES对象
-        Dim aes As System.Security.Cryptography.Aes = System.Security.Cryptography.Aes.Create(StringTable.aag(1655777347))
+        Dim aes As System.Security.Cryptography.Aes = System.Security.Cryptography.Aes.Create(StringTable.GetString(1655777347))
         ''构造一个MD5对象 用来作为 密钥和IV
         ''密钥和IV需要使用相同 如果密钥为16字节 则IV也必须为16字节 我们这里使用MD5系列方法 字节数组的大小为16字节
         Dim keyBytes() As Byte = CType((New System.Security.Cryptography.MD5CryptoServiceProvider()).ComputeHash(System.Text.Encoding.Unicode.GetBytes(password)), Byte())
@@ -30,7 +30,7 @@ Module StringCipher
     ''AES解密函数
     Friend Function Decrypt(ByVal text As String, ByVal password As String) As String
         ''创建一个AES对象
-        Dim aes As System.Security.Cryptography.Aes = System.Security.Cryptography.Aes.Create(StringTable.aag(1655777347))
+        Dim aes As System.Security.Cryptography.Aes = System.Security.Cryptography.Aes.Create(StringTable.GetString(1655777347))
         ''构造一个MD5对象 用来作为 密钥和IV
         ''密钥和IV需要使用相同 如果密钥为16字节 则IV也必须为16字节 我们这里使用MD5系列方法 字节数组的大小为16字节
         Dim keyBytes() As Byte = CType((New System.Security.Cryptography.MD5CryptoServiceProvider()).ComputeHash(System.Text.Encoding.Unicode.GetBytes(password)), Byte())

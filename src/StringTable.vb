@@ -6,10 +6,6 @@ Friend Module StringTable
         Throw New InvalidOperationException("StringTable: hidden string " & id & " is not available")
     End Function
 
-    Friend Function aag(id As Integer) As String
-        Return GetString(id)
-    End Function
-
     Friend Function Decode(id As Integer) As String
         Return GetString(id)
     End Function
