@@ -11,7 +11,7 @@ Partial Module AccountFilters
         Dim 借方 As Double = 0
         Dim 贷方 As Double = 0
         ' Example: a selected date in 2024 gives 2022-12-31 as the year-end that is matched.
-        Dim 年份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Year - 2
+        Dim 年份 As Integer = MainForm.PeriodPicker.Value.Year - 2
         Dim 日期 As Date = New Date(年份, 12, 31)
 
         ' A record for this account with no date also matches, so whichever qualifying record
@@ -30,7 +30,7 @@ Partial Module AccountFilters
         Return 年初累计数
     End Function
 
-    Public Function GetDayDifference(ByVal DateTime As Date) As Double
+    Public Function GetDayDifference(ByVal 日期 As Date) As Double
         Dim 月初累计数 As Double = 0
         Dim 借方 As Double = 0
         Dim 贷方 As Double = 0
@@ -52,7 +52,7 @@ order by date desc"
 
             Using 命令 As New SQLiteCommand(查询SQL代码, 数据库连接)
                 命令.Parameters.AddWithValue("@科目名称", 科目名称)
-                命令.Parameters.AddWithValue("@查询日期", DateTime.ToString("yyyy-MM-dd"))
+                命令.Parameters.AddWithValue("@查询日期", 日期.ToString("yyyy-MM-dd"))
 
                 Using 数据读取器 As SQLiteDataReader = 命令.ExecuteReader()
                     ' Only the first row is read. With no rows the result is 0, and a NULL column
@@ -70,7 +70,7 @@ order by date desc"
         Return 月初累计数
     End Function
 
-    Public Function GetDayDifferenceTotals(ByVal DateTime As Date) As Double
+    Public Function GetDayDifferenceTotals(ByVal 日期 As Date) As Double
         Dim 月末累计数 As Double = 0
         Dim 借方 As Double = 0
         Dim 贷方 As Double = 0
@@ -90,7 +90,7 @@ order by date desc"
 
             Using 命令 As New SQLiteCommand(查询SQL代码, 数据库连接)
                 命令.Parameters.AddWithValue("@科目名称", 科目名称)
-                命令.Parameters.AddWithValue("@查询日期", DateTime.ToString("yyyy-MM-dd"))
+                命令.Parameters.AddWithValue("@查询日期", 日期.ToString("yyyy-MM-dd"))
 
                 Using 数据读取器 As SQLiteDataReader = 命令.ExecuteReader()
                     If 数据读取器.Read() Then
@@ -105,7 +105,7 @@ order by date desc"
         Return 月末累计数
     End Function
 
-    Public Function GetDayDifferenceCounts(ByVal DateTime As Date) As Double
+    Public Function GetDayDifferenceCounts(ByVal 日期 As Date) As Double
         Dim 季末累计数 As Double = 0
         Dim 借方 As Double = 0
         Dim 贷方 As Double = 0
@@ -125,7 +125,7 @@ order by date desc"
 
             Using 命令 As New SQLiteCommand(查询SQL代码, 数据库连接)
                 命令.Parameters.AddWithValue("@科目名称", 科目名称)
-                命令.Parameters.AddWithValue("@查询日期", DateTime.ToString("yyyy-MM-dd"))
+                命令.Parameters.AddWithValue("@查询日期", 日期.ToString("yyyy-MM-dd"))
 
                 Using 数据读取器 As SQLiteDataReader = 命令.ExecuteReader()
                     If 数据读取器.Read() Then
@@ -140,7 +140,7 @@ order by date desc"
         Return 季末累计数
     End Function
 
-    Public Function GetDayDifferenceDetails(ByVal DateTime As Date) As Double
+    Public Function GetDayDifferenceDetails(ByVal 日期 As Date) As Double
         Dim 累计数 As Double = 0
         Dim 借方 As Double = 0
         Dim 贷方 As Double = 0
@@ -156,7 +156,7 @@ order by date desc"
             数据库连接.Open()
 
             Using 命令 As New SQLiteCommand(查询SQL代码, 数据库连接)
-                命令.Parameters.AddWithValue("@查询日期", DateTime.ToString("yyyy-MM-dd"))
+                命令.Parameters.AddWithValue("@查询日期", 日期.ToString("yyyy-MM-dd"))
 
                 Using 数据读取器 As SQLiteDataReader = 命令.ExecuteReader()
                     If 数据读取器.Read() Then
@@ -175,8 +175,8 @@ order by date desc"
     ''' 获取某科目在所选日期所在季度的本季累计发生数。
     ''' </summary>
     Public Function GetQuarterTotal(科目名称 As String) As Double
-        Dim 年份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Year
-        Dim 月份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Month
+        Dim 年份 As Integer = MainForm.PeriodPicker.Value.Year
+        Dim 月份 As Integer = MainForm.PeriodPicker.Value.Month
         ' Example: month 8 gives quarter (7 \ 3) + 1 = 3, which runs from July 1 to September 30.
         Dim 季度 As Integer = ((月份 - 1) \ 3) + 1
         Dim 季度开始月份 As Integer = (季度 - 1) * 3 + 1
@@ -201,8 +201,8 @@ order by date desc"
     ''' 获取某科目在所选月份月末的本月借方数。
     ''' </summary>
     Public Function GetCurrentMonthValue(科目名称 As String) As Double
-        Dim 年份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Year ' 获取当前选择的年份
-        Dim 月份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Month ' 获取当前选择的月份
+        Dim 年份 As Integer = MainForm.PeriodPicker.Value.Year ' 获取当前选择的年份
+        Dim 月份 As Integer = MainForm.PeriodPicker.Value.Month ' 获取当前选择的月份
         Dim 截至日期 As Date = New Date(年份, 月份, DateTime.DaysInMonth(年份, 月份)) ' 确定本月的最后一天
         ' Only a record dated exactly on the month-end matches. Records on other days of the month
         ' are ignored.
@@ -218,8 +218,8 @@ order by date desc"
     ''' 获取某科目在所选月份月末的本年累计借方数。
     ''' </summary>
     Public Function GetMonthAmount(科目名称 As String) As Double
-        Dim 年份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Year
-        Dim 月份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Month
+        Dim 年份 As Integer = MainForm.PeriodPicker.Value.Year
+        Dim 月份 As Integer = MainForm.PeriodPicker.Value.Month
         Dim 截至日期 As Date = New Date(年份, 月份, DateTime.DaysInMonth(年份, 月份))
         Dim 本年累计借方 As Double = 0
         Dim 符合条件的记录 = Records.FirstOrDefault(Function(s) s.AccountCode = 科目名称 AndAlso s.PostedDate = 截至日期)
@@ -231,12 +231,12 @@ order by date desc"
 
     Public Function GetMonthEndValue(科目名称 As String) As Double
         Dim 会计账套源数据路径 As String = MainForm.editions.SelectedItem.ToString
-        Dim 搜索框内容 As String = MainForm.PasswordTextBox.Text.Trim
+        Dim 密码 As String = MainForm.PasswordTextBox.Text.Trim
         Dim 账套文件夹路径 As String = "" & 会计账套源数据路径 & ""
         Dim 数据库路径 As String = 账套文件夹路径 & "" & 会计账套源数据路径 & ".db"
-        Dim 连接字符串 As String = New SQLiteConnectionStringBuilder With {.DataSource = 数据库路径, .Version = 3, .Password = 搜索框内容}.ConnectionString
-        Dim 年份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Year
-        Dim 月份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Month
+        Dim 连接字符串 As String = New SQLiteConnectionStringBuilder With {.DataSource = 数据库路径, .Version = 3, .Password = 密码}.ConnectionString
+        Dim 年份 As Integer = MainForm.PeriodPicker.Value.Year
+        Dim 月份 As Integer = MainForm.PeriodPicker.Value.Month
         Dim 月末日期 As Date = New Date(年份, 月份, DateTime.DaysInMonth(年份, 月份))
         Dim 查询日期 As String = 月末日期.ToString("yyyy-MM-dd")
         Dim 月末数 As Double = 0
@@ -263,12 +263,12 @@ order by date desc"
 
     Public Function GetMonthEndTotal(科目名称 As String) As Double
         Dim 会计账套源数据路径 As String = MainForm.editions.SelectedItem.ToString
-        Dim 搜索框内容 As String = MainForm.PasswordTextBox.Text.Trim
+        Dim 密码 As String = MainForm.PasswordTextBox.Text.Trim
         Dim 账套文件夹路径 As String = "" & 会计账套源数据路径 & ""
         Dim 数据库路径 As String = 账套文件夹路径 & "" & 会计账套源数据路径 & ".db"
-        Dim 连接字符串 As String = New SQLiteConnectionStringBuilder With {.DataSource = 数据库路径, .Version = 3, .Password = 搜索框内容}.ConnectionString
-        Dim 年份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Year
-        Dim 月份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Month
+        Dim 连接字符串 As String = New SQLiteConnectionStringBuilder With {.DataSource = 数据库路径, .Version = 3, .Password = 密码}.ConnectionString
+        Dim 年份 As Integer = MainForm.PeriodPicker.Value.Year
+        Dim 月份 As Integer = MainForm.PeriodPicker.Value.Month
         Dim 月末日期 As Date = New Date(年份, 月份, DateTime.DaysInMonth(年份, 月份))
         Dim 查询日期 As String = 月末日期.ToString("yyyy-MM-dd")
         Dim 月末合计 As Double = 0
@@ -295,12 +295,12 @@ order by date desc"
 
     Public Function GetQuarterSqlTotal(科目名称 As String) As Double
         Dim 会计账套源数据路径 As String = MainForm.editions.SelectedItem.ToString
-        Dim 搜索框内容 As String = MainForm.PasswordTextBox.Text.Trim
+        Dim 密码 As String = MainForm.PasswordTextBox.Text.Trim
         Dim 账套文件夹路径 As String = "" & 会计账套源数据路径 & ""
         Dim 数据库路径 As String = 账套文件夹路径 & "" & 会计账套源数据路径 & ".db"
-        Dim 连接字符串 As String = New SQLiteConnectionStringBuilder With {.DataSource = 数据库路径, .Version = 3, .Password = 搜索框内容}.ConnectionString
-        Dim 年份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Year
-        Dim 月份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Month
+        Dim 连接字符串 As String = New SQLiteConnectionStringBuilder With {.DataSource = 数据库路径, .Version = 3, .Password = 密码}.ConnectionString
+        Dim 年份 As Integer = MainForm.PeriodPicker.Value.Year
+        Dim 月份 As Integer = MainForm.PeriodPicker.Value.Month
         Dim 季度 As Integer = ((月份 - 1) \ 3) + 1
         Dim 季度开始月份 As Integer = (季度 - 1) * 3 + 1
         Dim 季度结束月份 As Integer = 季度 * 3
@@ -335,8 +335,8 @@ order by date desc"
     ''' 获取某科目在所选月份月末的本年累计贷方数。
     ''' </summary>
     Public Function GetMonthSecondaryValue(科目名称 As String) As Double
-        Dim 年份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Year
-        Dim 月份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Month
+        Dim 年份 As Integer = MainForm.PeriodPicker.Value.Year
+        Dim 月份 As Integer = MainForm.PeriodPicker.Value.Month
         Dim 截至日期 As Date = New Date(年份, 月份, DateTime.DaysInMonth(年份, 月份))
         Dim 本年累计贷方 As Double = 0
         Dim 符合条件的记录 = Records.FirstOrDefault(Function(s) s.AccountCode = 科目名称 AndAlso s.PostedDate = 截至日期)
@@ -352,8 +352,8 @@ order by date desc"
     Public Function GetPreviousYearValue(科目名称 As String) As Double
         ' The month-end is worked out from the prior year's calendar. For example, a selected
         ' 2024-02 gives 2023-02-28.
-        Dim 年份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Year - 1 ' 上一年
-        Dim 月份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Month ' 当前月份
+        Dim 年份 As Integer = MainForm.PeriodPicker.Value.Year - 1 ' 上一年
+        Dim 月份 As Integer = MainForm.PeriodPicker.Value.Month ' 当前月份
         Dim 上年底日期 As Date = New Date(年份, 月份, DateTime.DaysInMonth(年份, 月份)) ' 上年同月的最后一天
 
         ' 在科目总账表中找到指定科目名称的记录
@@ -369,8 +369,8 @@ order by date desc"
     End Function
 
     Public Function GetMonthlySumTotal(科目名称 As String) As Double
-        Dim 年份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Year
-        Dim 月份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Month
+        Dim 年份 As Integer = MainForm.PeriodPicker.Value.Year
+        Dim 月份 As Integer = MainForm.PeriodPicker.Value.Month
         Dim 月末日期 As Date = New Date(年份, 月份, DateTime.DaysInMonth(年份, 月份))
         Dim 符合条件的记录 = Logs.Where(Function(l) l.Label = 科目名称 AndAlso l.Date = 月末日期)
         ' Sum over nullable values skips Nothing entries and returns 0 for an empty set, so .Value
@@ -379,16 +379,16 @@ order by date desc"
     End Function
 
     Public Function GetMonthlyPairTotal(科目名称 As String) As Double
-        Dim 年份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Year
-        Dim 月份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Month
+        Dim 年份 As Integer = MainForm.PeriodPicker.Value.Year
+        Dim 月份 As Integer = MainForm.PeriodPicker.Value.Month
         Dim 月末日期 As Date = New Date(年份, 月份, DateTime.DaysInMonth(年份, 月份))
         Dim 符合条件的记录 = Logs.Where(Function(l) l.Label = 科目名称 AndAlso l.Date = 月末日期)
         Return 符合条件的记录.Sum(Function(l) l.Credit).Value
     End Function
 
     Public Function GetQuarterlySum(科目名称 As String) As Double
-        Dim 年份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Year
-        Dim 月份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Month
+        Dim 年份 As Integer = MainForm.PeriodPicker.Value.Year
+        Dim 月份 As Integer = MainForm.PeriodPicker.Value.Month
         Dim 季度 As Integer = ((月份 - 1) \ 3) + 1
         Dim 季度开始月份 As Integer = (季度 - 1) * 3 + 1
         Dim 季度结束月份 As Integer = 季度 * 3
@@ -400,8 +400,8 @@ order by date desc"
     End Function
 
     Public Function GetQuarterlySumAlt(科目名称 As String) As Double
-        Dim 年份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Year
-        Dim 月份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Month
+        Dim 年份 As Integer = MainForm.PeriodPicker.Value.Year
+        Dim 月份 As Integer = MainForm.PeriodPicker.Value.Month
         Dim 季度 As Integer = ((月份 - 1) \ 3) + 1
         Dim 季度开始月份 As Integer = (季度 - 1) * 3 + 1
         Dim 季度结束月份 As Integer = 季度 * 3
@@ -412,7 +412,7 @@ order by date desc"
     End Function
 
     Public Function GetYearToDateAmount(科目名称 As String) As Double
-        Dim 年份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Year
+        Dim 年份 As Integer = MainForm.PeriodPicker.Value.Year
         ' Each log for this account must carry a date, because .Value is read on it once the name
         ' matches.
         Dim 本年借方合计 As Double? = Logs.Where(Function(l) l.Label = 科目名称 AndAlso l.Date.Value.Year = 年份).Sum(Function(l) l.Debit)
@@ -429,7 +429,7 @@ order by date desc"
     End Function
 
     Public Function GetPriorYearToDateAmount(科目名称 As String) As Double
-        Dim 年份 As Integer = CType(MainForm.PeriodPicker.Value, Date).Year
+        Dim 年份 As Integer = MainForm.PeriodPicker.Value.Year
         ' Each log for this account must carry a date, because .Value is read on it once the name
         ' matches.
         Dim 本年贷方合计 As Double? = Logs.Where(Function(l) l.Label = 科目名称 AndAlso l.Date.Value.Year = 年份).Sum(Function(l) l.Credit)

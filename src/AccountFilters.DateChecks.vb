@@ -14,14 +14,14 @@ Partial Friend Module AccountFilters
         Dim 库名称 = My.Forms.MainForm.editions.SelectedItem.ToString
         ' Trim means leading and trailing spaces typed in the box are never part of the password.
         Dim 库密码 = My.Forms.MainForm.PasswordTextBox.Text.Trim()
-        Dim 年月 As String = StringTable.Decode(1655813161) & 库名称 & StringTable.Decode(1655813155)
-        Dim 年月日 As String = 年月 & StringTable.Decode(1655813535) & 库名称 & StringTable.Decode(1655813546)
+        Dim 账套所在文件夹 As String = StringTable.Decode(1655813161) & 库名称 & StringTable.Decode(1655813155)
+        Dim 账套路径 As String = 账套所在文件夹 & StringTable.Decode(1655813535) & 库名称 & StringTable.Decode(1655813546)
         ' The connection string is rebuilt from the current form state on every call, so a change
         ' of book or password applies to the next call.
-        Dim SQLite3 As String = StringTable.Decode(1655813448) & 年月日 & StringTable.Decode(1655812808) & 库密码
+        Dim 数据库连接字符串 As String = StringTable.Decode(1655813448) & 账套路径 & StringTable.Decode(1655812808) & 库密码
         存在日期 = False
         ' Using closes the connection even when Open or the query throws.
-        Using 数据库连接 As New SQLiteConnection(SQLite3)
+        Using 数据库连接 As New SQLiteConnection(数据库连接字符串)
             数据库连接.Open()
             ' The date is bound as text in a fixed pattern rather than as a Date, so a match
             ' depends on the stored dates using that same text form.
@@ -53,11 +53,11 @@ Partial Friend Module AccountFilters
         Dim 存在日期 As Boolean
         Dim 库名称 = My.Forms.MainForm.editions.SelectedItem.ToString
         Dim 库密码 = My.Forms.MainForm.PasswordTextBox.Text.Trim()
-        Dim 年月 As String = StringTable.Decode(1655813161) & 库名称 & StringTable.Decode(1655813155)
-        Dim 年月日 As String = 年月 & StringTable.Decode(1655813535) & 库名称 & StringTable.Decode(1655813546)
-        Dim SQLite3 As String = StringTable.Decode(1655813448) & 年月日 & StringTable.Decode(1655812808) & 库密码
+        Dim 账套所在文件夹 As String = StringTable.Decode(1655813161) & 库名称 & StringTable.Decode(1655813155)
+        Dim 账套路径 As String = 账套所在文件夹 & StringTable.Decode(1655813535) & 库名称 & StringTable.Decode(1655813546)
+        Dim 数据库连接字符串 As String = StringTable.Decode(1655813448) & 账套路径 & StringTable.Decode(1655812808) & 库密码
         存在日期 = False
-        Using 数据库连接 As New SQLiteConnection(SQLite3)
+        Using 数据库连接 As New SQLiteConnection(数据库连接字符串)
             数据库连接.Open()
             Using 命令 As New SQLiteCommand(StringTable.Decode(1655779251), 数据库连接)
                 命令.Parameters.AddWithValue(StringTable.Decode(1655778433), StringTable.Decode(1655775856))
@@ -87,11 +87,11 @@ Partial Friend Module AccountFilters
         Dim 存在日期 As Boolean
         Dim 库名称 = My.Forms.MainForm.editions.SelectedItem.ToString
         Dim 库密码 = My.Forms.MainForm.PasswordTextBox.Text.Trim()
-        Dim 年月 As String = StringTable.Decode(1655813161) & 库名称 & StringTable.Decode(1655813155)
-        Dim 年月日 As String = 年月 & StringTable.Decode(1655813535) & 库名称 & StringTable.Decode(1655813546)
-        Dim SQLite3 As String = StringTable.Decode(1655813448) & 年月日 & StringTable.Decode(1655812808) & 库密码
+        Dim 账套所在文件夹 As String = StringTable.Decode(1655813161) & 库名称 & StringTable.Decode(1655813155)
+        Dim 账套路径 As String = 账套所在文件夹 & StringTable.Decode(1655813535) & 库名称 & StringTable.Decode(1655813546)
+        Dim 数据库连接字符串 As String = StringTable.Decode(1655813448) & 账套路径 & StringTable.Decode(1655812808) & 库密码
         存在日期 = False
-        Using 数据库连接 As New SQLiteConnection(SQLite3)
+        Using 数据库连接 As New SQLiteConnection(数据库连接字符串)
             数据库连接.Open()
             Using 命令 As New SQLiteCommand(StringTable.Decode(1655778346), 数据库连接)
                 命令.Parameters.AddWithValue(StringTable.Decode(1655778811), StringTable.Decode(1655775384))
@@ -117,11 +117,11 @@ Partial Friend Module AccountFilters
         Dim 存在日期 As Boolean
         Dim 库名称 = My.Forms.MainForm.editions.SelectedItem.ToString
         Dim 库密码 = My.Forms.MainForm.PasswordTextBox.Text.Trim()
-        Dim 年月 As String = StringTable.Decode(1655813161) & 库名称 & StringTable.Decode(1655813155)
-        Dim 年月日 As String = 年月 & StringTable.Decode(1655813535) & 库名称 & StringTable.Decode(1655813546)
-        Dim SQLite3 As String = StringTable.Decode(1655813448) & 年月日 & StringTable.Decode(1655812808) & 库密码
+        Dim 账套所在文件夹 As String = StringTable.Decode(1655813161) & 库名称 & StringTable.Decode(1655813155)
+        Dim 账套路径 As String = 账套所在文件夹 & StringTable.Decode(1655813535) & 库名称 & StringTable.Decode(1655813546)
+        Dim 数据库连接字符串 As String = StringTable.Decode(1655813448) & 账套路径 & StringTable.Decode(1655812808) & 库密码
         存在日期 = False
-        Using 数据库连接 As New SQLiteConnection(SQLite3)
+        Using 数据库连接 As New SQLiteConnection(数据库连接字符串)
             数据库连接.Open()
             Using 命令 As New SQLiteCommand(StringTable.Decode(1655778611), 数据库连接)
                 命令.Parameters.AddWithValue(StringTable.Decode(1655778028), StringTable.Decode(1655775616))
@@ -144,11 +144,11 @@ Partial Friend Module AccountFilters
         Dim 存在日期 As Boolean
         Dim 库名称 = My.Forms.MainForm.editions.SelectedItem.ToString
         Dim 库密码 = My.Forms.MainForm.PasswordTextBox.Text.Trim()
-        Dim 年月 As String = StringTable.Decode(1655813161) & 库名称 & StringTable.Decode(1655813155)
-        Dim 年月日 As String = 年月 & StringTable.Decode(1655813535) & 库名称 & StringTable.Decode(1655813546)
-        Dim SQLite3 As String = StringTable.Decode(1655813448) & 年月日 & StringTable.Decode(1655812808) & 库密码
+        Dim 账套所在文件夹 As String = StringTable.Decode(1655813161) & 库名称 & StringTable.Decode(1655813155)
+        Dim 账套路径 As String = 账套所在文件夹 & StringTable.Decode(1655813535) & 库名称 & StringTable.Decode(1655813546)
+        Dim 数据库连接字符串 As String = StringTable.Decode(1655813448) & 账套路径 & StringTable.Decode(1655812808) & 库密码
         存在日期 = False
-        Using 数据库连接 As New SQLiteConnection(SQLite3)
+        Using 数据库连接 As New SQLiteConnection(数据库连接字符串)
             数据库连接.Open()
             Using 命令 As New SQLiteCommand(StringTable.Decode(1655777820), 数据库连接)
                 命令.Parameters.AddWithValue(StringTable.Decode(1655778252), StringTable.Decode(1655775742))
@@ -175,12 +175,12 @@ Partial Friend Module AccountFilters
     Public Function AccountExists(ByVal 名称 As String) As Boolean
         Dim 库名称 = My.Forms.MainForm.editions.SelectedItem.ToString
         Dim 库密码 = My.Forms.MainForm.PasswordTextBox.Text.Trim()
-        Dim 年月 As String = StringTable.Decode(1655813161) & 库名称 & StringTable.Decode(1655813155)
-        Dim 年月日 As String = 年月 & StringTable.Decode(1655813535) & 库名称 & StringTable.Decode(1655813546)
-        Dim SQLite3 As String = StringTable.Decode(1655813448) & 年月日 & StringTable.Decode(1655812808) & 库密码
+        Dim 账套所在文件夹 As String = StringTable.Decode(1655813161) & 库名称 & StringTable.Decode(1655813155)
+        Dim 账套路径 As String = 账套所在文件夹 & StringTable.Decode(1655813535) & 库名称 & StringTable.Decode(1655813546)
+        Dim 数据库连接字符串 As String = StringTable.Decode(1655813448) & 账套路径 & StringTable.Decode(1655812808) & 库密码
         Dim 存在库存 As Boolean
         存在库存 = False
-        Using 数据库连接 As New SQLiteConnection(SQLite3)
+        Using 数据库连接 As New SQLiteConnection(数据库连接字符串)
             数据库连接.Open()
             ' 名称 is passed as a parameter, not spliced into the SQL text, so quotes in a name do
             ' not change the statement.
@@ -204,10 +204,10 @@ Partial Friend Module AccountFilters
         Try
             Dim 库名称 = My.Forms.MainForm.editions.SelectedItem.ToString
             Dim 库密码 = My.Forms.MainForm.PasswordTextBox.Text.Trim()
-            Dim 年月 As String = StringTable.Decode(1655813161) & 库名称 & StringTable.Decode(1655813155)
-            Dim 年月日 As String = 年月 & StringTable.Decode(1655813535) & 库名称 & StringTable.Decode(1655813546)
-            Dim SQLite3 As String = StringTable.Decode(1655813448) & 年月日 & StringTable.Decode(1655812808) & 库密码
-            Using 数据库连接 As New SQLiteConnection(SQLite3)
+            Dim 账套所在文件夹 As String = StringTable.Decode(1655813161) & 库名称 & StringTable.Decode(1655813155)
+            Dim 账套路径 As String = 账套所在文件夹 & StringTable.Decode(1655813535) & 库名称 & StringTable.Decode(1655813546)
+            Dim 数据库连接字符串 As String = StringTable.Decode(1655813448) & 账套路径 & StringTable.Decode(1655812808) & 库密码
+            Using 数据库连接 As New SQLiteConnection(数据库连接字符串)
                 数据库连接.Open()
                 ' The row count from ExecuteNonQuery is discarded, so success is assumed whenever
                 ' no exception is thrown.

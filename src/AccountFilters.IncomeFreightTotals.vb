@@ -2,8 +2,8 @@ Imports System.Data.SQLite
 
 Partial Module AccountFilters
     ''' <summary>
-    ''' Totals every record of the database chosen in DataBaseCombobox. A selection must exist, or
-    ''' SelectedItem.ToString throws.
+    ''' Totals every record of the database chosen in the hub's editions box. A selection must
+    ''' exist, or SelectedItem.ToString throws.
     ''' </summary>
     Public Sub UpdateSelectedItemTotals()
         Try
@@ -13,7 +13,6 @@ Partial Module AccountFilters
             Dim Datatable1 As DataTable
             Dim Datatable2 As DataTable
             Dim strFile As String = MainForm.editions.SelectedItem.ToString
-            Dim connectionStr As String = "Data Source=" & "\data\" & strFile & ".dll;Pooling=true;FailIfMissing=false"
             Dim conn As String = "/data/" & strFile & ".dll"
             Dim strsql As String = ("Data Source=" & conn & ";" & "Max Buffer Size=65536;Pooling=true;FailIfMissing=true")
             Dim sql As String
@@ -89,17 +88,13 @@ Partial Module AccountFilters
         End Try
     End Sub
     ''' <summary>
-    ''' Same totals as UpdateSelectedItemTotals, but ds is used directly as the Data Source.
+    ''' Same totals as UpdateSelectedItemTotals, but databasePath is used directly as the Data Source.
     ''' </summary>
-    Public Sub UpdateTotalsForConnection(ByVal ds As String)
+    Public Sub UpdateTotalsForConnection(ByVal databasePath As String)
         Try
-            ' The combobox selection is read here too; with nothing selected it is empty, since ds
-            ' names the database.
-            Dim strFile As String = Convert.ToString(MainForm.editions.SelectedItem)
-            Dim strFile2 As String = ds
             ' With FailIfMissing=true, Open fails on a missing file instead of creating an empty
             ' database.
-            Dim strsql As String = ("Data Source=" & strFile2 & ";" & "Max Buffer Size=65536;Pooling=true;FailIfMissing=true")
+            Dim strsql As String = ("Data Source=" & databasePath & ";" & "Max Buffer Size=65536;Pooling=true;FailIfMissing=true")
             Dim sql As String
             Dim incomeSum As Double
             Dim incomeTotal As Double
@@ -169,8 +164,8 @@ Partial Module AccountFilters
         End Try
     End Sub
     ''' <summary>
-    ''' Totals for the calendar month of show_date, read from the selected database, written into
-    ''' grid rows 4 to 6.
+    ''' Totals for the calendar month of the hub's PeriodPicker, read from the selected database,
+    ''' written into grid rows 4 to 6.
     ''' </summary>
     Sub UpdateCurrentMonthTotals()
         Try
@@ -180,10 +175,9 @@ Partial Module AccountFilters
             Dim Datatable1 As DataTable
             Dim Datatable2 As DataTable
             Dim strFile As String = MainForm.editions.SelectedItem.ToString
-            Dim connectionStr As String = "Data Source=" & "\data\" & strFile & ".dll;Pooling=true;FailIfMissing=false"
             Dim conn As String = "/data/" & strFile & ".dll"
             Dim strsql As String = ("Data Source=" & conn & ";" & "Max Buffer Size=65536;Pooling=true;FailIfMissing=true")
-            ' Only the year and month of show_date are used, so any day in the month gives the
+            ' Only the year and month of PeriodPicker are used, so any day in the month gives the
             ' same range.
             Dim selectedDate = MainForm.PeriodPicker.Value
             Dim year1, month1 As Integer
@@ -267,20 +261,16 @@ Partial Module AccountFilters
         End Try
     End Sub
     ''' <summary>
-    ''' Month totals like UpdateCurrentMonthTotals, but read from the database at path ds.
+    ''' Month totals like UpdateCurrentMonthTotals, but read from the database at databasePath.
     ''' </summary>
-    Sub UpdateMonthTotalsForItem(ByVal ds As String)
+    Sub UpdateMonthTotalsForItem(ByVal databasePath As String)
         Try
             Dim rowcount As Integer
             Dim Datatable3 As DataTable
             Dim DataRow3 As DataRow
             Dim Datatable1 As DataTable
             Dim Datatable2 As DataTable
-            ' The selection is read even here; with nothing selected in DataBaseCombobox it is
-            ' empty.
-            Dim strFile As String = Convert.ToString(MainForm.editions.SelectedItem)
-            Dim strFile2 As String = ds
-            Dim strsql As String = ("Data Source=" & strFile2 & ";" & "Max Buffer Size=65536;Pooling=true;FailIfMissing=true")
+            Dim strsql As String = ("Data Source=" & databasePath & ";" & "Max Buffer Size=65536;Pooling=true;FailIfMissing=true")
             Dim selectedDate = MainForm.PeriodPicker.Value
             Dim year1, month1 As Integer
             year1 = selectedDate.Year

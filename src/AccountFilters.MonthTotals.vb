@@ -10,8 +10,7 @@ Partial Module AccountFilters
     Public Sub WriteTotalsForSource(ByVal source As String)
         Try
             Dim company As String = MainForm.editions.SelectedItem.ToString
-            Dim dbSrc As String = source
-            Dim constr As String = StringTable.GetString(1655813448) & dbSrc & StringTable.GetString(1655828088)
+            Dim constr As String = StringTable.GetString(1655813448) & source & StringTable.GetString(1655828088)
 
             Dim selected As Date = MainForm.PeriodPicker.Value
             Dim year As Integer = selected.Year
@@ -194,8 +193,7 @@ Partial Module AccountFilters
     Public Sub WriteMonthTotalsFor(ByVal source As String)
         Try
             Dim company As String = MainForm.editions.SelectedItem.ToString
-            Dim dbSrc As String = source
-            Dim constr As String = StringTable.GetString(1655813448) & dbSrc & StringTable.GetString(1655828088)
+            Dim constr As String = StringTable.GetString(1655813448) & source & StringTable.GetString(1655828088)
 
             Dim selected As Date = MainForm.PeriodPicker.Value
             Dim year As Integer = selected.Year

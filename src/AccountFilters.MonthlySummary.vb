@@ -4,7 +4,7 @@ Partial Module AccountFilters
 
     ''' <summary>
     ''' Reads the month's two line lists for the chosen account set and places them side by side by
-    ''' row index. It then writes thirteen column totals and two grand totals into HandoverGrid.
+    ''' row index. It then writes thirteen column totals and two grand totals into SummaryGridView.
     ''' </summary>
     Public Sub BuildMonthlySummary()
 

@@ -2,12 +2,9 @@ Imports System.Data.SQLite
 
 Partial Module AccountFilters
     Public Sub PopulateMonthlyTotals(ByVal databasePath As String)
-        Dim pathText As String
         Dim connectionString As String
         Try
-            Dim selectedText = Convert.ToString(My.Forms.MainForm.editions.SelectedItem)
-            pathText = databasePath
-            connectionString = StringTable.GetString(1655813448) + pathText + (StringTable.GetString(1655828088))
+            connectionString = StringTable.GetString(1655813448) + databasePath + StringTable.GetString(1655828088)
             Dim sql As String
             Dim selectedDate As DateTime = My.Forms.MainForm.PeriodPicker.Value
             Dim selectedYear = selectedDate.Year

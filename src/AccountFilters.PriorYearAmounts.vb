@@ -3,69 +3,69 @@ Partial Module AccountFilters
     ''' <summary>
     ''' Opening amount for a code from last year's debits.
     ''' </summary>
-    Function ComputePriorYearAmount(ByVal [as] As String) As Double
-        Dim t As New CodeYearRangeFilter()
-        t._code = [as]
+    Function ComputePriorYearAmount(ByVal 科目 As String) As Double
+        Dim 查询对象 As New CodeYearRangeFilter()
+        查询对象._code = 科目
         Dim 当前 As DateTime = My.Forms.MainForm.PeriodPicker.Value
-        t._year = 当前.Year - 1
+        查询对象._year = 当前.Year - 1
         Dim 月 As Integer = 当前.Month
         ' Last day of the selected month one year back; DaysInMonth covers leap years, e.g.
         ' February 2025 gives 2024-02-28.
-        t._endDate = New DateTime(t._year, 月, DateTime.DaysInMonth(t._year, 月))
+        查询对象._endDate = New DateTime(查询对象._year, 月, DateTime.DaysInMonth(查询对象._year, 月))
 
-        Dim X1 = (From 对象 In Logs
-             Where t.MatchesCodeYearUpToDate(对象)).Sum(Function(c) c.Debit)
+        Dim 本期发生额 = (From 对象 In Logs
+             Where 查询对象.MatchesCodeYearUpToDate(对象)).Sum(Function(c) c.Debit)
 
-        Dim X2 = (From 对象 In Logs
-             Where t.MatchesCodePositiveAmount(对象)).Sum(Function(c) c.Balance.GetValueOrDefault())
+        Dim 期初余额 = (From 对象 In Logs
+             Where 查询对象.MatchesCodePositiveAmount(对象)).Sum(Function(c) c.Balance.GetValueOrDefault())
 
         ' Earliest year among dated entries; with none dated it equals last year, so balances are
         ' added.
-        Dim last As Integer = If(Not (From 对象 In Logs Where 对象.[Date] IsNot Nothing).Any,
-                                  t._year,
+        Dim 最早年份 As Integer = If(Not (From 对象 In Logs Where 对象.[Date] IsNot Nothing).Any,
+                                  查询对象._year,
                                   (From 对象 In Logs Where 对象.[Date] IsNot Nothing).Min(Function(c) c.[Date].GetValueOrDefault().Year)
                                   )
 
-        Dim 余数为0 As Boolean = (t._year = last)
+        Dim 是最早年份 As Boolean = (查询对象._year = 最早年份)
 
-        Dim 有记录 = Logs.Any(AddressOf t.MatchesCodeAndYear)
+        Dim 有记录 = Logs.Any(AddressOf 查询对象.MatchesCodeAndYear)
         ' Zero when no entry matches the code in last year; balances join debits only when last
         ' year is the earliest on record.
-        Dim Y0 = If(Not 有记录, 0,
-            If(余数为0, X1 + X2, X1)
+        Dim 上年累计数 = If(Not 有记录, 0,
+            If(是最早年份, 本期发生额 + 期初余额, 本期发生额)
             )
-        Return Y0
+        Return 上年累计数
     End Function
 
     ''' <summary>
     ''' Same rules as above, by label and summing credits.
     ''' </summary>
-    Function ComputePriorYearBalance(ByVal [as] As String) As Double
-        Dim t As New LabelYearRangeFilter()
-        t.Label = [as]
+    Function ComputePriorYearBalance(ByVal 科目 As String) As Double
+        Dim 查询对象 As New LabelYearRangeFilter()
+        查询对象.Label = 科目
         Dim 当前 As DateTime = My.Forms.MainForm.PeriodPicker.Value
-        t.Year = 当前.Year - 1
+        查询对象.Year = 当前.Year - 1
         Dim 月 As Integer = 当前.Month
-        t.EndDate = New DateTime(t.Year, 月, DateTime.DaysInMonth(t.Year, 月))
+        查询对象.EndDate = New DateTime(查询对象.Year, 月, DateTime.DaysInMonth(查询对象.Year, 月))
 
-        Dim X1 = (From 对象 In Logs
-             Where t.MatchesYearRange(对象)).Sum(Function(c) c.Credit)
+        Dim 本期发生额 = (From 对象 In Logs
+             Where 查询对象.MatchesYearRange(对象)).Sum(Function(c) c.Credit)
 
-        Dim X2 = (From 对象 In Logs
-             Where t.HasPositiveAmount(对象)).Sum(Function(c) c.Balance.GetValueOrDefault())
+        Dim 期初余额 = (From 对象 In Logs
+             Where 查询对象.HasPositiveAmount(对象)).Sum(Function(c) c.Balance.GetValueOrDefault())
 
-        Dim last As Integer = If(Not (From 对象 In Logs Where 对象.[Date] IsNot Nothing).Any,
-                                  t.Year,
+        Dim 最早年份 As Integer = If(Not (From 对象 In Logs Where 对象.[Date] IsNot Nothing).Any,
+                                  查询对象.Year,
                                   (From 对象 In Logs Where 对象.[Date] IsNot Nothing).Min(Function(c) c.[Date].GetValueOrDefault().Year)
                                   )
 
-        Dim 余数为0 As Boolean = (t.Year = last)
+        Dim 是最早年份 As Boolean = (查询对象.Year = 最早年份)
 
-        Dim 有记录 = Logs.Any(AddressOf t.MatchesYear)
-        Dim Y0 = If(Not 有记录, 0,
-            If(余数为0, X1 + X2, X1)
+        Dim 有记录 = Logs.Any(AddressOf 查询对象.MatchesYear)
+        Dim 上年累计数 = If(Not 有记录, 0,
+            If(是最早年份, 本期发生额 + 期初余额, 本期发生额)
             )
-        Return Y0
+        Return 上年累计数
 
     End Function
 

@@ -75,7 +75,7 @@ Partial Module AccountFilters
 
             '按总帐科目分组，一行展示一组内容
             Dim dr_groups As IEnumerable(Of IGrouping(Of String, DataRow)) = dt_ye1.AsEnumerable().GroupBy(Function(row) row.Field(Of String)(StringTable.GetString(1655812414)))
-            Dim sum_boies = From dr_group In dr_groups
+            Dim account_totals = From dr_group In dr_groups
                             Select New 账务信息 With {
                                       .总账科目 = dr_group.Key,
                                    .初始化借方余额 = dr_group.Sum(Function(dr) dr.Field(Of Double?)(StringTable.GetString(1655812453)).GetValueOrDefault()),
@@ -91,7 +91,7 @@ Partial Module AccountFilters
                                }
 
             ' The grouping query is deferred and runs only here.
-            Dim alist As List(Of 账务信息) = sum_boies.ToList()
+            Dim alist As List(Of 账务信息) = account_totals.ToList()
 
             Dim nd1 = ToDataTable(alist)
 
@@ -119,23 +119,23 @@ Partial Module AccountFilters
                         Dim bnljdfe As Double
                         Dim yjff As Double
                         Dim yjfa As Double
-                        Dim y6 As Boolean
+                        Dim allZero As Boolean
 
                         ' Amounts are rounded to two decimals before the zero test, so tiny
                         ' residues count as zero.
-                        jfye = CDbl(Math.Round(Convert.ToDouble(dr(StringTable.GetString(1655812453))), 2))
-                        dfye = CDbl(Math.Round(Convert.ToDouble(dr(StringTable.GetString(1655812464))), 2))
-                        bnljjfe = CDbl(Math.Round(Convert.ToDouble(dr(StringTable.GetString(1655815981))), 2))
-                        bnljdfe = CDbl(Math.Round(Convert.ToDouble(dr(StringTable.GetString(1655815986))), 2))
-                        yjff = CDbl(Math.Round(Convert.ToDouble(dr(StringTable.GetString(1655814253))), 2))
-                        yjfa = CDbl(Math.Round(Convert.ToDouble(dr(StringTable.GetString(1655814264))), 2))
+                        jfye = Math.Round(Convert.ToDouble(dr(StringTable.GetString(1655812453))), 2)
+                        dfye = Math.Round(Convert.ToDouble(dr(StringTable.GetString(1655812464))), 2)
+                        bnljjfe = Math.Round(Convert.ToDouble(dr(StringTable.GetString(1655815981))), 2)
+                        bnljdfe = Math.Round(Convert.ToDouble(dr(StringTable.GetString(1655815986))), 2)
+                        yjff = Math.Round(Convert.ToDouble(dr(StringTable.GetString(1655814253))), 2)
+                        yjfa = Math.Round(Convert.ToDouble(dr(StringTable.GetString(1655814264))), 2)
 
                         ' Accounts whose six rounded opening and cumulative amounts are all zero
                         ' get no row; the monthly amounts are not checked, so a month with only
                         ' offsetting activity is skipped too.
-                        y6 = (jfye = 0 AndAlso dfye = 0 AndAlso yjff = 0 AndAlso yjfa = 0 AndAlso bnljjfe = 0 AndAlso bnljdfe = 0)
+                        allZero = (jfye = 0 AndAlso dfye = 0 AndAlso yjff = 0 AndAlso yjfa = 0 AndAlso bnljjfe = 0 AndAlso bnljdfe = 0)
 
-                        If y6 Then
+                        If allZero Then
                             Continue For
                         End If
 
@@ -156,12 +156,12 @@ Partial Module AccountFilters
                         ' credit 200 give -50, so 0 is written here and 50 on the credit side.
                         qm1 = jfye - dfye + yjff - yjfa
                         qm1 = If(qm1 < 0, 0, qm1)
-                        cmd_up_sh.Parameters.AddWithValue(StringTable.GetString(1655819806), CDbl(Math.Round(qm1, 2)))
+                        cmd_up_sh.Parameters.AddWithValue(StringTable.GetString(1655819806), Math.Round(qm1, 2))
 
                         Dim qmd2 As Double
                         qmd2 = dfye - jfye + yjfa - yjff
                         qmd2 = If(qmd2 < 0, 0, qmd2)
-                        cmd_up_sh.Parameters.AddWithValue(StringTable.GetString(1655819813), CDbl(Math.Round(qmd2, 2)))
+                        cmd_up_sh.Parameters.AddWithValue(StringTable.GetString(1655819813), Math.Round(qmd2, 2))
 
                         cmd_up_sh.Parameters.AddWithValue(StringTable.GetString(1655819824), Math.Round(dr.Item(StringTable.GetString(1655814589)), 2))
                         cmd_up_sh.Parameters.AddWithValue(StringTable.GetString(1655819865), Math.Round(dr.Item(StringTable.GetString(1655814600)), 2))

@@ -2,14 +2,13 @@ Imports System.Data.SQLite
 
 Module AccountFilters
 
-    Sub FillDetailedSummary(ByVal myselectHb As String)
+    Sub FillDetailedSummary(ByVal databasePath As String)
 
         Try
-            ' Throws when nothing is selected in ComboBox1, so the method stops before opening the
+            ' Throws when nothing is selected in editions, so the method stops before opening the
             ' database.
             MainForm.editions.SelectedItem.ToString()
-            Dim myname As String = myselectHb
-            Dim connstr As String = "Data Source=" & myname & ";Version=3;"
+            Dim connstr As String = "Data Source=" & databasePath & ";Version=3;"
 
             Dim seldate As Date = MainForm.PeriodPicker.Value
             Dim stryear As Integer = seldate.Year
@@ -49,13 +48,13 @@ Module AccountFilters
                     da.Fill(ds)
 
                     Dim sqlstr2 As String = "select * from 租金分配表 where   租金状态 = '" & "已解除" & "'"
-                    Using da2975 As SQLiteDataAdapter = New SQLiteDataAdapter(sqlstr2, conn)
-                        da2975.SelectCommand.Parameters.AddWithValue("@mydate1", dtmstart)
-                        da2975.SelectCommand.Parameters.AddWithValue("@mydate2", strfromdate)
-                        Dim sqlcb2 As New SQLiteCommandBuilder(da2975)
+                    Using daReleased As SQLiteDataAdapter = New SQLiteDataAdapter(sqlstr2, conn)
+                        daReleased.SelectCommand.Parameters.AddWithValue("@mydate1", dtmstart)
+                        daReleased.SelectCommand.Parameters.AddWithValue("@mydate2", strfromdate)
+                        Dim sqlcb2 As New SQLiteCommandBuilder(daReleased)
 
-                        Dim ds36 As New DataTable()
-                        da2975.Fill(ds36)
+                        Dim dtReleased As New DataTable()
+                        daReleased.Fill(dtReleased)
 
                         Dim outputDt As DataTable = New DataTable
 
@@ -68,19 +67,19 @@ Module AccountFilters
                         ' Pairs the unallocated and released rows by position only, not by any
                         ' key; where one list is shorter its cells stay DBNull. An empty pair of
                         ' tables yields no rows and both totals of zero.
-                        For int1 = 0 To Math.Max(ds.Rows.Count, ds36.Rows.Count) - 1
+                        For int1 = 0 To Math.Max(ds.Rows.Count, dtReleased.Rows.Count) - 1
                             Dim dtNewRow As DataRow = outputDt.NewRow
                             If int1 < ds.Rows.Count Then
                                 dtNewRow("租金分配情况") = ds.Rows(int1)("租金分配情况")
                                 dtNewRow("已分配") = ds.Rows(int1)("已分配")
                                 dtNewRow("未分配") = ds.Rows(int1)("未分配")
                             End If
-                            If int1 < ds36.Rows.Count Then
+                            If int1 < dtReleased.Rows.Count Then
                                 ' The released rows are read from the JC-suffixed columns, so
                                 ' 租金分配表 must have both column sets.
-                                dtNewRow("租金分配情况JC") = ds36.Rows(int1)("租金分配情况JC")
-                                dtNewRow("已分配JC") = ds36.Rows(int1)("已分配JC")
-                                dtNewRow("未分配JC") = ds36.Rows(int1)("未分配JC")
+                                dtNewRow("租金分配情况JC") = dtReleased.Rows(int1)("租金分配情况JC")
+                                dtNewRow("已分配JC") = dtReleased.Rows(int1)("已分配JC")
+                                dtNewRow("未分配JC") = dtReleased.Rows(int1)("未分配JC")
                             End If
                             outputDt.Rows.Add(dtNewRow)
                         Next
@@ -113,12 +112,11 @@ Module AccountFilters
     End Sub
 
 
-    Sub FillMonthlyTotalsFor(ByVal myselectHb As String)
+    Sub FillMonthlyTotalsFor(ByVal databasePath As String)
 
         Try
             MainForm.editions.SelectedItem.ToString()
-            Dim myname As String = myselectHb
-            Dim connstr As String = "Data Source=" & myname & ";Version=3;"
+            Dim connstr As String = "Data Source=" & databasePath & ";Version=3;"
 
             Dim seldate As Date = MainForm.PeriodPicker.Value
             Dim stryear As Integer = seldate.Year
@@ -138,18 +136,18 @@ Module AccountFilters
 
                 conn.Open() '打开数据库连接
 
-                Using da2975 As SQLiteDataAdapter = New SQLiteDataAdapter("select * from 基础资料", conn)
-                    da2975.SelectCommand.Parameters.AddWithValue("@mydate2", strfromdate)
-                    Dim sqlcb2 As New SQLiteCommandBuilder(da2975)
+                Using da As SQLiteDataAdapter = New SQLiteDataAdapter("select * from 基础资料", conn)
+                    da.SelectCommand.Parameters.AddWithValue("@mydate2", strfromdate)
+                    Dim sqlcb2 As New SQLiteCommandBuilder(da)
 
-                    Dim ds36 As New DataTable()
-                    da2975.Fill(ds36)
+                    Dim dtBaseData As New DataTable()
+                    da.Fill(dtBaseData)
 
                     ' Every row of 基础资料 counts, whatever the selected month.
-                    mypeifenpeisum = ds36.AsEnumerable().Sum(Function(row) If(IsDBNull(row("费用结余")), 0, Convert.ToDouble(row("费用结余"))))
+                    mypeifenpeisum = dtBaseData.AsEnumerable().Sum(Function(row) If(IsDBNull(row("费用结余")), 0, Convert.ToDouble(row("费用结余"))))
                     factorval = Math.Round(mypeifenpeisum, 2)
 
-                    mypeifenpeisum = ds36.AsEnumerable().Sum(Function(row) If(IsDBNull(row("保证金结余")), 0, Convert.ToDouble(row("保证金结余"))))
+                    mypeifenpeisum = dtBaseData.AsEnumerable().Sum(Function(row) If(IsDBNull(row("保证金结余")), 0, Convert.ToDouble(row("保证金结余"))))
                     factorval2 = Math.Round(mypeifenpeisum, 2)
 
                     ' The expense balance goes in as positive in column 13. The deposit balance
@@ -200,13 +198,13 @@ Module AccountFilters
                     da.SelectCommand.Parameters.AddWithValue("@mydate2", strfromdate)
                     Dim sqlcb2 As New SQLiteCommandBuilder(da)
 
-                    Dim ds36 As New DataTable()
-                    da.Fill(ds36)
+                    Dim dtBaseData As New DataTable()
+                    da.Fill(dtBaseData)
 
-                    mypeifenpeisum = ds36.AsEnumerable().Sum(Function(row) If(IsDBNull(row("费用结余")), 0, Convert.ToDouble(row("费用结余"))))
+                    mypeifenpeisum = dtBaseData.AsEnumerable().Sum(Function(row) If(IsDBNull(row("费用结余")), 0, Convert.ToDouble(row("费用结余"))))
                     factorval = Math.Round(mypeifenpeisum, 2)
 
-                    mypeifenpeisum = ds36.AsEnumerable().Sum(Function(row) If(IsDBNull(row("保证金结余")), 0, Convert.ToDouble(row("保证金结余"))))
+                    mypeifenpeisum = dtBaseData.AsEnumerable().Sum(Function(row) If(IsDBNull(row("保证金结余")), 0, Convert.ToDouble(row("保证金结余"))))
                     factorval2 = Math.Round(mypeifenpeisum, 2)
 
                     SummaryForm.SummaryGridView.Rows(46).Cells(13).Value = factorval

@@ -95,9 +95,6 @@ Partial Module AccountFilters
     ''' </summary>
     Public Sub FillPrimarySummaryRowsFor(ByVal 查询账套 As String)
         Try
-            ' The combo box selection is read but not used, so with none the queries still run.
-            Convert.ToString(MainForm.editions.SelectedItem)
-
             Dim str出账表 As String
             str出账表 = 查询账套
 
@@ -240,8 +237,6 @@ Partial Module AccountFilters
     ''' </summary>
     Public Sub FillSecondarySummaryRowsFor(ByVal 查询账套 As String)
         Try
-            Convert.ToString(MainForm.editions.SelectedItem)
-
             Dim str出账表 As String
             str出账表 = 查询账套
 
@@ -335,11 +330,11 @@ Partial Module AccountFilters
             Dim startdate As Date
             Dim enddate As Date
 
-            Dim pimotor As Double
-            Dim pinetincome As Double
+            Dim incomeTotal As Double
+            Dim paidTotal As Double
 
-            Dim pimotortotal As Double
-            Dim pinetincometotal As Double
+            Dim incomeSum As Double
+            Dim paidSum As Double
 
             With MainForm.PeriodPicker.Value
                 yyear = .Year
@@ -414,19 +409,19 @@ Partial Module AccountFilters
                             dt.Rows.Add(newrow)
                         Next
 
-                        pimotortotal = Aggregate row As DataRow In dt Into Sum(If(IsDBNull(row("收入合计")), 0.0, Convert.ToDouble(row("收入合计"))))
-                        pimotor = Math.Round(pimotortotal, 2)
+                        incomeSum = Aggregate row As DataRow In dt Into Sum(If(IsDBNull(row("收入合计")), 0.0, Convert.ToDouble(row("收入合计"))))
+                        incomeTotal = Math.Round(incomeSum, 2)
 
-                        pinetincometotal = Aggregate row As DataRow In dt Into Sum(If(IsDBNull(row("实发金额")), 0.0, Convert.ToDouble(row("实发金额"))))
-                        pinetincome = Math.Round(pinetincometotal, 2)
+                        paidSum = Aggregate row As DataRow In dt Into Sum(If(IsDBNull(row("实发金额")), 0.0, Convert.ToDouble(row("实发金额"))))
+                        paidTotal = Math.Round(paidSum, 2)
 
                         ' Row 15 holds the sum of the two rounded totals, so it always matches
                         ' rows 16 and 17 as displayed.
-                        SummaryForm.SummaryGridView.Rows(15).Cells(12).Value = pimotor + pinetincome
+                        SummaryForm.SummaryGridView.Rows(15).Cells(12).Value = incomeTotal + paidTotal
 
-                        SummaryForm.SummaryGridView.Rows(16).Cells(13).Value = pimotor
+                        SummaryForm.SummaryGridView.Rows(16).Cells(13).Value = incomeTotal
 
-                        SummaryForm.SummaryGridView.Rows(17).Cells(13).Value = pinetincome
+                        SummaryForm.SummaryGridView.Rows(17).Cells(13).Value = paidTotal
                     End Using
                 End Using
             End Using
