@@ -269,7 +269,7 @@ Public Class DataEditorForm
     Private Sub DataEditorForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
             Me.SuspendLayout()
-            FormHelper.SetForm(Me)
+            FormHelper.ConfigureFormSize(Me)
             Me.WindowState = FormWindowState.Maximized
             LoadGridData()
             ConfigureGridStyle()

@@ -16,42 +16,6 @@ Friend Module FormHelper
         f.Bounds = Screen.FromControl(f).WorkingArea
     End Sub
 
-    Friend Sub InitForm(f As Form)
-        ConfigureFormSize(f)
-    End Sub
-
-    Friend Sub set_form_full(f As Form)
-        ConfigureFormSize(f)
-    End Sub
-
-    Friend Sub FormState(f As Form)
-        ConfigureFormSize(f)
-    End Sub
-
-    Friend Sub ControlCaption(f As Form)
-        ConfigureFormSize(f)
-    End Sub
-
-    Friend Sub FormatForm(f As Form)
-        ConfigureFormSize(f)
-    End Sub
-
-    Friend Sub Form_Shape_Organizaer(f As Form)
-        ConfigureFormSize(f)
-    End Sub
-
-    Friend Sub ApplyFormStyle(f As Form)
-        ConfigureFormSize(f)
-    End Sub
-
-    Friend Sub SetForm(f As Form)
-        ConfigureFormSize(f)
-    End Sub
-
-    Friend Sub SetUI(f As Form)
-        ConfigureFormSize(f)
-    End Sub
-
 End Module
 
 ''' <summary>

@@ -124,7 +124,7 @@ Public Class GridForm
 
     Private Sub Load_get_DGV(sender As Object, e As EventArgs) Handles MyBase.Load
         Me.SuspendLayout()
-        FormHelper.set_form_full(Me)
+        FormHelper.ConfigureFormSize(Me)
         Me.WindowState = FormWindowState.Maximized
         LoadData()
         ' This runs after LoadData because the columns named below only exist once the table is

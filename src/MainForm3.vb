@@ -106,7 +106,7 @@ Public NotInheritable Class MainForm3
     Private Sub MainForm3_Load(sender As Object, e As EventArgs) Handles Me.Load
         SuspendLayout()
 
-        FormHelper.InitForm(Me)
+        FormHelper.ConfigureFormSize(Me)
         WindowState = FormWindowState.Maximized
 
         ' Grid columns are created from the bound DataTable, so the formatting below needs

@@ -85,7 +85,7 @@ Public Class MonthlyReportForm
 
     Private Sub MonthlyReportForm_Load(sender As Object, e As EventArgs) Handles Me.Load
         Me.SuspendLayout()
-        FormHelper.FormatForm(Me)
+        FormHelper.ConfigureFormSize(Me)
         Me.WindowState = FormWindowState.Maximized
         Search()
         DataGridViewFormat()

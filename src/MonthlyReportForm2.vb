@@ -79,7 +79,7 @@ Public NotInheritable Class MonthlyReportForm2
 
     Private Sub MonthlyReportForm2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.SuspendLayout()
-        FormHelper.Form_Shape_Organizaer(Me)
+        FormHelper.ConfigureFormSize(Me)
         Me.WindowState = FormWindowState.Maximized
         LoadData()
         ConfigureGrid()

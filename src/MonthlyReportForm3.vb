@@ -92,7 +92,7 @@ Public Class MonthlyReportForm3
 
     Private Sub MonthlyReportForm3_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         SuspendLayout()
-        FormHelper.ApplyFormStyle(Me)
+        FormHelper.ConfigureFormSize(Me)
 
         Me.WindowState = FormWindowState.Maximized
 

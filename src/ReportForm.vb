@@ -64,7 +64,7 @@ Public Class ReportForm
 
     Private Sub ReportForm_Load(sender As Object, e As EventArgs) Handles Me.Load
         Me.SuspendLayout()      '暂停布局，加载完毕后再显示元素
-        FormHelper.FormState(Me)   '窗体状态设置最大化
+        FormHelper.ConfigureFormSize(Me)   '窗体状态设置最大化
         Me.WindowState = FormWindowState.Maximized
         '初始状态
         LoadData()

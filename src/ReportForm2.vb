@@ -148,7 +148,7 @@ Public Class ReportForm2
 
     Private Sub ReportForm2_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         SuspendLayout()
-        FormHelper.ControlCaption(Me)
+        FormHelper.ConfigureFormSize(Me)
         WindowState = FormWindowState.Maximized '最大窗体
         LoadData()
         ' Columns are generated from the bound table, so grid and column settings must follow

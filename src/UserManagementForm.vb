@@ -47,7 +47,7 @@ Public Class UserManagementForm
 
     Private Sub UserManagementForm_Load(sender As Object, e As EventArgs) Handles Me.Load
 
-        FormHelper.SetUI(Me)
+        FormHelper.ConfigureFormSize(Me)
 
     End Sub
 
