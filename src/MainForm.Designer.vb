@@ -31,7 +31,7 @@ Partial Class MainForm
         Me.YourNameLabel = New System.Windows.Forms.Label()
         Me.txtYourName = New System.Windows.Forms.TextBox()
         Me.ButtonPanel = New System.Windows.Forms.FlowLayoutPanel()
-        Me.MainForm2Button = New System.Windows.Forms.Button()
+        Me.AccountSetFormButton = New System.Windows.Forms.Button()
         Me.LoginSelectorButton = New System.Windows.Forms.Button()
         Me.MembersSelectorButton = New System.Windows.Forms.Button()
         Me.QuerySelectorButton = New System.Windows.Forms.Button()
@@ -131,7 +131,7 @@ Partial Class MainForm
         '
         'ButtonPanel
         '
-        Me.ButtonPanel.Controls.Add(Me.MainForm2Button)
+        Me.ButtonPanel.Controls.Add(Me.AccountSetFormButton)
         Me.ButtonPanel.Controls.Add(Me.SummaryButton)
         Me.ButtonPanel.Controls.Add(Me.RebuildButton)
         Me.ButtonPanel.Controls.Add(Me.ClearColumnButton)
@@ -149,11 +149,11 @@ Partial Class MainForm
         Me.ButtonPanel.Dock = System.Windows.Forms.DockStyle.Fill
         Me.ButtonPanel.Name = "ButtonPanel"
         '
-        'MainForm2Button
+        'AccountSetFormButton
         '
-        Me.MainForm2Button.AutoSize = True
-        Me.MainForm2Button.Name = "MainForm2Button"
-        Me.MainForm2Button.Text = "主界面"
+        Me.AccountSetFormButton.AutoSize = True
+        Me.AccountSetFormButton.Name = "AccountSetFormButton"
+        Me.AccountSetFormButton.Text = "主界面"
         '
         'LoginSelectorButton
         '
@@ -267,7 +267,7 @@ Partial Class MainForm
     Friend WithEvents YourNameLabel As System.Windows.Forms.Label
     Friend WithEvents txtYourName As System.Windows.Forms.TextBox
     Friend WithEvents ButtonPanel As System.Windows.Forms.FlowLayoutPanel
-    Friend WithEvents MainForm2Button As System.Windows.Forms.Button
+    Friend WithEvents AccountSetFormButton As System.Windows.Forms.Button
     Friend WithEvents LoginSelectorButton As System.Windows.Forms.Button
     Friend WithEvents MembersSelectorButton As System.Windows.Forms.Button
     Friend WithEvents QuerySelectorButton As System.Windows.Forms.Button

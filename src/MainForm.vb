@@ -17,8 +17,8 @@ Public Class MainForm
         If DataFolderComboBox.Items.Count > 0 Then DataFolderComboBox.SelectedIndex = 0
     End Sub
 
-    Private Sub MainForm2Button_Click(sender As Object, e As EventArgs) Handles MainForm2Button.Click
-        MainForm2.Show()
+    Private Sub AccountSetFormButton_Click(sender As Object, e As EventArgs) Handles AccountSetFormButton.Click
+        AccountSetForm.Show()
     End Sub
 
     Private Sub SummaryButton_Click(sender As Object, e As EventArgs) Handles SummaryButton.Click

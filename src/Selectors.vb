@@ -18,7 +18,7 @@ Public Class fm
     End Sub
 
     Private Sub ShowButton_Click(sender As Object, e As EventArgs) Handles ShowButton.Click
-        MainForm3.Show()
+        FundsHistoryForm.Show()
     End Sub
 
 End Class
@@ -30,7 +30,7 @@ Public Class 主窗
     End Sub
 
     Private Sub 库存_进销存账本_查看hhhhh_Click(sender As Object, e As EventArgs) Handles 库存_进销存账本_查看hhhhh.Click
-        MainForm4.Show()
+        ReportViewerForm.Show()
     End Sub
 
 End Class
@@ -66,7 +66,7 @@ Public Class CustomerIn_Out_Form
     End Sub
 
     Private Sub ShowButton_Click(sender As Object, e As EventArgs) Handles ShowButton.Click
-        ReportForm2.Show()
+        CustomerDepositsForm.Show()
     End Sub
 
 End Class
@@ -90,7 +90,7 @@ Public Class Form1
     End Sub
 
     Private Sub ShowButton_Click(sender As Object, e As EventArgs) Handles ShowButton.Click
-        MonthlyReportForm2.Show()
+        MemberRegistrationForm.Show()
     End Sub
 
 End Class
@@ -102,7 +102,7 @@ Public Class SelectForm
     End Sub
 
     Private Sub ShowButton_Click(sender As Object, e As EventArgs) Handles ShowButton.Click
-        MonthlyReportForm3.Show()
+        CreditQueryForm.Show()
     End Sub
 
 End Class

@@ -1,5 +1,5 @@
 
-''' <summary>The hub and 主界面 (MainForm2), started the way the program starts them.</summary>
+''' <summary>The hub and 主界面 (AccountSetForm), started the way the program starts them.</summary>
 Public Class HubTests
 
     Private Shared Sub ShowHub()
@@ -20,19 +20,19 @@ Public Class HubTests
     End Sub
 
     <Fact>
-    Public Sub MainFormButtonOpensMainForm2AndMakesTheNineTablesOnce()
+    Public Sub MainFormButtonOpensAccountSetFormAndMakesTheNineTablesOnce()
         Dim tables = "SELECT group_concat(name) FROM (SELECT name FROM sqlite_master WHERE type='table' ORDER BY name)"
         Ui.Run(Sub()
                    ShowHub()
-                   Ui.Click(App.MainForm.MainForm2Button)
-                   Assert.True(App.MainForm2.Visible)
+                   Ui.Click(App.MainForm.AccountSetFormButton)
+                   Assert.True(App.AccountSetForm.Visible)
                    Assert.True(App.MainForm.Visible)
                End Sub)
         Assert.Equal("Food,Inflow,Sundries,包装,客户,生产,生产对应的因素,采购,采购对应的物料号", Ui.Scalar("Data/set1/set1.000", tables))
         Ui.Sql("Data/set1/set1.000", "INSERT INTO 客户 VALUES ('C1', '员工', '客户')")
         Ui.Run(Sub()
-                   App.MainForm2.Hide()
-                   App.MainForm2.Show()
+                   App.AccountSetForm.Hide()
+                   App.AccountSetForm.Show()
                End Sub)
         Assert.Equal("C1", Ui.Scalar("Data/set1/set1.000", "SELECT TargetID FROM 客户"))
     End Sub
@@ -41,7 +41,7 @@ Public Class HubTests
     Public Sub EachMenuItemOpensItsWindowAndTheBlankItemShowsTheHub()
         Ui.Run(Sub()
                    ShowHub()
-                   Dim menu = App.MainForm2
+                   Dim menu = App.AccountSetForm
                    Dim targets As New Dictionary(Of ToolStripMenuItem, Func(Of Form)) From {
                        {menu.OverviewItem, Function() App.FrmSystem}, {menu.ReportsItem, Function() App.Frm_Purchase},
                        {menu.SearchItem, Function() App.FrmBaseData}, {menu.IndexItem, Function() App.FrmIndex},
@@ -83,32 +83,32 @@ Public Class HubTests
         Ui.Shown.Clear()
         Ui.Run(Sub()
                    ShowHub()
-                   App.MainForm2.ImportFileThreeItem.PerformClick()
+                   App.AccountSetForm.ImportFileThreeItem.PerformClick()
                End Sub)
         Assert.Equal(File.ReadAllBytes(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Excle", "xlsx模板", "商品出库单.xlsx")), File.ReadAllBytes(target))
         Assert.Equal("运行一览：Data/set1/报表/商品出库单.xlsx", Ui.Shown.Last())
         File.WriteAllText(target, "kept")
         Ui.Answer = DialogResult.No
         Try
-            Ui.Run(Sub() App.MainForm2.ImportFileThreeItem.PerformClick())
+            Ui.Run(Sub() App.AccountSetForm.ImportFileThreeItem.PerformClick())
         Finally
             Ui.Answer = DialogResult.Yes
         End Try
         Assert.Equal("商品出库单.xlsx文件已存在，是否覆盖生成？", Ui.Shown.Last())
         Assert.Equal("kept", File.ReadAllText(target))
-        Ui.Run(Sub() App.MainForm2.ImportFileFourItem.PerformClick())
+        Ui.Run(Sub() App.AccountSetForm.ImportFileFourItem.PerformClick())
         Assert.Equal("报表生成模板不存在，请检查！", Ui.Shown.Last())
         Ui.Run(Sub()
                    App.MainForm.DataFolderComboBox.SelectedItem = "Data/set2/"
-                   App.MainForm2.ImportFileOneItem.PerformClick()
+                   App.AccountSetForm.ImportFileOneItem.PerformClick()
                End Sub)
         Assert.Equal("系统找不到指定的文件夹:Data/set2/报表", Ui.Shown.Last())
         ' With no folder selected, the report item finds no folder and 打印 goes on to its record check.
         Ui.Run(Sub()
                    App.MainForm.DataFolderComboBox.SelectedIndex = -1
-                   App.MainForm2.ImportFileOneItem.PerformClick()
+                   App.AccountSetForm.ImportFileOneItem.PerformClick()
                    Assert.Equal("系统找不到指定的文件夹:报表", Ui.Shown.Last())
-                   Assert.Contains("hidden string", Assert.Throws(Of InvalidOperationException)(Sub() App.MainForm2.PrintItem.PerformClick()).Message)
+                   Assert.Contains("hidden string", Assert.Throws(Of InvalidOperationException)(Sub() App.AccountSetForm.PrintItem.PerformClick()).Message)
                    App.MainForm.DataFolderComboBox.SelectedIndex = 0
                End Sub)
     End Sub

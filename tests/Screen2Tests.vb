@@ -72,7 +72,7 @@ Public Class Screen2Tests
                    App.SelectForm.yearSelect.SelectedItem = "2024"
                    App.SelectForm.datePicker.Value = #5/15/2024#
                    Ui.Click(App.SelectForm.ShowButton)
-                   Dim form = App.MonthlyReportForm3
+                   Dim form = App.CreditQueryForm
                    Dim remarks = Function() form.ResultsGrid.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("Remark").Value).ToArray()
                    Assert.Equal({"月末", "五月初", "四月"}, remarks())
                    form.StartDatePicker.Value = #6/1/2024#
@@ -90,7 +90,7 @@ Public Class Screen2Tests
                    form.Close()
                    Assert.True(App.MainForm.Visible)
                End Sub)
-        Dim exported = Cells("data/2024/" & App.MonthlyReportForm3.TitleLabel.Text & "20240501到20240501.xlsx")
+        Dim exported = Cells("data/2024/" & App.CreditQueryForm.TitleLabel.Text & "20240501到20240501.xlsx")
         Assert.Equal({"Date", "月末"}, {exported(1, 1).Value, exported(2, 2).Value})
     End Sub
 

@@ -52,21 +52,21 @@ Public Class ScreenTests
                    App.fm.dt.Value = #5/15/2024#
                    Assert.Equal("acct", App.fm.CmbDB.SelectedItem)
                    Ui.Click(App.fm.ShowButton)
-                   Dim grid = App.MainForm3.ResultGrid
+                   Dim grid = App.FundsHistoryForm.ResultGrid
                    ' 苹果 sold 10 and stocked 4 from 总表 (-4), and the 4 stocked again from amain.总表;
                    ' 香蕉 of the year before, and not 梨 of June.
                    Assert.Equal({"卖:10", "入:-4", "入:4", "卖:2"}, grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("项").Value & ":" & r.Cells("数量").Value))
                    ' 结果2 = GLM + JGE - (JE + 0.04 * JDY) = 20 + 10 - 14.
                    Assert.Equal(16.0, grid.Rows(0).Cells("结果2").Value)
-                   App.MainForm3.MonthPicker.Value = #5/15/2024#
-                   Ui.Click(App.MainForm3.SearchButton)
+                   App.FundsHistoryForm.MonthPicker.Value = #5/15/2024#
+                   Ui.Click(App.FundsHistoryForm.SearchButton)
                    Assert.Equal("单号不能为空", Ui.Shown.Last())
-                   App.MainForm3.IdTextBox.Text = "7"
-                   Ui.Click(App.MainForm3.SearchButton)
+                   App.FundsHistoryForm.IdTextBox.Text = "7"
+                   Ui.Click(App.FundsHistoryForm.SearchButton)
                    Assert.Equal({"甲"}, grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("摘要").Value))
-                   Ui.Click(App.MainForm3.ExportButton)
+                   Ui.Click(App.FundsHistoryForm.ExportButton)
                    App.MainForm.Hide()
-                   App.MainForm3.Close()
+                   App.FundsHistoryForm.Close()
                    Assert.True(App.MainForm.Visible)
                End Sub)
         Dim exported = Sheet("DB/acct报表/" & "周周资金历史结果" & "2024年5月_第0.xlsx")
@@ -138,7 +138,7 @@ Public Class ScreenTests
         OpensEmptyAfterItsMessage(Sub()
                                       Ui.Click(App.MainForm.LedgerSelectorButton)
                                       Ui.Click(App.主窗.库存_进销存账本_查看hhhhh)
-                                  End Sub, Function() App.MainForm4, Function() App.主窗)
+                                  End Sub, Function() App.ReportViewerForm, Function() App.主窗)
         OpensEmptyAfterItsMessage(Sub()
                                       Ui.Click(App.MainForm.EventsSelectorButton)
                                       Ui.Click(App.StartForm.ShowButton)
@@ -146,7 +146,7 @@ Public Class ScreenTests
         OpensEmptyAfterItsMessage(Sub()
                                       Ui.Click(App.MainForm.DepositSelectorButton)
                                       Ui.Click(App.CustomerIn_Out_Form.ShowButton)
-                                  End Sub, Function() App.ReportForm2, Function() App.CustomerIn_Out_Form)
+                                  End Sub, Function() App.CustomerDepositsForm, Function() App.CustomerIn_Out_Form)
         ' With no account book selected, closing still shows the hub.
         OpensEmptyAfterItsMessage(Sub()
                                       Ui.Click(App.MainForm.LoginSelectorButton)

@@ -1,7 +1,7 @@
 Imports System.Data.SQLite
 Imports OfficeOpenXml
 
-Public Class ReportForm2
+Public Class CustomerDepositsForm
 
     Private adapter As SQLiteDataAdapter
 
@@ -146,7 +146,7 @@ Public Class ReportForm2
     End Sub
 
 
-    Private Sub ReportForm2_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub CustomerDepositsForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         SuspendLayout()
         FormHelper.ConfigureFormSize(Me)
         WindowState = FormWindowState.Maximized '最大窗体
@@ -248,7 +248,7 @@ Public Class ReportForm2
         ExportToExcel()
     End Sub
 
-    Private Sub ReportForm2_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub CustomerDepositsForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' 关闭数据库连接
         If adapter IsNot Nothing Then adapter.Dispose()
 

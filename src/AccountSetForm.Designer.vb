@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class MainForm2
+Partial Class AccountSetForm
     Inherits System.Windows.Forms.Form
 
     'Form 重写 Dispose，以清理组件列表。
@@ -22,7 +22,7 @@ Partial Class MainForm2
     '不要使用代码编辑器修改它。
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(MainForm2))
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(AccountSetForm))
         Me.LayoutPanel = New System.Windows.Forms.TableLayoutPanel()
         Me.MainMenu = New System.Windows.Forms.MenuStrip()
         Me.OverviewItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -282,7 +282,7 @@ Partial Class MainForm2
         Me.FooterLink.TabStop = True
         Me.FooterLink.Text = "talsaren"
         '
-        'MainForm2
+        'AccountSetForm
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
@@ -292,7 +292,7 @@ Partial Class MainForm2
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.MaximizeBox = False
         Me.MinimizeBox = False
-        Me.Name = "MainForm2"
+        Me.Name = "AccountSetForm"
         Me.Text = "主界面"
         Me.LayoutPanel.ResumeLayout(False)
         Me.LayoutPanel.PerformLayout()

@@ -2,7 +2,7 @@ Imports System.Data.SQLite
 Imports OfficeOpenXml
 Imports System.IO
 
-Public NotInheritable Class MonthlyReportForm2
+Public NotInheritable Class MemberRegistrationForm
     Dim adapter As SQLiteDataAdapter
 
     Sub ConfigureGrid() '初始化datagridview控件的格式
@@ -77,7 +77,7 @@ Public NotInheritable Class MonthlyReportForm2
         End Try
     End Sub
 
-    Private Sub MonthlyReportForm2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub MemberRegistrationForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.SuspendLayout()
         FormHelper.ConfigureFormSize(Me)
         Me.WindowState = FormWindowState.Maximized
@@ -148,7 +148,7 @@ Public NotInheritable Class MonthlyReportForm2
         ExportToExcel()
     End Sub
 
-    Private Sub MonthlyReportForm2_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub MemberRegistrationForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
         adapter.Dispose()
         MainForm.Show()
     End Sub

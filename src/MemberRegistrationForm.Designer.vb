@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class MonthlyReportForm2
+Partial Class MemberRegistrationForm
     Inherits System.Windows.Forms.Form
 
     'Form 重写 Dispose，以清理组件列表。
@@ -114,13 +114,13 @@ Partial Class MonthlyReportForm2
         Me.RefreshButton.Text = "查看"
         Me.RefreshButton.UseVisualStyleBackColor = True
         '
-        'MonthlyReportForm2
+        'MemberRegistrationForm
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(803, 516)
         Me.Controls.Add(Me.LayoutPanel)
-        Me.Name = "MonthlyReportForm2"
+        Me.Name = "MemberRegistrationForm"
         Me.Text = "注册会员"
         Me.LayoutPanel.ResumeLayout(False)
         Me.LayoutPanel.PerformLayout()

@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class MainForm4
+Partial Class ReportViewerForm
     Inherits System.Windows.Forms.Form
 
     'Form overrides dispose to clean up the component list.
@@ -22,7 +22,7 @@ Partial Class MainForm4
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(MainForm4))
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(ReportViewerForm))
         Me.MainLayout = New System.Windows.Forms.TableLayoutPanel()
         Me.DataGrid = New System.Windows.Forms.DataGridView()
         Me.TitleLabel = New System.Windows.Forms.Label()
@@ -84,14 +84,14 @@ Partial Class MainForm4
         Me.RefreshButton.Text = "点击导出查看"
         Me.RefreshButton.UseVisualStyleBackColor = True
         '
-        'MainForm4
+        'ReportViewerForm
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(742, 507)
         Me.Controls.Add(Me.MainLayout)
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
-        Me.Name = "MainForm4"
+        Me.Name = "ReportViewerForm"
         Me.Text = "查看报表"
         Me.MainLayout.ResumeLayout(False)
         Me.MainLayout.PerformLayout()

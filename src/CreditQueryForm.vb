@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Data.SQLite
 Imports OfficeOpenXml
 
-Public Class MonthlyReportForm3
+Public Class CreditQueryForm
 
     Dim daa As SQLiteDataAdapter
 
@@ -90,7 +90,7 @@ Public Class MonthlyReportForm3
         End Try
     End Sub
 
-    Private Sub MonthlyReportForm3_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub CreditQueryForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         SuspendLayout()
         FormHelper.ConfigureFormSize(Me)
 
@@ -168,7 +168,7 @@ Public Class MonthlyReportForm3
         ExportToExcel()
     End Sub
 
-    Private Sub MonthlyReportForm3_FormClosing(sender As System.Object, e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub CreditQueryForm_FormClosing(sender As System.Object, e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         ' Only LoadResults stores its adapter in daa. The search button's adapter is local and is
         ' not kept here.
         If daa IsNot Nothing Then

@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class MainForm3
+Partial Class FundsHistoryForm
     Inherits System.Windows.Forms.Form
 
     'Form 重写 Dispose，以清理组件列表。
@@ -22,7 +22,7 @@ Partial Class MainForm3
     '不要使用代码编辑器修改它。
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(MainForm3))
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FundsHistoryForm))
         Me.MainLayout = New System.Windows.Forms.TableLayoutPanel()
         Me.ExportButton = New System.Windows.Forms.Button()
         Me.TitleLabel = New System.Windows.Forms.Label()
@@ -174,7 +174,7 @@ Partial Class MainForm3
         Me.IdTextBox.Size = New System.Drawing.Size(85, 23)
         Me.IdTextBox.TabIndex = 2
         '
-        'MainForm3
+        'FundsHistoryForm
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font

@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class MonthlyReportForm3
+Partial Class CreditQueryForm
     Inherits System.Windows.Forms.Form
 
     'Form 重写 Dispose，以清理组件列表。
@@ -22,7 +22,7 @@ Partial Class MonthlyReportForm3
     '不要使用代码编辑器修改它。
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(MonthlyReportForm3))
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(CreditQueryForm))
         Me.MainLayout = New System.Windows.Forms.TableLayoutPanel()
         Me.ExportButton = New System.Windows.Forms.Button()
         Me.TitleLabel = New System.Windows.Forms.Label()
@@ -176,14 +176,14 @@ Partial Class MonthlyReportForm3
         Me.EndDatePicker.Size = New System.Drawing.Size(114, 23)
         Me.EndDatePicker.TabIndex = 2
         '
-        'MonthlyReportForm3
+        'CreditQueryForm
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(800, 505)
         Me.Controls.Add(Me.MainLayout)
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
-        Me.Name = "MonthlyReportForm3"
+        Me.Name = "CreditQueryForm"
         Me.Text = "查询信息"
         Me.MainLayout.ResumeLayout(False)
         Me.MainLayout.PerformLayout()

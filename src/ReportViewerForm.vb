@@ -2,7 +2,7 @@ Imports System.Data.SQLite
 Imports System.IO
 Imports OfficeOpenXml
 
-Public Class MainForm4
+Public Class ReportViewerForm
     Private mAdapter As SQLiteDataAdapter
 
     ''=============================================================================================================
@@ -124,7 +124,7 @@ Public Class MainForm4
         ExportToExcel()
     End Sub
 
-    Private Sub MainForm4_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub ReportViewerForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
         ' The adapter stays Nothing when LoadData fails before creating it.
         If mAdapter IsNot Nothing Then
             mAdapter.Dispose()

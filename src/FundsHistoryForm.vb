@@ -1,4 +1,4 @@
-Public NotInheritable Class MainForm3
+Public NotInheritable Class FundsHistoryForm
 
     Dim adapter As SQLite.SQLiteDataAdapter
     Public Sub ConfigureGrid()
@@ -103,7 +103,7 @@ Public NotInheritable Class MainForm3
 
     End Sub
 
-    Private Sub MainForm3_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub FundsHistoryForm_Load(sender As Object, e As EventArgs) Handles Me.Load
         SuspendLayout()
 
         FormHelper.ConfigureFormSize(Me)
@@ -179,7 +179,7 @@ Public NotInheritable Class MainForm3
         ExportToExcel()
     End Sub
 
-    Private Sub MainForm3_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub FundsHistoryForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         ' adapter stays Nothing when LoadData failed before creating it.
         If adapter IsNot Nothing Then
             adapter.Dispose()

@@ -2,7 +2,7 @@ Imports System.ComponentModel
 Imports System.IO
 Imports System.Reflection
 
-Public NotInheritable Class MainForm2
+Public NotInheritable Class AccountSetForm
 
     Private OverForm As Boolean = False
 
@@ -17,12 +17,12 @@ Public NotInheritable Class MainForm2
 
 #Region "【窗体—Load】"
     '窗体启动
-    Private Sub MainForm2_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub AccountSetForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Call FormHelper.CenterForm(Me)
     End Sub
 
     '窗体每次显示时
-    Private Sub MainForm2_VisibleChanged(sender As Object, e As EventArgs) Handles MyBase.VisibleChanged
+    Private Sub AccountSetForm_VisibleChanged(sender As Object, e As EventArgs) Handles MyBase.VisibleChanged
         ' VisibleChanged fires on both Show and Hide, so EnsureSchema runs every time this window
         ' appears and again every time it is hidden.
         AccountFilters.EnsureSchema()
@@ -32,7 +32,7 @@ Public NotInheritable Class MainForm2
 
 #Region "窗体—关闭"
     '窗体关闭
-    Private Sub MainForm2_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub AccountSetForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
         ' Closing is cancelled unless OverForm is True, so this window is only ever hidden and the
         ' forms it opened can show it again.
         If OverForm = True Then
@@ -42,7 +42,7 @@ Public NotInheritable Class MainForm2
     End Sub
 
     '按问号按钮后
-    Private Sub MainForm2_HelpButtonClicked(sender As Object, e As CancelEventArgs) Handles MyBase.HelpButtonClicked
+    Private Sub AccountSetForm_HelpButtonClicked(sender As Object, e As CancelEventArgs) Handles MyBase.HelpButtonClicked
         Try
             ' Help.pdf is looked up beside the running assembly, not in the current directory.
             Dim folderPath As String = System.IO.Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location)
