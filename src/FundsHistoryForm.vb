@@ -20,8 +20,8 @@ Public NotInheritable Class FundsHistoryForm
         Try
             Dim dbName,
                 schema As String
-            dbName = My.Forms.fm.CmbDB.SelectedItem.ToString
-            schema = My.Forms.fm.txt1.Text.Trim
+            dbName = My.Forms.FundsSelector.CmbDB.SelectedItem.ToString
+            schema = My.Forms.FundsSelector.SchemaTextBox.Text.Trim
 
             Dim sqPcon,
                 sqTcon,
@@ -30,8 +30,8 @@ Public NotInheritable Class FundsHistoryForm
             sqTcon = sqPcon & ";Password=" & dbName & "YOUR_DB_PASSWORD_SUFFIX"
             attachStr = "attach '" & "DB/" & dbName & ".db" & "' as " & schema
 
-            ' The cutoff month comes from fm's dt, not from this form's MonthPicker.
-            Dim selDate As Date = My.Forms.fm.dt.Value
+            ' The cutoff month comes from FundsSelector's CutoffPicker, not from this form's MonthPicker.
+            Dim selDate As Date = My.Forms.FundsSelector.CutoffPicker.Value
             Dim y, m As Integer
             y = selDate.Year
             m = selDate.Month
@@ -66,7 +66,7 @@ Public NotInheritable Class FundsHistoryForm
             Dim lastDay As New DateTime(y, m, DateTime.DaysInMonth(y, m))
 
             Dim dbName As String
-            dbName = My.Forms.fm.CmbDB.SelectedItem.ToString
+            dbName = My.Forms.FundsSelector.CmbDB.SelectedItem.ToString
 
             Dim path As String = "DB/" & dbName & "报表/"
 
@@ -149,8 +149,8 @@ Public NotInheritable Class FundsHistoryForm
             id = Long.Parse(IdTextBox.Text)
 
             Dim dbName, schema As String
-            dbName = My.Forms.fm.CmbDB.SelectedItem.ToString
-            schema = My.Forms.fm.txt1.Text.Trim
+            dbName = My.Forms.FundsSelector.CmbDB.SelectedItem.ToString
+            schema = My.Forms.FundsSelector.SchemaTextBox.Text.Trim
 
             Dim sqPcon, sqTcon, attachStr As String
             sqPcon = "data source=" & "DB/" & dbName & ".db"

@@ -38,7 +38,7 @@ Public Class MainForm
     End Sub
 
     Private Sub FundsSelectorButton_Click(sender As Object, e As EventArgs) Handles FundsSelectorButton.Click
-        fm.Show()
+        FundsSelector.Show()
     End Sub
 
     Private Sub LedgerSelectorButton_Click(sender As Object, e As EventArgs) Handles LedgerSelectorButton.Click
@@ -62,7 +62,7 @@ Public Class MainForm
     End Sub
 
     Private Sub MembersSelectorButton_Click(sender As Object, e As EventArgs) Handles MembersSelectorButton.Click
-        Form1.Show()
+        MemberSelector.Show()
     End Sub
 
     Private Sub QuerySelectorButton_Click(sender As Object, e As EventArgs) Handles QuerySelectorButton.Click

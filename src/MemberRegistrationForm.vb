@@ -20,11 +20,11 @@ Public NotInheritable Class MemberRegistrationForm
     Sub LoadData()
         Try
 
-            Dim date0 As String = Form1.ComboBox1.SelectedItem.ToString
+            Dim branch As String = MemberSelector.BranchComboBox.SelectedItem.ToString
             Dim sql As String
-            Dim sqlcontent As String = Form1.TextBox6.Text.Trim
-            Dim sqlunion As String = "select id,会员卡号,姓名,性别,手机号码,QQ,微信,汇款否,汇款金额,会员,代理,推荐人编号,外键,日期,证件号码,银行,证件高,证件反,证件正  from " & date0 & "收 "
-            Dim sqlunion2 As String = sqlunion & " union select id,会员卡号,姓名,性别,手机号码,QQ,微信,汇款否,汇款金额,会员,代理,推荐人编号,外键,日期,证件号码,银行,证件高,证件反,证件正  from " & date0 & "付 "
+            Dim sqlcontent As String = MemberSelector.ConditionTextBox.Text.Trim
+            Dim sqlunion As String = "select id,会员卡号,姓名,性别,手机号码,QQ,微信,汇款否,汇款金额,会员,代理,推荐人编号,外键,日期,证件号码,银行,证件高,证件反,证件正  from " & branch & "收 "
+            Dim sqlunion2 As String = sqlunion & " union select id,会员卡号,姓名,性别,手机号码,QQ,微信,汇款否,汇款金额,会员,代理,推荐人编号,外键,日期,证件号码,银行,证件高,证件反,证件正  from " & branch & "付 "
             sql = "select * from ( " & sqlunion2 & " ) where " & sqlcontent
             adapter = New SQLiteDataAdapter("select * from ( @sqlindex ) order by 日期 desc,id desc", sql)
             adapter.SelectCommand.Parameters.AddWithValue("@sqlindex", "select * from (  ) order by 日期 desc,id desc")
@@ -44,13 +44,13 @@ Public NotInheritable Class MemberRegistrationForm
             Dim tmpFilePath As String
             Dim tmpWB As ExcelPackage
 
-            Dim dt As Date = Form1.DateTimePicker1.Value
+            Dim dt As Date = MemberSelector.DatePicker.Value
             Dim year As Integer = dt.Year
             Dim month As Integer = dt.Month
             Dim day As Date = New Date(year, month, Date.DaysInMonth(year, month))
 
-            Dim date0 As String = Form1.ComboBox1.SelectedItem.ToString
-            tmpFilePath = Branch_Database_Path & "/" & date0 & "/"
+            Dim branch As String = MemberSelector.BranchComboBox.SelectedItem.ToString
+            tmpFilePath = Branch_Database_Path & "/" & branch & "/"
             tmpFilInfo = New System.IO.FileInfo(tmpFilePath & "/" & TitleLabel.Text & day.ToString("MM.dd") & "-注册会员.xlsx")
 
             If Not System.IO.Directory.Exists(tmpFilePath) Then
@@ -127,11 +127,11 @@ Public NotInheritable Class MemberRegistrationForm
     Private Sub LoadButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LoadButton.Click
         Try
             Dim readAdapter As SQLiteDataAdapter
-            Dim date0 As String = Form1.ComboBox1.SelectedItem.ToString
+            Dim branch As String = MemberSelector.BranchComboBox.SelectedItem.ToString
             Dim sql As String
-            Dim sqlcontent As String = Form1.TextBox6.Text.Trim
-            Dim sqlunion As String = "select id,会员卡号,姓名,性别,手机号码,QQ,微信,汇款否,汇款金额,会员,代理,推荐人编号,外键,日期,证件号码,银行,证件高,证件反,证件正  from " & date0 & "收 "
-            Dim sqlunion2 As String = sqlunion & " union select id,会员卡号,姓名,性别,手机号码,QQ,微信,汇款否,汇款金额,会员,代理,推荐人编号,外键,日期,证件号码,银行,证件高,证件反,证件正  from " & date0 & "付 "
+            Dim sqlcontent As String = MemberSelector.ConditionTextBox.Text.Trim
+            Dim sqlunion As String = "select id,会员卡号,姓名,性别,手机号码,QQ,微信,汇款否,汇款金额,会员,代理,推荐人编号,外键,日期,证件号码,银行,证件高,证件反,证件正  from " & branch & "收 "
+            Dim sqlunion2 As String = sqlunion & " union select id,会员卡号,姓名,性别,手机号码,QQ,微信,汇款否,汇款金额,会员,代理,推荐人编号,外键,日期,证件号码,银行,证件高,证件反,证件正  from " & branch & "付 "
             sql = "select * from ( " & sqlunion2 & " ) where " & sqlcontent
             readAdapter = New SQLiteDataAdapter("select * from ( @sqlindex ) order by 日期 desc,id desc", sql)
             readAdapter.SelectCommand.Parameters.AddWithValue("@sqlindex", "select * from (  ) order by 日期 desc,id desc")

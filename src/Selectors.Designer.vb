@@ -66,7 +66,7 @@ Partial Class 总账簿
 End Class
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class fm
+Partial Class FundsSelector
     Inherits System.Windows.Forms.Form
 
     <System.Diagnostics.DebuggerStepThrough()> _
@@ -75,9 +75,9 @@ Partial Class fm
         Me.CmbDBLabel = New System.Windows.Forms.Label()
         Me.CmbDB = New System.Windows.Forms.ComboBox()
         Me.txt1Label = New System.Windows.Forms.Label()
-        Me.txt1 = New System.Windows.Forms.TextBox()
+        Me.SchemaTextBox = New System.Windows.Forms.TextBox()
         Me.dtLabel = New System.Windows.Forms.Label()
-        Me.dt = New System.Windows.Forms.DateTimePicker()
+        Me.CutoffPicker = New System.Windows.Forms.DateTimePicker()
         Me.ShowButton = New System.Windows.Forms.Button()
         Me.SelectorPanel.SuspendLayout()
         Me.SuspendLayout()
@@ -87,9 +87,9 @@ Partial Class fm
         Me.SelectorPanel.Controls.Add(Me.CmbDBLabel)
         Me.SelectorPanel.Controls.Add(Me.CmbDB)
         Me.SelectorPanel.Controls.Add(Me.txt1Label)
-        Me.SelectorPanel.Controls.Add(Me.txt1)
+        Me.SelectorPanel.Controls.Add(Me.SchemaTextBox)
         Me.SelectorPanel.Controls.Add(Me.dtLabel)
-        Me.SelectorPanel.Controls.Add(Me.dt)
+        Me.SelectorPanel.Controls.Add(Me.CutoffPicker)
         Me.SelectorPanel.Controls.Add(Me.ShowButton)
         Me.SelectorPanel.Dock = System.Windows.Forms.DockStyle.Fill
         Me.SelectorPanel.FlowDirection = System.Windows.Forms.FlowDirection.TopDown
@@ -103,19 +103,19 @@ Partial Class fm
         Me.CmbDB.Name = "CmbDB"
         Me.CmbDB.Size = New System.Drawing.Size(260, 21)
         '
-        'txt1
+        'SchemaTextBox
         '
         Me.txt1Label.AutoSize = True
         Me.txt1Label.Text = "附加库名"
-        Me.txt1.Name = "txt1"
-        Me.txt1.Size = New System.Drawing.Size(260, 21)
+        Me.SchemaTextBox.Name = "SchemaTextBox"
+        Me.SchemaTextBox.Size = New System.Drawing.Size(260, 21)
         '
-        'dt
+        'CutoffPicker
         '
         Me.dtLabel.AutoSize = True
         Me.dtLabel.Text = "截止月份"
-        Me.dt.Name = "dt"
-        Me.dt.Size = New System.Drawing.Size(260, 21)
+        Me.CutoffPicker.Name = "CutoffPicker"
+        Me.CutoffPicker.Size = New System.Drawing.Size(260, 21)
         '
         'ShowButton
         '
@@ -123,11 +123,11 @@ Partial Class fm
         Me.ShowButton.Name = "ShowButton"
         Me.ShowButton.Text = "周周资金历史结果"
         '
-        'fm
+        'FundsSelector
         '
         Me.ClientSize = New System.Drawing.Size(300, 220)
         Me.Controls.Add(Me.SelectorPanel)
-        Me.Name = "fm"
+        Me.Name = "FundsSelector"
         Me.Text = "周周资金"
         Me.SelectorPanel.ResumeLayout(False)
         Me.SelectorPanel.PerformLayout()
@@ -138,9 +138,9 @@ Partial Class fm
     Friend WithEvents CmbDBLabel As System.Windows.Forms.Label
     Friend WithEvents CmbDB As System.Windows.Forms.ComboBox
     Friend WithEvents txt1Label As System.Windows.Forms.Label
-    Friend WithEvents txt1 As System.Windows.Forms.TextBox
+    Friend WithEvents SchemaTextBox As System.Windows.Forms.TextBox
     Friend WithEvents dtLabel As System.Windows.Forms.Label
-    Friend WithEvents dt As System.Windows.Forms.DateTimePicker
+    Friend WithEvents CutoffPicker As System.Windows.Forms.DateTimePicker
     Friend WithEvents ShowButton As System.Windows.Forms.Button
 End Class
 
@@ -488,18 +488,18 @@ Partial Class LoginForm
 End Class
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class Form1
+Partial Class MemberSelector
     Inherits System.Windows.Forms.Form
 
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.SelectorPanel = New System.Windows.Forms.FlowLayoutPanel()
         Me.ComboBox1Label = New System.Windows.Forms.Label()
-        Me.ComboBox1 = New System.Windows.Forms.ComboBox()
+        Me.BranchComboBox = New System.Windows.Forms.ComboBox()
         Me.TextBox6Label = New System.Windows.Forms.Label()
-        Me.TextBox6 = New System.Windows.Forms.TextBox()
+        Me.ConditionTextBox = New System.Windows.Forms.TextBox()
         Me.DateTimePicker1Label = New System.Windows.Forms.Label()
-        Me.DateTimePicker1 = New System.Windows.Forms.DateTimePicker()
+        Me.DatePicker = New System.Windows.Forms.DateTimePicker()
         Me.ShowButton = New System.Windows.Forms.Button()
         Me.SelectorPanel.SuspendLayout()
         Me.SuspendLayout()
@@ -507,37 +507,37 @@ Partial Class Form1
         'SelectorPanel
         '
         Me.SelectorPanel.Controls.Add(Me.ComboBox1Label)
-        Me.SelectorPanel.Controls.Add(Me.ComboBox1)
+        Me.SelectorPanel.Controls.Add(Me.BranchComboBox)
         Me.SelectorPanel.Controls.Add(Me.TextBox6Label)
-        Me.SelectorPanel.Controls.Add(Me.TextBox6)
+        Me.SelectorPanel.Controls.Add(Me.ConditionTextBox)
         Me.SelectorPanel.Controls.Add(Me.DateTimePicker1Label)
-        Me.SelectorPanel.Controls.Add(Me.DateTimePicker1)
+        Me.SelectorPanel.Controls.Add(Me.DatePicker)
         Me.SelectorPanel.Controls.Add(Me.ShowButton)
         Me.SelectorPanel.Dock = System.Windows.Forms.DockStyle.Fill
         Me.SelectorPanel.FlowDirection = System.Windows.Forms.FlowDirection.TopDown
         Me.SelectorPanel.Name = "SelectorPanel"
         '
-        'ComboBox1
+        'BranchComboBox
         '
         Me.ComboBox1Label.AutoSize = True
         Me.ComboBox1Label.Text = "分店"
-        Me.ComboBox1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.ComboBox1.Name = "ComboBox1"
-        Me.ComboBox1.Size = New System.Drawing.Size(260, 21)
+        Me.BranchComboBox.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.BranchComboBox.Name = "BranchComboBox"
+        Me.BranchComboBox.Size = New System.Drawing.Size(260, 21)
         '
-        'TextBox6
+        'ConditionTextBox
         '
         Me.TextBox6Label.AutoSize = True
         Me.TextBox6Label.Text = "条件"
-        Me.TextBox6.Name = "TextBox6"
-        Me.TextBox6.Size = New System.Drawing.Size(260, 21)
+        Me.ConditionTextBox.Name = "ConditionTextBox"
+        Me.ConditionTextBox.Size = New System.Drawing.Size(260, 21)
         '
-        'DateTimePicker1
+        'DatePicker
         '
         Me.DateTimePicker1Label.AutoSize = True
         Me.DateTimePicker1Label.Text = "月份"
-        Me.DateTimePicker1.Name = "DateTimePicker1"
-        Me.DateTimePicker1.Size = New System.Drawing.Size(260, 21)
+        Me.DatePicker.Name = "DatePicker"
+        Me.DatePicker.Size = New System.Drawing.Size(260, 21)
         '
         'ShowButton
         '
@@ -545,11 +545,11 @@ Partial Class Form1
         Me.ShowButton.Name = "ShowButton"
         Me.ShowButton.Text = "注册会员"
         '
-        'Form1
+        'MemberSelector
         '
         Me.ClientSize = New System.Drawing.Size(300, 220)
         Me.Controls.Add(Me.SelectorPanel)
-        Me.Name = "Form1"
+        Me.Name = "MemberSelector"
         Me.Text = "注册会员"
         Me.SelectorPanel.ResumeLayout(False)
         Me.SelectorPanel.PerformLayout()
@@ -558,11 +558,11 @@ Partial Class Form1
     End Sub
     Friend WithEvents SelectorPanel As System.Windows.Forms.FlowLayoutPanel
     Friend WithEvents ComboBox1Label As System.Windows.Forms.Label
-    Friend WithEvents ComboBox1 As System.Windows.Forms.ComboBox
+    Friend WithEvents BranchComboBox As System.Windows.Forms.ComboBox
     Friend WithEvents TextBox6Label As System.Windows.Forms.Label
-    Friend WithEvents TextBox6 As System.Windows.Forms.TextBox
+    Friend WithEvents ConditionTextBox As System.Windows.Forms.TextBox
     Friend WithEvents DateTimePicker1Label As System.Windows.Forms.Label
-    Friend WithEvents DateTimePicker1 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents DatePicker As System.Windows.Forms.DateTimePicker
     Friend WithEvents ShowButton As System.Windows.Forms.Button
 End Class
 

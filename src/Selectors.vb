@@ -11,7 +11,7 @@ Public Class 总账簿
 
 End Class
 
-Public Class fm
+Public Class FundsSelector
 
     Private Sub fm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         SelectorFolders.Fill(CmbDB, "DB/", True)
@@ -83,10 +83,10 @@ Public Class LoginForm
 
 End Class
 
-Public Class Form1
+Public Class MemberSelector
 
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        SelectorFolders.Fill(ComboBox1, Branch_Database_Path, False)
+    Private Sub MemberSelector_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        SelectorFolders.Fill(BranchComboBox, Branch_Database_Path, False)
     End Sub
 
     Private Sub ShowButton_Click(sender As Object, e As EventArgs) Handles ShowButton.Click

@@ -48,10 +48,10 @@ Public Class ScreenTests
         Ui.Run(Sub()
                    App.MainForm.Show()
                    Ui.Click(App.MainForm.FundsSelectorButton)
-                   App.fm.txt1.Text = "amain"
-                   App.fm.dt.Value = #5/15/2024#
-                   Assert.Equal("acct", App.fm.CmbDB.SelectedItem)
-                   Ui.Click(App.fm.ShowButton)
+                   App.FundsSelector.SchemaTextBox.Text = "amain"
+                   App.FundsSelector.CutoffPicker.Value = #5/15/2024#
+                   Assert.Equal("acct", App.FundsSelector.CmbDB.SelectedItem)
+                   Ui.Click(App.FundsSelector.ShowButton)
                    Dim grid = App.FundsHistoryForm.ResultGrid
                    ' 苹果 sold 10 and stocked 4 from 总表 (-4), and the 4 stocked again from amain.总表;
                    ' 香蕉 of the year before, and not 梨 of June.
