@@ -25,19 +25,19 @@ Partial Class AccountSetForm
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(AccountSetForm))
         Me.LayoutPanel = New System.Windows.Forms.TableLayoutPanel()
         Me.MainMenu = New System.Windows.Forms.MenuStrip()
-        Me.OverviewItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.SettingsItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ReportsMenu = New System.Windows.Forms.ToolStripMenuItem()
         Me.SearchItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.IndexItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.GlossaryItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ReportsItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.PurchaseItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ArchiveMenu = New System.Windows.Forms.ToolStripMenuItem()
         Me.ExportItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.PrintItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.InfoMenu = New System.Windows.Forms.ToolStripMenuItem()
         Me.SupplierInfoItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.BackupItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.RestoreItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.StockRecordsItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.InboundRecordsItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.SalesInfoItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.BackupsItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolsMenu = New System.Windows.Forms.ToolStripMenuItem()
@@ -78,18 +78,18 @@ Partial Class AccountSetForm
         '
         Me.LayoutPanel.SetColumnSpan(Me.MainMenu, 2)
         Me.MainMenu.Font = New System.Drawing.Font("宋体", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
-        Me.MainMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.OverviewItem, Me.ReportsMenu, Me.ReportsItem, Me.ArchiveMenu, Me.InfoMenu, Me.ToolsMenu, Me.AccountsItem, Me.ReturnHomeItem})
+        Me.MainMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.SettingsItem, Me.ReportsMenu, Me.PurchaseItem, Me.ArchiveMenu, Me.InfoMenu, Me.ToolsMenu, Me.AccountsItem, Me.ReturnHomeItem})
         Me.MainMenu.Location = New System.Drawing.Point(0, 0)
         Me.MainMenu.Name = "MainMenu"
         Me.MainMenu.Size = New System.Drawing.Size(821, 28)
         Me.MainMenu.TabIndex = 0
         Me.MainMenu.Text = "MainMenu"
         '
-        'OverviewItem
+        'SettingsItem
         '
-        Me.OverviewItem.Name = "OverviewItem"
-        Me.OverviewItem.Size = New System.Drawing.Size(86, 24)
-        Me.OverviewItem.Text = "系统设置"
+        Me.SettingsItem.Name = "SettingsItem"
+        Me.SettingsItem.Size = New System.Drawing.Size(86, 24)
+        Me.SettingsItem.Text = "系统设置"
         '
         'ReportsMenu
         '
@@ -119,11 +119,11 @@ Partial Class AccountSetForm
         Me.GlossaryItem.Size = New System.Drawing.Size(275, 24)
         Me.GlossaryItem.Text = ""
         '
-        'ReportsItem
+        'PurchaseItem
         '
-        Me.ReportsItem.Name = "ReportsItem"
-        Me.ReportsItem.Size = New System.Drawing.Size(106, 24)
-        Me.ReportsItem.Text = "商品入库"
+        Me.PurchaseItem.Name = "PurchaseItem"
+        Me.PurchaseItem.Size = New System.Drawing.Size(106, 24)
+        Me.PurchaseItem.Text = "商品入库"
         '
         'ArchiveMenu
         '
@@ -148,7 +148,7 @@ Partial Class AccountSetForm
         '
         'InfoMenu
         '
-        Me.InfoMenu.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.SupplierInfoItem, Me.BackupItem, Me.RestoreItem, Me.SalesInfoItem, Me.BackupsItem})
+        Me.InfoMenu.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.SupplierInfoItem, Me.StockRecordsItem, Me.InboundRecordsItem, Me.SalesInfoItem, Me.BackupsItem})
         Me.InfoMenu.Name = "InfoMenu"
         Me.InfoMenu.Size = New System.Drawing.Size(86, 24)
         Me.InfoMenu.Text = "信息一览"
@@ -160,19 +160,19 @@ Partial Class AccountSetForm
         Me.SupplierInfoItem.Size = New System.Drawing.Size(163, 24)
         Me.SupplierInfoItem.Text = "供应商信息"
         '
-        'BackupItem
+        'StockRecordsItem
         '
-        Me.BackupItem.Font = New System.Drawing.Font("宋体", 10.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
-        Me.BackupItem.Name = "BackupItem"
-        Me.BackupItem.Size = New System.Drawing.Size(163, 24)
-        Me.BackupItem.Text = "库存纪录"
+        Me.StockRecordsItem.Font = New System.Drawing.Font("宋体", 10.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.StockRecordsItem.Name = "StockRecordsItem"
+        Me.StockRecordsItem.Size = New System.Drawing.Size(163, 24)
+        Me.StockRecordsItem.Text = "库存纪录"
         '
-        'RestoreItem
+        'InboundRecordsItem
         '
-        Me.RestoreItem.Font = New System.Drawing.Font("宋体", 10.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
-        Me.RestoreItem.Name = "RestoreItem"
-        Me.RestoreItem.Size = New System.Drawing.Size(163, 24)
-        Me.RestoreItem.Text = "入库记录"
+        Me.InboundRecordsItem.Font = New System.Drawing.Font("宋体", 10.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.InboundRecordsItem.Name = "InboundRecordsItem"
+        Me.InboundRecordsItem.Size = New System.Drawing.Size(163, 24)
+        Me.InboundRecordsItem.Text = "入库记录"
         '
         'SalesInfoItem
         '
@@ -303,9 +303,9 @@ Partial Class AccountSetForm
     End Sub
     Friend WithEvents LayoutPanel As System.Windows.Forms.TableLayoutPanel
     Friend WithEvents MainMenu As System.Windows.Forms.MenuStrip
-    Friend WithEvents OverviewItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SettingsItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ReportsMenu As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ReportsItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PurchaseItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents AccountsItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ArchiveMenu As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents InfoMenu As System.Windows.Forms.ToolStripMenuItem
@@ -319,8 +319,8 @@ Partial Class AccountSetForm
     Friend WithEvents ExportItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents PrintItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents SupplierInfoItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents BackupItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents RestoreItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StockRecordsItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents InboundRecordsItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MonthEndItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MonthlyReportItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents SalesInfoItem As System.Windows.Forms.ToolStripMenuItem

@@ -66,12 +66,12 @@ Public NotInheritable Class AccountSetForm
     ''' The navigation handlers hide this window instead of closing it, so its state is kept while
     ''' the other window is in use.
     ''' </summary>
-    Private Sub OverviewItem_Click(sender As Object, e As EventArgs) Handles OverviewItem.Click
+    Private Sub SettingsItem_Click(sender As Object, e As EventArgs) Handles SettingsItem.Click
         Me.Hide()
         FrmSystem.Show()
     End Sub
 
-    Private Sub ReportsItem_Click(sender As Object, e As EventArgs) Handles ReportsItem.Click
+    Private Sub PurchaseItem_Click(sender As Object, e As EventArgs) Handles PurchaseItem.Click
         Me.Hide()
         Frm_Purchase.Show()
     End Sub
@@ -112,12 +112,12 @@ Public NotInheritable Class AccountSetForm
         FrmInfoView_Supplier.Show()
     End Sub
 
-    Private Sub BackupItem_Click(sender As Object, e As EventArgs) Handles BackupItem.Click
+    Private Sub StockRecordsItem_Click(sender As Object, e As EventArgs) Handles StockRecordsItem.Click
         Me.Hide()
         FrmStockInfo.Show()
     End Sub
 
-    Private Sub RestoreItem_Click(sender As Object, e As EventArgs) Handles RestoreItem.Click
+    Private Sub InboundRecordsItem_Click(sender As Object, e As EventArgs) Handles InboundRecordsItem.Click
         Me.Hide()
         FrmPurchaseInfo.Show()
     End Sub
@@ -143,7 +143,7 @@ Public NotInheritable Class AccountSetForm
         ' The chosen date is moved to the last day of its month at midnight. Day 10 of a 30-day
         ' month gives day 30, and a leap-year February gives day 29.
         Dim monthEnd As New DateTime(year, month, DateTime.DaysInMonth(year, month))
-        ' With no folder selected in Cmb_FolderNames, the folder name is empty.
+        ' With no folder selected in the hub's DataFolderComboBox, the folder name is empty.
         selectedFolderName = Convert.ToString(MainForm.DataFolderComboBox.SelectedItem)
         filefolderpath = "" & selectedFolderName & ""
         monthText = monthEnd.ToString("")
@@ -228,8 +228,8 @@ Public NotInheritable Class AccountSetForm
 #Region "【三级菜单】"
 
     Private Sub ImportFileOneItem_Click(sender As Object, e As EventArgs) Handles ImportFileOneItem.Click
-        ' With no folder selected in Cmb_FolderNames, the folder name is empty and the folder is
-        ' not found.
+        ' With no folder selected in the hub's DataFolderComboBox, the folder name is empty and the
+        ' folder is not found.
         Dim selectedFolderName As String = Convert.ToString(MainForm.DataFolderComboBox.SelectedItem)
         Dim filefolderpath As String = "" & selectedFolderName & "报表"
         Dim filename As String = "供应商列表"

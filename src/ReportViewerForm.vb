@@ -129,7 +129,7 @@ Public Class ReportViewerForm
         If mAdapter IsNot Nothing Then
             mAdapter.Dispose()
         End If
-        主窗.库存_进销存账本_查看hhhhh.Show()
+        主窗.库存_进销存账本_查看.Show()
     End Sub
 
 End Class

@@ -155,7 +155,7 @@ Partial Class 主窗
         Me.db_其它账本_查询 = New System.Windows.Forms.ComboBox()
         Me.db_其它账本_日期Label = New System.Windows.Forms.Label()
         Me.db_其它账本_日期 = New System.Windows.Forms.TextBox()
-        Me.库存_进销存账本_查看hhhhh = New System.Windows.Forms.Button()
+        Me.库存_进销存账本_查看 = New System.Windows.Forms.Button()
         Me.SelectorPanel.SuspendLayout()
         Me.SuspendLayout()
         '
@@ -165,7 +165,7 @@ Partial Class 主窗
         Me.SelectorPanel.Controls.Add(Me.db_其它账本_查询)
         Me.SelectorPanel.Controls.Add(Me.db_其它账本_日期Label)
         Me.SelectorPanel.Controls.Add(Me.db_其它账本_日期)
-        Me.SelectorPanel.Controls.Add(Me.库存_进销存账本_查看hhhhh)
+        Me.SelectorPanel.Controls.Add(Me.库存_进销存账本_查看)
         Me.SelectorPanel.Dock = System.Windows.Forms.DockStyle.Fill
         Me.SelectorPanel.FlowDirection = System.Windows.Forms.FlowDirection.TopDown
         Me.SelectorPanel.Name = "SelectorPanel"
@@ -185,11 +185,11 @@ Partial Class 主窗
         Me.db_其它账本_日期.Name = "db_其它账本_日期"
         Me.db_其它账本_日期.Size = New System.Drawing.Size(260, 21)
         '
-        '库存_进销存账本_查看hhhhh
+        '库存_进销存账本_查看
         '
-        Me.库存_进销存账本_查看hhhhh.AutoSize = True
-        Me.库存_进销存账本_查看hhhhh.Name = "库存_进销存账本_查看hhhhh"
-        Me.库存_进销存账本_查看hhhhh.Text = "查看报表"
+        Me.库存_进销存账本_查看.AutoSize = True
+        Me.库存_进销存账本_查看.Name = "库存_进销存账本_查看"
+        Me.库存_进销存账本_查看.Text = "查看报表"
         '
         '主窗
         '
@@ -207,7 +207,7 @@ Partial Class 主窗
     Friend WithEvents db_其它账本_查询 As System.Windows.Forms.ComboBox
     Friend WithEvents db_其它账本_日期Label As System.Windows.Forms.Label
     Friend WithEvents db_其它账本_日期 As System.Windows.Forms.TextBox
-    Friend WithEvents 库存_进销存账本_查看hhhhh As System.Windows.Forms.Button
+    Friend WithEvents 库存_进销存账本_查看 As System.Windows.Forms.Button
 End Class
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _

@@ -29,7 +29,7 @@ Public Class 主窗
         SelectorFolders.Fill(db_其它账本_查询, "./", False)
     End Sub
 
-    Private Sub 库存_进销存账本_查看hhhhh_Click(sender As Object, e As EventArgs) Handles 库存_进销存账本_查看hhhhh.Click
+    Private Sub 库存_进销存账本_查看_Click(sender As Object, e As EventArgs) Handles 库存_进销存账本_查看.Click
         ReportViewerForm.Show()
     End Sub
 

@@ -43,11 +43,11 @@ Public Class HubTests
                    ShowHub()
                    Dim menu = App.AccountSetForm
                    Dim targets As New Dictionary(Of ToolStripMenuItem, Func(Of Form)) From {
-                       {menu.OverviewItem, Function() App.FrmSystem}, {menu.ReportsItem, Function() App.Frm_Purchase},
+                       {menu.SettingsItem, Function() App.FrmSystem}, {menu.PurchaseItem, Function() App.Frm_Purchase},
                        {menu.SearchItem, Function() App.FrmBaseData}, {menu.IndexItem, Function() App.FrmIndex},
                        {menu.GlossaryItem, Function() App.FrmGlossary}, {menu.ExportItem, Function() App.Frm_Purchase_Accounts},
-                       {menu.SupplierInfoItem, Function() App.FrmInfoView_Supplier}, {menu.BackupItem, Function() App.FrmStockInfo},
-                       {menu.RestoreItem, Function() App.FrmPurchaseInfo}, {menu.SalesInfoItem, Function() App.FrmSalesInfo},
+                       {menu.SupplierInfoItem, Function() App.FrmInfoView_Supplier}, {menu.StockRecordsItem, Function() App.FrmStockInfo},
+                       {menu.InboundRecordsItem, Function() App.FrmPurchaseInfo}, {menu.SalesInfoItem, Function() App.FrmSalesInfo},
                        {menu.BackupsItem, Function() App.FrmBackups}}
                    For Each item In targets
                        menu.Show()

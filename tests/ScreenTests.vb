@@ -137,7 +137,7 @@ Public Class ScreenTests
                                   End Sub, Function() App.GridForm, Function() App.客户详细信息)
         OpensEmptyAfterItsMessage(Sub()
                                       Ui.Click(App.MainForm.LedgerSelectorButton)
-                                      Ui.Click(App.主窗.库存_进销存账本_查看hhhhh)
+                                      Ui.Click(App.主窗.库存_进销存账本_查看)
                                   End Sub, Function() App.ReportViewerForm, Function() App.主窗)
         OpensEmptyAfterItsMessage(Sub()
                                       Ui.Click(App.MainForm.EventsSelectorButton)
