@@ -5,7 +5,7 @@ Module StringCipher
         Dim aes As System.Security.Cryptography.Aes = System.Security.Cryptography.Aes.Create(StringTable.GetString(1655777347))
         ''构造一个MD5对象 用来作为 密钥和IV
         ''密钥和IV需要使用相同 如果密钥为16字节 则IV也必须为16字节 我们这里使用MD5系列方法 字节数组的大小为16字节
-        Dim keyBytes() As Byte = CType((New System.Security.Cryptography.MD5CryptoServiceProvider()).ComputeHash(System.Text.Encoding.Unicode.GetBytes(password)), Byte())
+        Dim keyBytes() As Byte = (New System.Security.Cryptography.MD5CryptoServiceProvider()).ComputeHash(System.Text.Encoding.Unicode.GetBytes(password))
         ''设置BlockSize
         ''使用CBC模式需要将BlockSize设置为密钥的大小 密钥是16字节 所以这里设置成128
         aes.BlockSize = keyBytes.Length * 8
@@ -33,7 +33,7 @@ Module StringCipher
         Dim aes As System.Security.Cryptography.Aes = System.Security.Cryptography.Aes.Create(StringTable.GetString(1655777347))
         ''构造一个MD5对象 用来作为 密钥和IV
         ''密钥和IV需要使用相同 如果密钥为16字节 则IV也必须为16字节 我们这里使用MD5系列方法 字节数组的大小为16字节
-        Dim keyBytes() As Byte = CType((New System.Security.Cryptography.MD5CryptoServiceProvider()).ComputeHash(System.Text.Encoding.Unicode.GetBytes(password)), Byte())
+        Dim keyBytes() As Byte = (New System.Security.Cryptography.MD5CryptoServiceProvider()).ComputeHash(System.Text.Encoding.Unicode.GetBytes(password))
         ''设置BlockSize
         ''使用CBC模式需要将BlockSize设置为密钥的大小 密钥是16字节 所以这里设置成128
         aes.BlockSize = keyBytes.Length * 8
